@@ -1,0 +1,57 @@
+Partial Class frmWoodlot
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripContainer1 As System.Windows.Forms.ToolStripContainer
+    Friend WithEvents tvwResultants As System.Windows.Forms.TreeView
+    Friend WithEvents tabsWoodlot As System.Windows.Forms.TabControl
+    Friend WithEvents tabPolygon As System.Windows.Forms.TabPage
+    Friend WithEvents tabTabular As System.Windows.Forms.TabPage
+    Friend WithEvents tooMain As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsbNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbOpen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbSave As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbPrint As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmbSortOrder As System.Windows.Forms.ComboBox
+    Friend WithEvents lblSort As System.Windows.Forms.Label
+    Friend WithEvents lblGroup As System.Windows.Forms.Label
+    Friend WithEvents cmbClassifier As System.Windows.Forms.ComboBox
+    Friend WithEvents tabMap As System.Windows.Forms.TabPage
+    Friend WithEvents tabCalc As System.Windows.Forms.TabPage
+    Friend WithEvents pnlMapSmall As System.Windows.Forms.GroupBox
+    Friend WithEvents grd As System.Windows.Forms.DataGridView
+    Friend WithEvents pnlSilvReforest As System.Windows.Forms.GroupBox
+    Friend WithEvents txtHarvF As TextBox
+    Friend WithEvents lblHarvAge1 As Label
+    Friend WithEvents txtRegenDelayF As TextBox
+    Friend WithEvents lblRegen As Label
+    Friend WithEvents txtSiteIndexF As TextBox
+    Friend WithEvents lblSI2 As Label
+    Friend WithEvents lblReforest As Label
+    Friend WithEvents cmbReForest As ComboBox
+    Friend WithEvents pnlExisting As GroupBox
+    Friend WithEvents txtSiteIndexE As TextBox
+    Friend WithEvents lblSI1 As Label
+    Friend WithEvents txtAge As TextBox
+    Friend WithEvents lblAge As Label
+    Friend WithEvents lblYear As Label
+    Friend WithEvents cmbBEC As ComboBox
+    Friend WithEvents lblBEC As Label
+    Friend WithEvents diaOpen As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents Status As StatusStrip
+    Friend WithEvents proPercent1 As ToolStripProgressBar
+    Friend WithEvents tabProject As TabPage
+    Friend WithEvents txtScenarioNumber As TextBox
+    Friend WithEvents lblScenarioNumber As Label
+    Friend WithEvents txtUser As TextBox
+    Friend WithEvents lblUserName As Label
+    Friend WithEvents txtCompany As TextBox
+    Friend WithEvents lblCompany As Label
+    Friend WithEvents lblForestDistrict As Label
+    Friend WithEvents txtTenure As TextBox
+    Friend WithEvents lblTenure As Label
+    Friend WithEvents lblColFilter As Label
+    Friend WithEvents cmbColFilter As ComboBox
+    Friend WithEvents picMap As Panel
+    Friend WithEvents lblStatus As ToolStripStatusLabel
+    Friend WithEvents pnlVRI As GroupBox
+End Class

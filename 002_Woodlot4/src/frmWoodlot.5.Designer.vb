@@ -1,0 +1,52 @@
+Partial Class frmWoodlot
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tsmRemoveLotYields As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mncTreeview As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuRenamePoly As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDeletePoly As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSplitPoly As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents optReportArea As System.Windows.Forms.RadioButton
+    Public WithEvents optReportInput As System.Windows.Forms.RadioButton
+    Public WithEvents optReportInfo As System.Windows.Forms.RadioButton
+    Public WithEvents optReportConstraints As System.Windows.Forms.RadioButton
+    Public WithEvents optReportOrder As System.Windows.Forms.RadioButton
+    Public WithEvents optReportPriority As System.Windows.Forms.RadioButton
+    Public WithEvents optReportVolume As System.Windows.Forms.RadioButton
+    Public WithEvents optReportIssues As System.Windows.Forms.RadioButton
+    Friend WithEvents pnlClass As System.Windows.Forms.Panel
+    Public WithEvents optReportSkipped As System.Windows.Forms.RadioButton
+    Friend WithEvents mnuDownloadLatestUserGuide As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents optPrjUniqueID As System.Windows.Forms.RadioButton
+    Friend WithEvents optPrjUniqueRow As System.Windows.Forms.RadioButton
+    Friend WithEvents optPrjUniqueName As System.Windows.Forms.RadioButton
+    Friend WithEvents tipWoodlot As System.Windows.Forms.ToolTip
+    Friend WithEvents cmdColumnsEdit As System.Windows.Forms.Button
+    Friend WithEvents mncTable As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuFillDown As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuPaste As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents pnlComments As System.Windows.Forms.GroupBox
+    Friend WithEvents txtComment As System.Windows.Forms.TextBox
+    Friend WithEvents lblVRIVol As System.Windows.Forms.Label
+    Friend WithEvents optVRIvol175 As System.Windows.Forms.RadioButton
+    Friend WithEvents optVRIvol125 As System.Windows.Forms.RadioButton
+    Friend WithEvents mnuConvertDeadStandsToNC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents txtEdit As System.Windows.Forms.TextBox
+    Friend WithEvents chkFriendlyColHeaders As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdRowsEdit As System.Windows.Forms.Button
+    Friend WithEvents lblRowFilter As System.Windows.Forms.Label
+    Friend WithEvents cmbRowFilter As System.Windows.Forms.ComboBox
+    Friend WithEvents cmdCalcSIE As System.Windows.Forms.Button
+    Friend WithEvents txtBEC_szone_var As System.Windows.Forms.TextBox
+    Friend WithEvents lblBEC_szone_var As System.Windows.Forms.Label
+    Friend WithEvents MakeSelectedSelectedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmSelectNone As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lstEdit As System.Windows.Forms.ListBox
+    Friend WithEvents mnuSelectNone As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lstLegend As System.Windows.Forms.ListBox
+    Friend WithEvents pnlLegend As System.Windows.Forms.Panel
+    Friend WithEvents lblLegend As System.Windows.Forms.Label
+    Friend WithEvents chkSelectedOnly As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,52 @@
+Partial Class frmWoodlot
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tsbRenamePolygon As System.Windows.Forms.ToolStripButton
+    Friend WithEvents chkDesc As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents chkYieldGraph As System.Windows.Forms.CheckBox
+    Friend WithEvents chkVRI As System.Windows.Forms.CheckBox
+    Friend WithEvents chkComments As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSmallMap As System.Windows.Forms.CheckBox
+    Friend WithEvents grpDuplicate As System.Windows.Forms.GroupBox
+    Friend WithEvents tsmRemoveAllYields As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblMinPCVolHa As System.Windows.Forms.Label
+    Friend WithEvents txtMinPCVolHa As System.Windows.Forms.TextBox
+    Friend WithEvents tsmWhatsNewV44 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmSaveProjectDefault As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuUnlinkPolygon As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblSpeciesError As System.Windows.Forms.Label
+    Friend WithEvents tsmGraphLRSY As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmGraphVolHa As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmGraphArea As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmGraphAge As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmGraphNaturalManaged As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tooMap As System.Windows.Forms.ToolStrip
+    Friend WithEvents tsbZoomAll As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbZoomSelected As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbZoomCurrent As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabel2 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents tslMapLabel As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents tsbLblPos As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripLabel1 As System.Windows.Forms.ToolStripLabel
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tslMapTheme As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents tsbMapLegend As System.Windows.Forms.ToolStripButton
+    Public WithEvents fraCalc As System.Windows.Forms.GroupBox
+    Friend WithEvents lblAvgMAI As System.Windows.Forms.Label
+    Friend WithEvents lblLRSY As System.Windows.Forms.Label
+    Public WithEvents chkConifer As System.Windows.Forms.CheckBox
+    Public WithEvents chkDisPC As System.Windows.Forms.CheckBox
+    Public WithEvents chkCalcRate As System.Windows.Forms.CheckBox
+    Public WithEvents txtVolToCut As System.Windows.Forms.TextBox
+    Public WithEvents cmdCalculate As System.Windows.Forms.Button
+    Friend WithEvents tsmWhatsNewV43 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmWhatsNewV42 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDownloadingVRI As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmSelectNoMapResultants As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmUniqueIDs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmUnqIDbyRes As System.Windows.Forms.ToolStripMenuItem
+End Class
