@@ -20,7 +20,7 @@ Public Class frmTIPSY
         lstInput.Items.Clear()
         lstInput.Items.AddRange(cCols)
 
-        Dim cols As clsCols() = ConvertToRows(lns, NumRows, cBTP, DataFirstRow, "", Nothing)
+        Dim cols As clsRow() = ConvertToRows(lns, NumRows, cBTP, DataFirstRow, "", Nothing)
 
         Dim strings As String() = CreateOut(cols)
 
@@ -366,7 +366,7 @@ Public Class frmTIPSY
             Call ResetWords(cFiles(PreviewFileID).sLines.GetUpperBound(0))
             ' This converts only the preview lines held in cFiles(PreviewFileID), starting at row
             ' 1.
-            Dim cols As clsCols() = ConvertToRows(cFiles(PreviewFileID).sLines, cFiles(PreviewFileID).sLines.GetUpperBound(0), tBTP, 1, "", Nothing)
+            Dim cols As clsRow() = ConvertToRows(cFiles(PreviewFileID).sLines, cFiles(PreviewFileID).sLines.GetUpperBound(0), tBTP, 1, "", Nothing)
             Dim lns As String() = CreateOut(cols)
 
             ' The .dat file is written before the project is saved, and the .out file gets

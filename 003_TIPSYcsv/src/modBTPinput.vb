@@ -165,6 +165,15 @@ Module modBTPinput
         ''' must also move Last, or loops that stop at Last will miss it.
         ''' </summary>
         Last = passThrough
+        'Older names of the members above
+        ID = TableNum
+        Sp1_Pct = Species_1
+        Sp8_Pct = Species_8
+        species_R1 = SComp_1
+        sp_gw_1 = ExpectedGain_1
+        sp_sh_1 = Stock_Ht_1
+        sp_i_1 = SIndex_1
+        sp_h_1 = Height_1
     End Enum
 
     ''' <summary>

@@ -95,12 +95,12 @@ Module modSIndex
         Friend sGICurve As String = ""
         Friend cGI As clsCurve = Nothing
         ''' <summary>
-        ''' Looks up a library species index in cSiteSpecies, so GetSpecies must have filled
-        ''' cSiteSpecies and cCurves first.
+        ''' Looks up a library species index in cSiteSpecies, past the placeholder in slot 0, so
+        ''' GetSpecies must have filled cSiteSpecies and cCurves first.
         ''' </summary>
         Sub New(ByVal idx As Integer, ByVal eRgn As eRegen)
             Dim j As Integer
-            For j = 0 To cSiteSpecies.GetUpperBound(0)
+            For j = 1 To cSiteSpecies.GetUpperBound(0)
                 If cSiteSpecies(j).idx = idx Then
                     Me.cSpec = cSiteSpecies(j)
                     Me.sSpecies = Me.cSpec.code

@@ -2,7 +2,7 @@ Option Compare Text
 Module modTIPSY
     Friend pathProg As String = ""
     Friend pathTemp As String = ""
-    Friend pathTIPSY As String = "C:\Program Files (x86)\TIPSY 4.4\TIPSY\"
+    Friend pathTIPSY As String = If(Environ("pathTIPSY") <> "", Environ("pathTIPSY"), "C:\Program Files (x86)\TIPSY 4.4\TIPSY\")
     Friend Delimiter As String = ","
     Friend HeaderRow As Integer = 0
     Friend DataFirstRow As Integer = 1
@@ -27,9 +27,9 @@ Module modTIPSY
             Return sFilenameOnly.Substring(0, x)
         End Function
         Public Sub New(Filename As String)
-            ' Filename must contain a backslash. For example, "C:\data\stands.csv" gives sPath
+            ' Filename must contain a backslash or slash. For example, "C:\data\stands.csv" gives sPath
             ' "C:\data" and sFilenameOnly "stands.csv", and Filename() rebuilds the full path.
-            Dim x As Integer = Filename.LastIndexOf("\"c)
+            Dim x As Integer = Filename.LastIndexOfAny({"\"c, "/"c})
             sPath = Filename.Substring(0, x)
             sFilenameOnly = Filename.Substring(x + 1)
         End Sub
