@@ -255,7 +255,7 @@ Module modTIPSY
             End If
         End With
 
-        Return Convert.ToString(chr).TrimEnd
+        Return New String(chr).TrimEnd
     End Function
 
     Friend Function CreateInputDat(ByVal path As String, ByVal filename As String) As Integer
