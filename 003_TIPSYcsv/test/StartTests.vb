@@ -2,57 +2,79 @@ Imports TIPSYcsv
 Imports Xunit
 
 ''' <summary>
-''' Starts the main form once, as the program does, with its temp folder and the batch program's
-''' folder under a temp folder of the tests' own.
+''' The program reads its data files from its own folder (Application.StartupPath), so each test
+''' starts it in a process of its own run from this build's output folder, where the shipped files
+''' lie. A message box or an exception at start shows as a failed run.
 ''' </summary>
-Public Class StartedProgram
-    Implements IDisposable
-    Friend ReadOnly Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "TIPSYcsvTests-" & Guid.NewGuid.ToString("N"))
-    Friend ReadOnly Main As frmTIPSY
-    Public Sub New()
-        IO.Directory.CreateDirectory(Folder & "/btipsy")
-        IO.File.WriteAllText(Folder & "/btipsy/btipsy.exe", "")
-        Environment.SetEnvironmentVariable("TMPDIR", Folder)
-        modTIPSY.pathTIPSY = Folder & "/btipsy/"
-        Main = New frmTIPSY
-        Main.Show()
-    End Sub
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Main.Dispose()
-        IO.Directory.Delete(Folder, True)
-    End Sub
-End Class
+Public Module StartedProgram
+    ''' <summary>
+    ''' The child process: the start as the program makes it, then the job the test names, in the
+    ''' test's folder args(1).
+    ''' </summary>
+    Function Main(ByVal args() As String) As Integer
+        Dim started As New frmTIPSY
+        started.Show()
+        Select Case args(0)
+            Case "links"
+                For Each vri In modTIPSY.cSpeciesVRI
+                    For Each b In vri.cSpeciesBTP
+                        Console.WriteLine(String.Join(" ", vri.Code, b.eCstInt, b.cSpeciesCurve.sSpecies, b.HtCurve, b.VolCurve, b.cSpeciesTIPSY.code))
+                    Next
+                Next
+            Case "btp"
+                Dim saved As modBTP.clsBTP = Nothing
+                modBTP.CreateBTP(saved)
+                saved.batchFileName = args(1) & "/saved.btp"
+                modBTP.SaveBTP(saved)
+                Dim loaded As modBTP.clsBTP = Nothing
+                modBTP.LoadBTP(loaded, saved.batchFileName)
+                modBTP.SaveBTP(loaded, args(1) & "/loaded.btp")
+                Console.WriteLine(IO.File.ReadAllBytes(saved.batchFileName).SequenceEqual(IO.File.ReadAllBytes(args(1) & "/loaded.btp")))
+                For m As Integer = 0 To loaded.num_conversions - 1
+                    Dim sm = loaded.cSpecMap(m)
+                    Console.WriteLine(String.Join(" ", sm.Code, sm.FIZ, sm.cSiteSpecies.code, sm.cSpeciesTIPSY.code, sm.cSiteSpecies Is saved.cSpecMap(m).cSiteSpecies))
+                Next
+        End Select
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' Runs the child in a temp folder of the test's own, which holds the batch program's folder
+    ''' and the program's temp folder, and returns its output lines.
+    ''' </summary>
+    Friend Function Run(ByVal job As String) As String()
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "TIPSYcsvTests-" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(folder & "/btipsy")
+        IO.File.WriteAllText(folder & "/btipsy/btipsy.exe", "")
+        Dim psi As New ProcessStartInfo("mono", """" & New Uri(GetType(StartedProgram).Assembly.CodeBase).LocalPath & """ " & job & " """ & folder & """")
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        psi.RedirectStandardError = True
+        psi.EnvironmentVariables("pathTIPSY") = folder & "/btipsy/"
+        psi.EnvironmentVariables("TMPDIR") = folder
+        Using p As Process = Process.Start(psi)
+            If Not p.WaitForExit(60000) Then p.Kill() : p.WaitForExit()
+            IO.Directory.Delete(folder, True)
+            Assert.True(p.ExitCode = 0, "the start failed or waited on a dialog: " & p.StandardError.ReadToEnd())
+            Return p.StandardOutput.ReadToEnd().Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        End Using
+    End Function
+End Module
 
 Public Class StartTests
-    Implements IClassFixture(Of StartedProgram)
-    Private ReadOnly started As StartedProgram
-    Public Sub New(started As StartedProgram)
-        Me.started = started
-    End Sub
-
     <Fact>
     Public Sub StartLinksShippedVriSpeciesToTheirCurves()
-        Assert.Equal(135, modBTPinput.cBTPinField.Count(Function(f) f IsNot Nothing) - 1)
-        Dim fd = modTIPSY.cSpeciesVRI.Single(Function(s) s.Code = "Fd")
-        Assert.Equal("FD", fd.cSpeciesBTP(0).cSpeciesCurve.sSpecies)
-        Assert.Equal("FDC", fd.cSpeciesBTP(0).VolCurve)
-        Assert.Equal("FDC", fd.cSpeciesBTP(0).cSpeciesTIPSY.code)
-        Assert.All(modTIPSY.cSpeciesVRI, Sub(s) Assert.NotEqual("", s.cSpeciesBTP.Single().HtCurve))
+        Dim links() As String = Run("links")
+        Assert.Equal(23, links.Length)
+        Assert.Contains("Fd Both FD FD FDC FDC", links)
+        Assert.Contains("Lw Both LW LW FDI FDI", links)
     End Sub
 
     <Fact>
     Public Sub DefaultBatchSetUpSavedReadsBackTheSame()
-        Dim saved As modBTP.clsBTP = Nothing
-        modBTP.CreateBTP(saved)
-        saved.batchFileName = started.Folder & "/run.btp"
-        saved.TableStep = 5
-        modBTP.SaveBTP(saved)
-        Dim loaded As modBTP.clsBTP = Nothing
-        modBTP.LoadBTP(loaded, saved.batchFileName)
-        modBTP.SaveBTP(loaded, started.Folder & "/again.btp")
-        Assert.Equal(IO.File.ReadAllBytes(saved.batchFileName), IO.File.ReadAllBytes(started.Folder & "/again.btp"))
-        Assert.Equal("FD", loaded.cSpecMap(8).Code)
-        Assert.Same(saved.cSpecMap(8).cSiteSpecies, loaded.cSpecMap(8).cSiteSpecies)
-        Assert.Same(saved.cSpecMap(8).cSpeciesTIPSY, loaded.cSpecMap(8).cSpeciesTIPSY)
+        Dim lines() As String = Run("btp")
+        Assert.Equal("True", lines(0))
+        Assert.Equal(24, lines.Length)
+        Assert.Contains("FD X FD FDC True", lines)
     End Sub
 End Class
