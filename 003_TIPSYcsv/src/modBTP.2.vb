@@ -12,11 +12,10 @@ Partial Module modBTP
             cBTP.cBTPCols(col).eBTP = col
         Next
         cBTP.cBatchCond = New clsBtpCond
-        cBTP.cBatchCond.value = ""
         ReDim cBTP.cSpecDef(49)
         For x As Integer = 0 To 49
             cBTP.cSpecDef(x) = New clsBtpSpecDef
-            cBTP.cSpecDef(x).code = {"", "", "", "", "", "", "", ""}
+            ReDim cBTP.cSpecDef(x).code(7)
         Next
         ReDim cBTP.cSpecMap(249)
         For x As Integer = 0 To 249
@@ -44,10 +43,8 @@ Partial Module modBTP
         ReDim cBTP.cCwdCoef(18)
         For x As Integer = 0 To 18
             cBTP.cSnagCoef(x) = New clsCoef
-            cBTP.cSnagCoef(x).species_code = ""
             ReDim cBTP.cSnagCoef(x).B(3)
             cBTP.cCwdCoef(x) = New clsCoef
-            cBTP.cCwdCoef(x).species_code = ""
             ReDim cBTP.cCwdCoef(x).B(0)
         Next
     End Sub
