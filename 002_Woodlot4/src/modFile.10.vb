@@ -6,7 +6,6 @@ Imports System.Data.OleDb
 Imports VB = Microsoft.VisualBasic
 
 Partial Module modFile
-    Friend Const nl As String = ControlChars.NewLine
 
     '''<summary>Add a new classifier with items</summary>
     Friend Sub LoadClassifier(ByVal itm() As String)

@@ -4,7 +4,6 @@ Option Strict On
 Imports System.IO
 Imports System.Text
 Partial Module modFile
-    Friend Const nl As String = vbCrLf
 
     ''' <summary>
     ''' Reads a delimited file whose header row can sit below some preamble lines. It matches each

@@ -6,7 +6,6 @@ Imports System.IO
 Imports System.Globalization
 
 Partial Module modFile
-    Friend Const nl As String = vbCrLf
     'DateTime Options
     'Project
     'Enums to Strings -- MUST CORRESPOND TO ENUM MODPLOT.eYIELDTYPE

@@ -1,7 +1,6 @@
 Option Compare Text
 
 Partial Module modFile
-  Friend Const nl As String = ControlChars.NewLine
 #Region "Project & Orders"
 #End Region
 #Region "Project Business"

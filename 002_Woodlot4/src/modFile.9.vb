@@ -4,7 +4,6 @@ Option Explicit On
 Option Infer Off
 
 Partial Module modFile
-    Friend Const nl As String = vbCrLf
 
     Friend Sub SaveResultant(ByVal sb As System.Text.StringBuilder, ByVal cRes As clsResultant)
         If cRes Is Nothing Then Return
