@@ -3,7 +3,7 @@ Public Class frmMsg
 		Me.lstMsg.Items.AddRange(cMessages)
 	End Sub
 	Private Sub cmdClear_Click(sender As System.Object, e As System.EventArgs) Handles cmdClear.Click
-		AddMsg( , , True)
+		AddMsg("Clear Log", eMsgTyp.info, True)
 		cMessages = New clsMsg() {}
 		lstMsg.Items.Clear()
 	End Sub

@@ -718,7 +718,7 @@ Partial Public Class frmWoodlot
 
 #Region "Misc"
     Private dashpen As System.Drawing.Pen = Nothing
-    Private fcfnts As List(Of Font) = Nothing
+    Private fcfnts As Font = Nothing
 
 #End Region
 

@@ -155,7 +155,7 @@ Module modClassifier
                 cItems(n).tmpCount = 0
             Next
             For n = 0 To cResultant.GetUpperBound(0)
-                If cResultant(n).Deleted = False Then
+                If cResultant(n).Deleted = eDelete.none Then
                     cItems(ResultantItemID(n)).AreaGross += cResultant(n).calcArea(0)
                     cItems(ResultantItemID(n)).AreaNet += cResultant(n).calcArea(3)
                     cItems(ResultantItemID(n)).tmpCount += 1

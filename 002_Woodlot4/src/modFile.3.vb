@@ -30,7 +30,7 @@ Partial Module modFile
         Dim oldvalue As Integer
         value = value.Trim
         With cForest
-            Select Case ColumnID
+            Select Case CInt(ColumnID)
                 Case eColumn.SECTIONforest
                     .YieldName = value
                 Case eColumn.YieldMeth
@@ -577,7 +577,7 @@ Partial Module modFile
 
     Friend Function GetColumnName(ByVal ColumnID As eColumn, ByVal desc As Boolean) As String
         'Check for classifiers
-        Select Case ColumnID
+        Select Case CInt(ColumnID)
             ' Cases are tested top-down, so each ">=" band only reaches up to the next one. 1400s
             ' are constant species, 1500s species totals, 1600/1700 live and 1800/1900 dead; 1000
             ' to 1399 are variables indexed from 1000.

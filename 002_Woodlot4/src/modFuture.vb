@@ -11,7 +11,7 @@ Module modFuture
         Dim bUnique As Boolean = False
         Dim bBlank As Boolean = False
         For n = 0 To cResultant.GetUpperBound(0)
-            If cResultant(n).Deleted = False Then
+            If cResultant(n).Deleted = eDelete.none Then
                 If cResultant(n).UniqueID <> "" Then bUnique = True
                 If cResultant(n).UniqueID = "" Then bBlank = True
                 If bBlank And bUnique Then Exit For
@@ -21,7 +21,7 @@ Module modFuture
 
         'check that each is truly unique
         For n = 0 To cResultant.GetUpperBound(0)
-            If cResultant(n).Deleted = False Then
+            If cResultant(n).Deleted = eDelete.none Then
                 For j = 0 To n - 1
                     If String.Compare(cResultant(n).UniqueID, cResultant(n).UniqueID, True) = 0 Then Exit For
                 Next
