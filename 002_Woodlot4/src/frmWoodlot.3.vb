@@ -223,9 +223,9 @@ Partial Public Class frmWoodlot
         ShowThemes(Me.tslMapTheme)
 
         cmbDefaultBEC.Items.Clear()
-        cmbDefaultBEC.Items.AddRange(cCode(ColCodeIdx(eColumn.BEC)).cItem)
+        cmbDefaultBEC.Items.AddRange(cCode(ColCodeIdx(eCodes.BEC)).cItem)
         cmbBEC.Items.Clear()
-        cmbBEC.Items.AddRange(cCode(ColCodeIdx(eColumn.BEC)).cItem)
+        cmbBEC.Items.AddRange(cCode(ColCodeIdx(eCodes.BEC)).cItem)
         cmbBEC.Items.Item(1) = DefaultBEC
 
         cmbSilvi.Items.Clear()

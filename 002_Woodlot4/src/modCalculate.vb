@@ -103,6 +103,15 @@ Module modCalculate
     ''' Indexed by eMethod in reports, so the order must follow the enum.
     ''' </summary>
     Friend sMethod() As String = New String() {"Clearcut", "Partial Cut", "1st Partial Cut", "Subsequent PC", "Commercial Thin", "Road", "Plant", "Stand Conversion", "Do Not Harvest"}
+    ''' <summary>
+    ''' Indexes of clsResultant.calcArea, filled by CalcNetArea.
+    ''' </summary>
+    Enum eArea
+        Gross
+        [Sub]
+        Road
+        Inc
+    End Enum
     Enum eMethod
         Clearcut
         ParitalCutMultiAge

@@ -247,6 +247,31 @@ Partial Module modFile
         SpWG4 = 124
         SpWG5 = 125
         SpWG6 = 126
+        ' Older names of the species columns above, still used by GetColumnForest.
+        Spec1 = SpCd1
+        Spec2 = SpCd2
+        Spec3 = SpCd3
+        Spec4 = SpCd4
+        Spec5 = SpCd5
+        Spec6 = SpCd6
+        Perc1 = SpPt1
+        Perc2 = SpPt2
+        Perc3 = SpPt3
+        Perc4 = SpPt4
+        Perc5 = SpPt5
+        Perc6 = SpPt6
+        IncludeSpecies1 = SpIn1
+        IncludeSpecies2 = SpIn2
+        IncludeSpecies3 = SpIn3
+        IncludeSpecies4 = SpIn4
+        IncludeSpecies5 = SpIn5
+        IncludeSpecies6 = SpIn6
+        Genetic1 = SpWG1
+        Genetic2 = SpWG2
+        Genetic3 = SpWG3
+        Genetic4 = SpWG4
+        Genetic5 = SpWG5
+        Genetic6 = SpWG6
 
         MinCutAge = 127 'removed
         MinCutDBH = 128 'removed
@@ -284,6 +309,10 @@ Partial Module modFile
         FIPstart = 156
 
         SECTIONforestEND = 156
+        ' The CSV import and export bound the forest columns with these: after I_FOREST (the
+        ' forest name) up to RecSpeciesRetention (FIPstart, the last forest column).
+        I_FOREST = SECTIONforest
+        RecSpeciesRetention = FIPstart
         SECTIONforestEND2 = 256
 
         SECTIONstandrotation = 160
@@ -334,6 +363,8 @@ Partial Module modFile
         RegenDelay = 195
 
         SECTIONsilvicultureEND = 195
+        ' The CSV export writes the silviculture block up to this column.
+        clc_HeightCMH = SECTIONsilvicultureEND
         SECTIONsilvicultureEND2 = 295
 
         ''' <summary>
@@ -346,6 +377,9 @@ Partial Module modFile
 
         SECTIONvri = 1000
         VRI = 1000
+        ' The VRI dead percent column, VRI section plus modVRI.eVRI.DEAD_PCT.
+        DeadPrct = SECTIONvri + 48
+        DeadPercent = DeadPrct
         SECTIONvriCstApp = 1400
         SECTIONvriIntApp = 1500
         SECTIONvriCstAppLive = 1600
@@ -354,6 +388,9 @@ Partial Module modFile
         SECTIONvriIntAppDead = 1900
 
         SECTIONclassifiers = 2000
+        ' Classifier columns are 2000 plus the classifier's index.
+        I_CLASSIFIER = SECTIONclassifiers
+        Clsfr0 = SECTIONclassifiers
     End Enum
     Public Enum eCstInt
         ''' <summary>
@@ -369,6 +406,12 @@ Partial Module modFile
         none
         recycle
         delete
+        ' Older names of none.
+        NotDeleted = none
+        active = none
+    End Enum
+    Public Enum eDeleted
+        Active = eDelete.none
     End Enum
     Public Enum eIdentifier
         WoodlotMapPolySub
@@ -434,12 +477,14 @@ Partial Module modFile
     End Enum
     Public Enum eSilv
         DontHarvest
+        DoNotHarvest = DontHarvest
         ClearcutSame
         ClearcutNew
         PartialCut
     End Enum
     Public Enum eUnique
         MapPolySub
+        Name = MapPolySub
         UniqueID
         RowID
         ResultantID

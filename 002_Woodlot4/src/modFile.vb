@@ -252,7 +252,7 @@ Partial Module modFile
 
             'get filename
             Dim sIn() As String
-            Dim sFN As String = sUtilFiles(i).Substring(sUtilFiles(i).LastIndexOf("\"c) + 1)
+            Dim sFN As String = System.IO.Path.GetFileName(sUtilFiles(i))
 
             'extract InterCoast
             Dim sInt As String = sFN.Substring(4, 1)

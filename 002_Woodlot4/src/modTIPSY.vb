@@ -63,6 +63,8 @@ Module modTIPSY
         importing
         imported
         Complete
+        ' A yield below this status is sent to VDYP again; completed ones and DoNotUpdate are not.
+        exporting = Complete
         DoNotUpdate
     End Enum
 
@@ -255,7 +257,7 @@ Module modTIPSY
             End If
         End With
 
-        Return Convert.ToString(chr).TrimEnd
+        Return New String(chr).TrimEnd
     End Function
 
     Friend Function CreateInputDat(ByVal path As String, ByVal filename As String) As Integer
