@@ -65,6 +65,14 @@ Module modWoodlot
     End Function
 
     ''' <summary>
+    ''' The folder named by the environment variable, made absolute, else the default.
+    ''' </summary>
+    Private Function OutsideFolder(ByVal Setting As String, ByVal DefaultPath As String) As String
+        If Environ(Setting) = "" Then Return EndSlash(DefaultPath)
+        Return EndSlash(Path.GetFullPath(Environ(Setting)))
+    End Function
+
+    ''' <summary>
     ''' The outside programs' folders default to folders under the program folder; the
     ''' environment variables WOODLOT_VDYP, WOODLOT_TIPSY and WOODLOT_PLOTSY override them. The
     ''' save and import folders are those last kept in the registry.
@@ -76,9 +84,9 @@ Module modWoodlot
         pathMyDocWL = EndSlash(My.Computer.FileSystem.SpecialDirectories.MyDocuments) & "Woodlot4\"
         pathColFilter = pathMyDocWL & "Column Filters\"
         pathRowFilter = pathMyDocWL & "Row Filters\"
-        pathVDYP = EndSlash(If(Environ("WOODLOT_VDYP") = "", pathProg & "VDYP7", Environ("WOODLOT_VDYP")))
-        pathTIPSY = EndSlash(If(Environ("WOODLOT_TIPSY") = "", pathProg & "TIPSY", Environ("WOODLOT_TIPSY")))
-        pathPlotsy = EndSlash(If(Environ("WOODLOT_PLOTSY") = "", pathProg, Environ("WOODLOT_PLOTSY")))
+        pathVDYP = OutsideFolder("WOODLOT_VDYP", pathProg & "VDYP7")
+        pathTIPSY = OutsideFolder("WOODLOT_TIPSY", pathProg & "TIPSY")
+        pathPlotsy = OutsideFolder("WOODLOT_PLOTSY", pathProg)
         For Each p As String In New String() {pathTemp, pathPlotsyTemp, pathMyDocWL, pathColFilter, pathRowFilter}
             If Not Directory.Exists(p) Then Directory.CreateDirectory(p)
         Next
