@@ -36,9 +36,13 @@ Public Class StartTests
         psi.EnvironmentVariables("TMPDIR") = tmp
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         Dim p As Process = Process.Start(psi)
+        Dim outTask = p.StandardOutput.ReadToEndAsync
         Dim errTask = p.StandardError.ReadToEndAsync
-        Dim out As String = p.StandardOutput.ReadToEnd & errTask.Result
-        Assert.True(p.WaitForExit(60000))
+        ' A start that waits on a dialog is ended instead of holding the test run.
+        Dim exited As Boolean = p.WaitForExit(60000)
+        If Not exited Then p.Kill()
+        Dim out As String = outTask.Result & errTask.Result
+        Assert.True(exited, out)
         IO.Directory.Delete(tmp, True)
         Assert.Contains("screen=Project", out)
         Assert.Contains("bec=18:BAFA - Boreal Altai Fescue Alpine", out)
