@@ -63,6 +63,8 @@ Module modTIPSY
         importing
         imported
         Complete
+        ' A yield below this status is sent to VDYP again; completed ones and DoNotUpdate are not.
+        exporting = Complete
         DoNotUpdate
     End Enum
 
