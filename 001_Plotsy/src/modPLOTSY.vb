@@ -144,6 +144,12 @@ Module modPLOTSY
         Line = 4
         Area = 8
         Bar = 16
+
+        none = 0
+        points = Visible + Point
+        lines = Visible + Line
+        linespoints = Visible + Line + Point
+        bars = Visible + Bar
     End Enum
 
     ''' <summary>
@@ -2236,7 +2242,7 @@ Module modPLOTSY
                     ' kind, name, type, units, Y column, Y axis, theme column, theme string,
                     ' colour, line, shape, fill, outline, size (tokens 0 to 13).
                     Buffer &= .NameWithFields & tab
-                    Buffer &= .SeriesType.ToString() & tab
+                    Buffer &= .SeriesType.ToString("D") & tab
                     Buffer &= .Units & tab
                     Buffer &= .YColName & tab
                     Buffer &= .YAxisID.ToString("0") & tab
@@ -2244,7 +2250,7 @@ Module modPLOTSY
                     Buffer &= .ThemeString & tab
                     Buffer &= .Color & tab
                     Buffer &= .LineType & tab
-                    Buffer &= .ShapeType.ToString() & tab
+                    Buffer &= .ShapeType.ToString("D") & tab
                     Buffer &= .ShapeFillColor & tab
                     Buffer &= .ShapeOutColor & tab
                     Buffer &= .ShapeSize.ToString("0") & nl
