@@ -284,7 +284,7 @@ Partial Public Class frmPLOTSY
                                         'display created shape in the correct location
                                         Dim shapes(Shapepoints.GetUpperBound(0)) As PointF
                                         For a = 0 To drawpoints.GetUpperBound(0)
-                                            For b = 0 To shapes.Length - 1
+                                            For b As Integer = 0 To shapes.Length - 1
                                                 shapes(b).X = drawpoints(a).X + Shapepoints(b).X
                                                 shapes(b).Y = drawpoints(a).Y + Shapepoints(b).Y
                                             Next
@@ -429,7 +429,7 @@ Partial Public Class frmPLOTSY
                         modPLOTSY.MakeShape(ShapeSize, ShapeType, Shapepoints)
                         'display created shape in the correct location
                         Dim shapes(Shapepoints.GetUpperBound(0)) As PointF
-                        For b = 0 To shapes.Length - 1
+                        For b As Integer = 0 To shapes.Length - 1
                             shapes(b).X = x + 225 + Shapepoints(b).X
                             shapes(b).Y = r + Shapepoints(b).Y
                         Next
