@@ -42,6 +42,7 @@ Module modPLOTSY
 
     Friend gPageWidth As Integer = 11000 '11 inches
     Friend gPageHeight As Integer = 8500 '8.5 inches
+    Friend gEmfType As Imaging.EmfType = Imaging.EmfType.EmfPlusDual 'EMF export
 
 #End Region
 
