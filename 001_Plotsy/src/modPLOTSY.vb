@@ -20,6 +20,11 @@ Module modPLOTSY
     Private Const DefaultRowInc As Integer = 50
     Friend VersionDate As Date = #4/23/2018# 'LastEditDate
     Friend VersionType As String = "" '"Alpha", "Beta", "Production", and "" for very old versions
+    ' Read by the About box shared with Woodlot: its main line shows Plotsy's own version, and
+    ' Plotsy includes none of the other programs, so their lines stay empty.
+    Friend VersionWoodlot As String = VersionType & My.Application.Info.Version.ToString &
+        " (" & VersionDate.ToString("MMMM d, yyyy", System.Globalization.DateTimeFormatInfo.InvariantInfo) & ")"
+    Friend VersionPLOTSY, VersionTIPSY, VersionVDYP, VersionSINDEX, VersionExpires As String
 #End Region
 
 #Region " PUBLIC GLOBAL VARIABLES - SHARED WITH ALL PLOTSY CODE"
