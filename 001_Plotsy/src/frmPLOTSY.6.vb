@@ -467,16 +467,16 @@ Partial Public Class frmPLOTSY
         ' default frames from an incomplete section dataset
         If Directory.Exists(pathProg) Then
             For Each l As String In System.IO.Directory.GetFiles(pathProg, "*.lay")
-                ' GetFiles returns paths that start with the folder given. Since that folder ends
-                ' in a backslash, this leaves the bare file name.
-                LoadLayout(pathProg, l.Substring(pathProg.Length))
+                ' The bare file name: on Linux GetFiles joins the folder and name with another
+                ' separator after the backslash the folder ends in.
+                LoadLayout(pathProg, Path.GetFileName(l))
             Next
         End If
 
         ' User-folder layouts load after the program-folder ones.
         If Directory.Exists(pathUser) Then
             For Each l As String In System.IO.Directory.GetFiles(pathUser, "*.lay")
-                LoadLayout(pathUser, l.Substring(pathUser.Length))
+                LoadLayout(pathUser, Path.GetFileName(l))
             Next
         End If
 
