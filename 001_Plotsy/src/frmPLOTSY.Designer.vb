@@ -988,12 +988,11 @@ Partial Class frmPLOTSY
         '
         'ToolStripContainer1.TopToolStripPanel
         '
-        Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.mnuMain)
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.mnuToolStrip)
         '
         'mnuMain
         '
-        Me.mnuMain.Dock = System.Windows.Forms.DockStyle.None
+        Me.mnuMain.Dock = System.Windows.Forms.DockStyle.Top
         Me.mnuMain.GripStyle = System.Windows.Forms.ToolStripGripStyle.Visible
         Me.hlp.SetHelpKeyword(Me.mnuMain, "UsingPlotsy\menu.htm")
         Me.hlp.SetHelpNavigator(Me.mnuMain, System.Windows.Forms.HelpNavigator.Topic)
@@ -1101,6 +1100,9 @@ Partial Class frmPLOTSY
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1018, 631)
         Me.Controls.Add(Me.ToolStripContainer1)
+        ' The menu docks on the form: Mono sizes a ToolStripPanel for one row, so a second strip in
+        ' it lay hidden under the content.
+        Me.Controls.Add(Me.mnuMain)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "frmPLOTSY"
         Me.Text = "Plotsy"
