@@ -1,0 +1,37 @@
+Imports System.IO
+Imports Plotsy
+Imports Xunit
+
+' The forms and modPLOTSY share one program state, so the tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public Class StartTests
+
+    ''' <summary>
+    ''' Load reads style.txt and *.lay from the program folder, which in a test run is the test
+    ''' host's. The build copies the shipped files beside this test, so the styles are read from
+    ''' here as Load reads them, and the layout goes to the user folder that Load also searches
+    ''' ($HOME/Plotsy, under this run's own HOME).
+    ''' </summary>
+    <Fact>
+    Public Sub MainFormStartsWithShippedStylesAndLayout()
+        Dim shipped = AppDomain.CurrentDomain.BaseDirectory & Path.DirectorySeparatorChar
+        LoadStyles(shipped, "style.txt")
+        Dim userFolder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Plotsy")
+        Directory.CreateDirectory(userFolder)
+        File.Copy(Path.Combine(shipped, "Landscape.lay"), Path.Combine(userFolder, "Landscape.lay"), True)
+
+        Dim f = Global.Plotsy.My.MyProject.Forms.frmPLOTSY
+        f.Show()
+        Try
+            Assert.Equal("Landscape", f.cmbLayout.Text)
+            ' The layout's border takes its colour from the shipped styles.
+            Assert.Equal("Axis", Colours(Layouts(f.cmbLayout.SelectedIndex).item(0).ColourID).name)
+            Assert.True(f.mnuMain.Visible AndAlso f.mnuMain.Bottom <= f.ToolStripContainer1.Top)
+            Assert.True(f.mnuToolStrip.Bottom <= f.ToolStripContainer1.ContentPanel.Top)
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+End Class
