@@ -102,6 +102,17 @@ Private Sub cmbDelim_SelectedIndexChanged(sender As System.Object, e As System.E
     
 End Sub
 
+Private Sub txtDelimOther_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtDelimOther.TextChanged
+    ' change the other delimiter; the template keeps its first character
+    
+    If Loading Or txtDelimOther.Text = "" Then Exit Sub
+    
+    cTextFile.cTemplate.OtherDelim = txtDelimOther.Text(0)
+    
+    DrawInput
+    
+End Sub
+
 Private Sub ChangeDelim(eDel As eDelim)
     ' change the deliminator enable / disable components
     
@@ -461,6 +472,13 @@ Private Sub picReport_MouseDown(sender As System.Object, e As System.Windows.For
 
 End Sub
 
+Private Sub CreateColumnToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles CreateColumnToolStripMenuItem.Click
+    ' create a one-character column at the clicked character and open it in the column editor
+    
+    AddColumn(curChar, curChar, True)
+    
+End Sub
+
 Private Sub mnuEdit_Click(sender As System.Object, e As System.EventArgs) Handles mnuEdit.Click
     ' show the import column properties
     
@@ -617,7 +635,7 @@ Private Sub AddColumn(firstCol As Integer, LastCol As Integer, Edit As Boolean)
             .firstChar = firstCol
             ' The range is inclusive: first 3 and last 7 give a 5-character column.
             .numbChar = LastCol - .firstChar + 1
-            .ColumnNumber = iCol + 1
+            .ColumnNumber = iCol
             .Name = "Auto " & (iCol + 1).ToString
             .Process = True
         End With
@@ -934,7 +952,7 @@ Friend Sub ProcessFixed()
 End Sub
 
 
-Friend Function SplitCSV(lin As String, delim As Char) As String()
+Friend Shared Function SplitCSV(lin As String, delim As Char) As String()
     ' utility to to extract CSV values
     
     Dim mark As Boolean = False
@@ -986,8 +1004,7 @@ Friend Sub ProcessColumns(headerrow As String, delim As Char)
             .cColumns(j) = New clsColumn
             With .cColumns(j)
                 .Name = strs(j)
-                ' ColumnNumber is the 0-based field index here, while AddColumn stores a 1-based
-                ' number.
+                ' ColumnNumber is the 0-based field index that ImportFile reads, as in AddColumn.
                 .ColumnNumber = j
                 ' Found columns start unchecked, so nothing is processed until the user checks
                 ' them.
@@ -1073,6 +1090,8 @@ Private Sub cmdTemplateSave_Click(sender As Object, e As EventArgs) Handles cmdT
         cTextTemplates(0) = New clsTextTemplate
     End If
     cTextTemplates(curIdx).TemplateName = tempName
+    ' ImportFiles picks the template by extension, so the next file of this kind uses it.
+    If cTextTemplates(curIdx).Extention = "" Then cTextTemplates(curIdx).Extention = IO.Path.GetExtension(cTextFile.File).TrimStart("."c)
     ' The file name is the template name plus ".int"; renaming an existing template writes a new
     ' file under the new name.
     SaveTemplate( pathTemplates & tempName & ".int", cTextTemplates(curIdx))
@@ -1104,6 +1123,7 @@ Private Sub cmbTemplate_SelectedIndexChanged(sender As Object, e As EventArgs) H
             chkHeaderRow.Checked = True
         End If
         cmbDelim.SelectedIndex = CInt(.eDel)
+        txtDelimOther.Text = .OtherDelim
         
         If .eDel = eDelim.Fixed Then
             ' process fixed field file

@@ -3116,7 +3116,7 @@ Module modPLOTSY
         Dim path As String
         Dim file As String
 
-        Dim index As Integer = filename.LastIndexOf("\"c)
+        Dim index As Integer = filename.LastIndexOfAny({"\"c, "/"c})
         file = filename.Substring(index + 1)
         path = filename.Substring(0, index + 1)
         Dim End1 As DateTime = Now.AddSeconds(1)
@@ -3183,15 +3183,15 @@ Module modPLOTSY
     End Function
 
     Friend Function GetAppType(ByVal cT As clsTextTemplate) As Integer
-        ' -1 is returned for no template. An AppType already built from this template name is
-        ' reused.
+        ' -1 is returned for no template. An AppType already built from this template name and
+        ' holding its column names is reused, so unsaved imports of other columns get their own.
         GetAppType = -1
         Dim i As Integer
         If cT Is Nothing Then
             Exit Function
         End If
         For i = 0 To AppInfo.GetUpperBound(0)
-            If AppInfo(i).AppType = cT.TemplateName Then
+            If AppInfo(i).AppType = cT.TemplateName AndAlso AppInfo(i).Col.Select(Function(c) c.name).SequenceEqual(cT.cColumns.Select(Function(c) c.Name)) Then
                 Return i
             End If
         Next
@@ -3323,23 +3323,37 @@ Module modPLOTSY
 
                     Dim numb As Integer
                     Dim first As Integer
+                    Dim cells() As String = Nothing
+                    .RowAmt = -1
                     For i = startRow To cTextFile.DataRows.GetUpperBound(0)
-                        .RowAmt = i - startRow
+                        ' A header row inside the data is not imported as a row.
+                        If i = cTextFile.cTemplate.RowHeader Then Continue For
+                        .RowAmt += 1
                         lenstr = cTextFile.DataRows(i).Length
+                        ' Delimited rows are split as Find Columns splits the header row, and a
+                        ' column takes the field at its 0-based ColumnNumber.
+                        If cTextFile.cTemplate.eDel < eDelim.Fixed Then cells = frmImport.SplitCSV(cTextFile.DataRows(i), If(cTextFile.cTemplate.eDel = eDelim.Other, cTextFile.cTemplate.OtherDelim, cDelim(cTextFile.cTemplate.eDel)))
                         For j = 0 To .ColImported.GetUpperBound(0)
+                            If Not cTextFile.cTemplate.cColumns(j).Process Then Continue For
                             first = cTextFile.cTemplate.cColumns(j).firstChar
                             numb = cTextFile.cTemplate.cColumns(j).numbChar
+                            Dim cell As String = Nothing
                             ' Fixed-width cells take numbChar characters from firstChar. Example
                             ' with firstChar 10 and numbChar 6: a 16-character line gives 6
                             ' characters, a 13-character line gives the last 3, and a line of 10
                             ' or fewer leaves the cell at 0.
-                            If first + numb <= lenstr Then
-                                AddValue(curDataSource, j, cTextFile.DataRows(i).Substring(first, cTextFile.cTemplate.cColumns(j).numbChar))
+                            If cells IsNot Nothing Then
+                                cell = cells.ElementAtOrDefault(cTextFile.cTemplate.cColumns(j).ColumnNumber)
+                            ElseIf first + numb <= lenstr Then
+                                cell = cTextFile.DataRows(i).Substring(first, cTextFile.cTemplate.cColumns(j).numbChar)
                             ElseIf first + 1 <= lenstr Then
-                                AddValue(curDataSource, j, cTextFile.DataRows(i).Substring(first))
+                                cell = cTextFile.DataRows(i).Substring(first)
                             End If
+                            If cell IsNot Nothing AndAlso IsNumeric(cell) Then cell = (Convert.ToDouble(cell) * cTextFile.cTemplate.cColumns(j).dScaler).ToString
+                            If cell IsNot Nothing Then AddValue(curDataSource, j, cell)
                         Next
                     Next
+                    ReDim Preserve .Data(.ColAmt, .RowAmt)
                 End If
             End If
         End With
