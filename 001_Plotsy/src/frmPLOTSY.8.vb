@@ -371,6 +371,22 @@ Partial Public Class frmPLOTSY
 
     End Sub
 
+    Private Sub GraphFromClipboardToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GraphFromClipboardToolStripMenuItem.Click
+
+        ' The clipboard's lines go through the import dialog and ImportFile as a file's lines do,
+        ' with the fallback template of ImportFiles; each paste gets a name of its own.
+        cTextFile = New clsTextFile
+        cTextFile.cTemplate = cTextTemplates(0)
+        cTextFile.FromClipboard = True
+        cTextFile.File = "Clipboard " & (lstDataSource.Items.Count + 1).ToString
+        cTextFile.DataRows = Clipboard.GetText.TrimEnd(ControlChars.Cr, ControlChars.Lf).Split({vbCrLf, vbLf}, StringSplitOptions.None)
+
+        Dim frm As New frmImport
+        If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then lstDataSource.SelectedItem = ImportFile(Nothing, lstDataSource)
+        frm.Dispose()
+
+    End Sub
+
     Private Sub UpdateMonitoring()
 
         Dim idx As Integer
@@ -541,9 +557,9 @@ Partial Public Class frmPLOTSY
         dSource = GetDataSource(e.OldFullPath, lstDataSource, cMon)
 
         If dSource IsNot Nothing Then
-            ' Split at the last backslash so Path keeps its trailing separator. "C:\data\a.txt"
+            ' Split at the last separator so Path keeps its trailing separator. "C:\data\a.txt"
             ' gives "C:\data\" and "a.txt".
-            idx = e.FullPath.LastIndexOf("\"c)
+            idx = e.FullPath.LastIndexOfAny({"\"c, "/"c})
             dSource.Path = e.FullPath.Substring(0, idx + 1)
             dSource.Filename = e.FullPath.Substring(idx + 1)
 

@@ -231,8 +231,12 @@ Module modImport
         Colums = 2
     End Enum
 
+    ''' <summary>
+    ''' Plotsy has no message list, so each import message is shown to the user, with the icon of
+    ''' its type.
+    ''' </summary>
     Friend Sub AddMsg(MsgText As String, MsgTyp As eMsgTyp)
-
+        MessageBox.Show(MsgText, Appname, MessageBoxButtons.OK, {MessageBoxIcon.Information, MessageBoxIcon.Warning, MessageBoxIcon.Error}(MsgTyp))
     End Sub
 
     ''' <summary>
