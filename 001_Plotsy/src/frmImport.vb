@@ -784,7 +784,8 @@ Private Sub EditColumn(curItemID As Integer)
         f.lblWidth.Visible = .eDel = eDelim.Fixed Or .eDel = eDelim.TASS
         f.numColumn.Visible = (Not(.eDel = eDelim.Fixed) And Not(.eDel = eDelim.TASS))
         f.lblColumn.Visible = (Not(.eDel = eDelim.Fixed) And Not(.eDel = eDelim.TASS))
-        If f.numColumn.Visible Then
+        ' Visible reads False until the dialog is shown, so the format decides.
+        If Not (.eDel = eDelim.Fixed Or .eDel = eDelim.TASS) Then
             f.numColumn.Value = curDes.ColumnNumber
         End If
         f.txtHdrRows.Lines = curDes.HdrRw
