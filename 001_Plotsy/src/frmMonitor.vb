@@ -105,6 +105,12 @@ Public Class frmMonitor
         End If
     End Sub
 
+    Private Sub lsvMonitor_ItemChecked(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckedEventArgs) Handles lsvMonitor.ItemChecked
+        ' Mono's ListView ticks the box itself, past the ItemCheck guard and with no MouseClick, so
+        ' the monitor follows its box however it changed.
+        cMonitor(e.Item.Index).IsMonitoring = e.Item.Checked
+    End Sub
+
     Private Sub lsvMonitor_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lsvMonitor.SelectedIndexChanged
         cmdEdit.Enabled = (lsvMonitor.SelectedItems.Count > 0)
         cmdRemove.Enabled = (lsvMonitor.SelectedItems.Count > 0)

@@ -255,9 +255,7 @@ Public Class ImportTests
         Answers(Sub(dlg)
                     With DirectCast(dlg, frmMonitor)
                         .cmdAdd.PerformClick()
-                        ' The new monitor's box is ticked.
-                        Dim row = .lsvMonitor.GetItemRect(0)
-                        Run(dlg, "lsvMonitor_MouseClick", .lsvMonitor, New MouseEventArgs(MouseButtons.Left, 1, 5, row.Top + row.Height \ 2, 0))
+                        .lsvMonitor.Items(0).Checked = True
                         .cmdOK.PerformClick()
                     End With
                 End Sub,
