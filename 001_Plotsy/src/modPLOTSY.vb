@@ -3184,14 +3184,16 @@ Module modPLOTSY
 
     Friend Function GetAppType(ByVal cT As clsTextTemplate) As Integer
         ' -1 is returned for no template. An AppType already built from this template name and
-        ' holding its column names is reused, so unsaved imports of other columns get their own.
+        ' holding its column names is reused; other columns get an AppType of their own, numbered
+        ' when the name is taken, since graphs find their AppType by name.
         GetAppType = -1
         Dim i As Integer
         If cT Is Nothing Then
             Exit Function
         End If
         For i = 0 To AppInfo.GetUpperBound(0)
-            If AppInfo(i).AppType = cT.TemplateName AndAlso AppInfo(i).Col.Select(Function(c) c.name).SequenceEqual(cT.cColumns.Select(Function(c) c.Name)) Then
+            If (AppInfo(i).AppType = cT.TemplateName OrElse AppInfo(i).AppType.StartsWith(cT.TemplateName & " (")) AndAlso
+                AppInfo(i).Col.Select(Function(c) c.name).SequenceEqual(cT.cColumns.Select(Function(c) c.Name)) Then
                 Return i
             End If
         Next
@@ -3205,6 +3207,7 @@ Module modPLOTSY
             With AppInfo(GetAppType)
                 Dim j As Integer
                 .AppType = cT.TemplateName
+                If LookupAppTypeID(cT.TemplateName) < GetAppType Then .AppType &= " (" & GetAppType.ToString & ")"
 
                 ReDim .Col(cT.cColumns.GetUpperBound(0))
                 For j = 0 To .Col.GetUpperBound(0)

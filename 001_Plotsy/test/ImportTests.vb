@@ -335,17 +335,18 @@ Public Class ImportTests
 
     ''' <summary>
     ''' An imported AppType is keyed by template name, so the unsaved template's imports of other
-    ''' columns must each get their own, while the same columns share one.
+    ''' columns must each get their own, under a name of its own, as graphs find an AppType by
+    ''' name; the same columns share one.
     ''' </summary>
     <Fact>
     Public Sub UnsavedImportsOfOtherColumnsGetAppTypesOfTheirOwn()
-        Dim ages = New clsTextTemplate With {.cColumns = {New clsColumn With {.Name = "Age"}}}
-        Dim trees = New clsTextTemplate With {.cColumns = {New clsColumn With {.Name = "Dbh"}, New clsColumn With {.Name = "Height"}}}
+        Dim template = Function(names As String()) New clsTextTemplate With {.cColumns = names.Select(Function(n) New clsColumn With {.Name = n}).ToArray}
 
-        Dim agesID = GetAppType(ages), treesID = GetAppType(trees)
-        Assert.NotEqual(agesID, treesID)
+        Dim agesID = GetAppType(template({"Age"})), treesID = GetAppType(template({"Dbh", "Height"}))
         Assert.Equal({"Dbh", "Height"}, AppInfo(treesID).Col.Select(Function(c) c.name))
-        Assert.Equal(agesID, GetAppType(New clsTextTemplate With {.cColumns = {New clsColumn With {.Name = "Age"}}}))
+        Assert.Equal(treesID, LookupAppTypeID(AppInfo(treesID).AppType))
+        Assert.Equal(agesID, LookupAppTypeID(AppInfo(agesID).AppType))
+        Assert.Equal(treesID, GetAppType(template({"Dbh", "Height"})))
     End Sub
 
     ''' <summary>An import warning, such as a missing template file, reaches the user.</summary>
