@@ -21,6 +21,8 @@ Public Class ImportTests
     Private Const Stand As String = "Age,Height,Volume" & vbLf & "10,2.5,0" & vbLf & "20,6.1,--" & vbLf &
         "30,11.0,60" & vbLf & "40,15.2,120" & vbLf & "50,18.9,190" & vbLf & "60,21.7,250" & vbLf &
         "70,24.0,300" & vbLf & "80,25.8,340"
+    Private Shared ReadOnly Ages As Double() = {10, 20, 30, 40, 50, 60, 70, 80}
+    Private Shared ReadOnly Heights As Double() = {2.5, 6.1, 11, 15.2, 18.9, 21.7, 24, 25.8}
 
     Public Sub New()
         Directory.CreateDirectory(dir)
@@ -85,15 +87,19 @@ Public Class ImportTests
 
     ''' <summary>Header on line 1, data from line 2, Find Columns, every column processed.</summary>
     Private Shared Sub HeaderAndAllColumns(dlg As Form)
+        HeaderAndFirstRow(dlg)
         With DirectCast(dlg, frmImport)
-            .chkHeaderRow.Checked = True
-            .numStart.Value = 2
             .cmdAuto.PerformClick()
             For Each c In cTextFile.cTemplate.cColumns
                 c.Process = True
             Next
             .cmdOK.PerformClick()
         End With
+    End Sub
+
+    Private Shared Sub HeaderAndFirstRow(dlg As Form)
+        DirectCast(dlg, frmImport).chkHeaderRow.Checked = True
+        DirectCast(dlg, frmImport).numStart.Value = 2
     End Sub
 
     ''' <summary>Types a name into an input box and presses its OK button.</summary>
@@ -135,8 +141,8 @@ Public Class ImportTests
 
         Dim ds = Source("stand.csv")
         Assert.Equal({"Age", "Height", "Volume"}, AppInfo(ds.AppTypeID).Col.Select(Function(c) c.name))
-        Assert.Equal({10.0, 20, 30, 40, 50, 60, 70, 80}, Column(ds, 0))
-        Assert.Equal({2.5, 6.1, 11, 15.2, 18.9, 21.7, 24, 25.8}, Column(ds, 1))
+        Assert.Equal(Ages, Column(ds, 0))
+        Assert.Equal(Heights, Column(ds, 1))
         Assert.Equal(BADVAL, ds.Data(2, 1))
         Assert.Equal(340.0, ds.Data(2, 7))
         Assert.Empty(unanswered)
@@ -160,7 +166,7 @@ Public Class ImportTests
                 End Sub)
         Dim ds = DirectCast(Run(f, "ImportFiles", New Object() {New String() {Write("stand.txt", String.Join(vbLf, rows))}}), clsDataSource()).Single
 
-        Assert.Equal({10.0, 20, 30, 40, 50, 60, 70, 80}, Column(ds, 0))
+        Assert.Equal(Ages, Column(ds, 0))
         Assert.Equal({3.5, 7, 10.5, 14, 17.5, 21, 24.5, 28}, Column(ds, 1))
         Assert.Equal({45.0, 90, 135, 180, 225, 270, 315, 360}, Column(ds, 2))
         Assert.Empty(unanswered)
@@ -174,16 +180,9 @@ Public Class ImportTests
     <Fact>
     Public Sub SavedTemplateReloadsAndImportsTheNextFileAlike()
         Answers(Sub(dlg)
-                    With DirectCast(dlg, frmImport)
-                        .chkHeaderRow.Checked = True
-                        .numStart.Value = 2
-                        .cmdAuto.PerformClick()
-                        For Each c In cTextFile.cTemplate.cColumns
-                            c.Process = True
-                        Next
-                        .cmdTemplateSave.PerformClick()
-                        .cmdOK.PerformClick()
-                    End With
+                    ' Save Template is pressed before OK.
+                    AddHandler DirectCast(dlg, frmImport).cmdOK.Click, Sub() DirectCast(dlg, frmImport).cmdTemplateSave.PerformClick()
+                    HeaderAndAllColumns(dlg)
                 End Sub, Typed("stand"), AddressOf Cancel)
         Run(f, "LoadFile", Write("plot1.csv", Stand))
         Assert.Contains("Extention=csv", File.ReadAllText(pathTemplates & "stand.int"))
@@ -213,7 +212,7 @@ Public Class ImportTests
 
         Dim ds = Source("Clipboard 1")
         Assert.Equal(8, ds.RowAmt + 1)
-        Assert.Equal({2.5, 6.1, 11, 15.2, 18.9, 21.7, 24, 25.8}, Column(ds, 1))
+        Assert.Equal(Heights, Column(ds, 1))
         Assert.Empty(unanswered)
     End Sub
 
@@ -298,7 +297,7 @@ Public Class ImportTests
 
         Dim ds = Source("stand.dat")
         Assert.Equal({"Age", "Height", "Volume"}, AppInfo(ds.AppTypeID).Col.Select(Function(c) c.name))
-        Assert.Equal({2.5, 6.1, 11, 15.2, 18.9, 21.7, 24, 25.8}, Column(ds, 1))
+        Assert.Equal(Heights, Column(ds, 1))
     End Sub
 
     ''' <summary>
@@ -308,9 +307,8 @@ Public Class ImportTests
     <Fact>
     Public Sub CreateColumnTakesTheFieldItIsDrawnOverWithTheEditorsScaler()
         Answers(Sub(dlg)
+                    HeaderAndFirstRow(dlg)
                     With DirectCast(dlg, frmImport)
-                        .chkHeaderRow.Checked = True
-                        .numStart.Value = 2
                         Dim fieldEnds = DirectCast(Run(dlg, "cols"), Integer())
                         Dim hdrwd = CInt(Run(dlg, "hdrwd")), cwd = CInt(Run(dlg, "cwd"))
                         For Each x In {hdrwd + cwd \ 2, hdrwd + fieldEnds(0) * cwd + cwd \ 2}
@@ -328,7 +326,7 @@ Public Class ImportTests
         Run(f, "LoadFile", Write("stand.csv", Stand))
 
         Dim ds = Source("stand.csv")
-        Assert.Equal({10.0, 20, 30, 40, 50, 60, 70, 80}, Column(ds, 0))
+        Assert.Equal(Ages, Column(ds, 0))
         Assert.Equal({1.25, 3.05, 5.5, 7.6, 9.45, 10.85, 12, 12.9}, Column(ds, 1))
         Assert.Empty(unanswered)
     End Sub
