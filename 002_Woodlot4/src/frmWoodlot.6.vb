@@ -245,6 +245,8 @@ Partial Public Class frmWoodlot
         Dim NumWaiting As Integer = 0
         Dim NumImportg As Integer = 0
         Dim NumComplete As Integer = 0
+        ' TIPSY writes its error file last, so a yield still waiting once it is there gets no file.
+        Dim ErrWritten As Boolean = System.IO.File.Exists(pathTemp & BTP.errorFileName)
         For YldGrpIdx As Integer = 0 To cYldGrp.GetUpperBound(0)
             If cYldGrp(YldGrpIdx).YieldType = eYieldType.TIPSY Then
                 For Y As Integer = 0 To cYldGrp(YldGrpIdx).cYield.GetUpperBound(0)
@@ -284,9 +286,10 @@ Partial Public Class frmWoodlot
         ' ImportNextTIPSY calls DoEvents, so this Tick can fire again while an import is under
         ' way. Importing stops that nested tick from starting a second pass over the same yields.
         If (Importing = False) And (NumImportg > 0) Then ImportNextTIPSY()
-        ' The timer keeps running until nothing is waiting or importing and LoadTIPSYerr returns
-        ' True. Only then are imported yields promoted to Complete.
-        If (NumWaiting = 0) And (NumImportg = 0) Then
+        ' The timer keeps running until nothing is importing, every yield has its file or the error
+        ' file is written, and LoadTIPSYerr returns True. Only then are imported yields promoted to
+        ' Complete.
+        If (NumWaiting = 0 OrElse ErrWritten) And (NumImportg = 0) Then
             If LoadTIPSYerr(pathTemp & BTP.errorFileName) Then
                 timTIPSY.Enabled = False
                 proPercent2.Visible = False

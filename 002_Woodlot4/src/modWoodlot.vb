@@ -33,7 +33,7 @@ Module modWoodlot
     Friend rgkRecentFiles As Microsoft.Win32.RegistryKey
     Friend rgkColumnWidths As Microsoft.Win32.RegistryKey
 
-    ' Every folder ends with "\".
+    ' Every folder ends with a separator.
     Friend pathProg As String = ""
     Friend pathTemp As String = ""
     Friend pathSave As String = ""
@@ -61,7 +61,7 @@ Module modWoodlot
 
     Private Function EndSlash(ByVal path As String) As String
         If path.EndsWith("\") OrElse path.EndsWith("/") Then Return path
-        Return path & "\"
+        Return path & IO.Path.DirectorySeparatorChar
     End Function
 
     ''' <summary>
@@ -79,7 +79,7 @@ Module modWoodlot
     ''' </summary>
     Friend Sub SetPaths()
         pathProg = EndSlash(Application.StartupPath)
-        pathTemp = EndSlash(My.Computer.FileSystem.SpecialDirectories.Temp) & "Woodlot4\"
+        pathTemp = EndSlash(EndSlash(My.Computer.FileSystem.SpecialDirectories.Temp) & "Woodlot4")
         pathPlotsyTemp = EndSlash(My.Computer.FileSystem.SpecialDirectories.Temp) & "Plotsy\"
         pathMyDocWL = EndSlash(My.Computer.FileSystem.SpecialDirectories.MyDocuments) & "Woodlot4\"
         pathColFilter = pathMyDocWL & "Column Filters\"
