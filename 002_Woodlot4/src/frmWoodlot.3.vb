@@ -54,9 +54,9 @@ Partial Public Class frmWoodlot
         Me.ToolStripContainer1.TopToolStripPanel.SuspendLayout()
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Clear()
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.mnuMenu)
-        Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.tooMap)
-        Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.tooPolygon)
         Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.tooMain)
+        Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.tooPolygon)
+        Me.ToolStripContainer1.TopToolStripPanel.Controls.Add(Me.tooMap)
         ' This multiplies the current height, so each call scales it again. It is only called
         ' once, from Load.
         Status.Height *= YF

@@ -71,6 +71,8 @@ Partial Public Class frmWoodlot
         chkYieldGraph.Visible = (curResID <> -1)
         tooPolygon.Visible = (curScreen = eScreen.Resultant)
         tooMap.Visible = (curScreen = eScreen.Map)
+        ' The panel is kept tall enough for the lowest toolbar shown, which hidden ones may push down.
+        ToolStripContainer1.TopToolStripPanel.MinimumSize = New Size(0, (From t In New ToolStrip() {mnuMenu, tooMain, tooPolygon, tooMap} Where t.Visible Select t.Bottom).Max)
 
         tsbRenamePolygon.Enabled = (curResID <> -1)
         tsbPolygonSplit.Enabled = (curResID <> -1)
