@@ -104,7 +104,7 @@ Partial Public Class frmWoodlot
             S = cStand(I)
             ' A threshold of 0 never converts anything, so every stand falls through to the reset
             ' branch.
-            If iPct > 0 AndAlso S.cVRI.DeadPercentx10 >= iPct Then
+            If iPct > 0 AndAlso S.cVRI IsNot Nothing AndAlso S.cVRI.DeadPercentx10 >= iPct Then
                 S.cExForest.YieldType = eYieldType.NC
                 ' With a threshold of 50 this reads "Greater than 50% dead! (" followed by the
                 ' stand's dead volume per hectare, to one decimal.
@@ -585,6 +585,7 @@ Partial Public Class frmWoodlot
 #Region "Overall"
 
     Private Sub cmdCalcSIE_Click(sender As Object, e As EventArgs) Handles cmdCalcSIE.Click
+        If Not CoastIntSet("calculating a site index!") Then Exit Sub 'the curves are by coast or interior
         Dim loSI As New frmSI
         loSI.ShowSpescies(GetColumn(curResID, eColumn.SISpecies, False, False))
         loSI.txtAgeBH.Text = GetColumn(curResID, eColumn.SIAgeBH, False, False)
