@@ -256,9 +256,9 @@ Public Class frmBySpecies
         SaveBySpeciesSettings()
         '---determine max rows per process
         Dim maxRowsInProc As Int32 = cBySpecies.iRowsPerProcess
-        'create new empty BTP to be filled with import file
-        Dim tmpBTP As clsBTP = Nothing
-        CreateBTP(tmpBTP) 'creates BTP Utility Object
+        'the project's batch set-up, with the species mapping the user edited
+        Dim tmpBTP As clsBTP = frmTIPSY.tmpBTP
+        If tmpBTP Is Nothing Then CreateBTP(tmpBTP) 'creates BTP Utility Object
         If BuildAgeList(tmpBTP) = False Then
             Exit Sub
         End If
@@ -269,13 +269,14 @@ Public Class frmBySpecies
         'write each data file with batch header rows and number of species used
         Dim sHeaderLine As String = ""
         Dim HeaderWords() As String = {}
-        For iFile As Int32 = 0 To cFiles.GetUpperBound(0)
+        ' TIP files are binary: TIPtoCSV has put the table of them all in the first file's lines.
+        For iFile As Int32 = 0 To If(eMode = enumMode.TIP, 0, cFiles.GetUpperBound(0))
             Dim FilePartID As Int32 = 0 'keep track of file part #
             Dim iLineCount As Int32 = 0 'keep track of the current record# starting at 0 after header
             Dim iLineFromDataStart As Int32 = 0
             Dim tempFilename As String = cFiles(iFile).FileOnlyNoExt  'file only no path no ext
             Dim rootFilename As String = cFiles(iFile).sPath & "\" & cFiles(iFile).FileOnlyNoExt  'path and file, no ext
-            Dim oLoadIn As IO.TextReader = IO.File.OpenText(cFiles(iFile).Filename())
+            Dim oLoadIn As IO.TextReader = If(eMode = enumMode.TIP, New IO.StringReader(String.Join(vbCrLf, cFiles(iFile).sLines)), CType(IO.File.OpenText(cFiles(iFile).Filename()), IO.TextReader))
 
             Dim cLine As String = ""
             ' The header is only captured when HeaderRow is below DataFirstRow. Otherwise
@@ -511,23 +512,24 @@ Public Class frmBySpecies
                                 '(could be CO so just use first one)
                                 cSppBTPlimits = cSpeciesVRI(spI).cSpeciesBTP(0).cSpeciesTIPSY
                             End If
+                            ' A species whose height curve has no TIPSY species has no limits to check.
 
                             'check for siteMax
-                            If SiteIndex > cSppBTPlimits.SImax Then
+                            If cSppBTPlimits IsNot Nothing AndAlso SiteIndex > cSppBTPlimits.SImax Then
                                 ' The And test keeps a flag from being added twice when several
                                 ' species break the same limit, so += works like Or here.
                                 If (cPt.Issues(xx) And enumIssues.SiteMax) = 0 Then cPt.Issues(xx) += enumIssues.SiteMax
                             End If
                             'check for siteMin
-                            If SiteIndex < cSppBTPlimits.SImin Then
+                            If cSppBTPlimits IsNot Nothing AndAlso SiteIndex < cSppBTPlimits.SImin Then
                                 If (cPt.Issues(xx) And enumIssues.SiteMin) = 0 Then cPt.Issues(xx) += enumIssues.SiteMin
                             End If
                             'check for stemsmax
-                            If Density > cSppBTPlimits.StemsMax(Regen_IDX) Then
+                            If cSppBTPlimits IsNot Nothing AndAlso Density > cSppBTPlimits.StemsMax(Regen_IDX) Then
                                 If (cPt.Issues(xx) And enumIssues.StemsMax) = 0 Then cPt.Issues(xx) += enumIssues.StemsMax
                             End If
                             'check for stemsmin
-                            If Density < cSppBTPlimits.StemsMin(Regen_IDX) Then
+                            If cSppBTPlimits IsNot Nothing AndAlso Density < cSppBTPlimits.StemsMin(Regen_IDX) Then
                                 If (cPt.Issues(xx) And enumIssues.StemsMin) = 0 Then cPt.Issues(xx) += enumIssues.StemsMin
                             End If
                             'check utilization

@@ -4,7 +4,7 @@ Option Explicit On
 
 Public Class frmTIPSY
 
-    Dim tmpBTP As clsBTP = Nothing
+    Friend tmpBTP As clsBTP = Nothing
     Private Sub ParseCSV(ByVal lns() As String, ByVal cBTP As clsBTP)
         Dim NumRows As Integer, i As Integer
 
@@ -304,7 +304,7 @@ Public Class frmTIPSY
                     ImportPartID = 0 'resets for next project
                     Call refreshParts()
                     Call ShowComplete()
-                    Exit Sub
+                    Exit While
                 End If
             End While
 

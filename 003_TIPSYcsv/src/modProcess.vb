@@ -69,13 +69,12 @@ Module modProcess
             End If
         End While
 
-        frmTIPSY.UpdateStatus(r, enumStatus.processing)
-        cProcess(procID).partID = r
-
         'create the new information to run the btipsy {part}.csv file
         'Note: btipsy will only modify the input file with the TotalAge if the AgeSelect is passed (/AGE=#)
 
         If System.IO.File.Exists(pathTIPSY & "btipsy.exe") Then
+            frmTIPSY.UpdateStatus(r, enumStatus.processing)
+            cProcess(procID).partID = r
 
             ' The file name is wrapped in quotes so a path with spaces stays one argument.
             cProcess(procID).processStart = New ProcessStartInfo(pathTIPSY & "btipsy.exe", Chr(34) & btpFileName(r) & Chr(34) & " /NO_UI")
@@ -85,12 +84,15 @@ Module modProcess
 
             cProcess(procID).process = Process.Start(cProcess(procID).processStart)
 
+            ' Exited is raised on the main form's thread, where frmTIPSY is that form.
+            cProcess(procID).process.SynchronizingObject = frmTIPSY
             ' Exited is only raised when EnableRaisingEvents is True.
             cProcess(procID).process.EnableRaisingEvents = True
 
             AddHandler cProcess(procID).process.Exited, AddressOf processExited
         Else
-            ' By this point the part is already marked processing and assigned to this slot.
+            ' The part stays created, and the next call starts from it again.
+            nxtPart = r
             Return -3
         End If
         Return r
@@ -234,7 +236,7 @@ Module modProcess
                             Exit For
                         Else
                             For j As Integer = 0 To 6
-                                data(6, index1) = ""    'clear the agelist
+                                data(j, index1) = ""    'clear the agelist
                             Next j
                         End If
                     Next index1
@@ -259,7 +261,7 @@ Module modProcess
                             Dim chkid As Integer = 1 << j
 
                             'only use the volume if it had a dbh given. (if it has a Vol but no DBH it is field count for Hgons)
-                            If (cPart(PartID).SpeciesUtilizationOG(j) And chkid) = chkid Then
+                            If x <> -1 AndAlso (cPart(PartID).SpeciesUtilizationOG(x) And chkid) = chkid Then
                                 data_id += 1
                             End If
 

@@ -541,20 +541,21 @@ Module modTIPSY
                 End If
                 ReDim cRows(iR).WordIdx(cCols.GetUpperBound(0))
                 For iC As Integer = 0 To cCols.GetUpperBound(0)
-                    ' -1 marks a column that this line did not supply.
+                    ' -1 stays for a column of no type.
                     cRows(iR).WordIdx(iC) = -1
                 Next iC
-                ' cWord has been shrunk to the fields present, so short lines leave the trailing
-                ' columns untouched.
+                ' cWord has been shrunk to the fields present: a short line gets empty words for the
+                ' columns it lacks.
+                ReDim Preserve cWord(cCols.GetUpperBound(0))
                 For iC As Integer = 0 To cWord.GetUpperBound(0)
                     Select Case cCols(iC).eTy
                         Case eType.str
                             cRows(iR).WordIdx(iC) = iR
                             ' sWords must already hold at least iR + 1 slots, which
                             ' ResetWords(MaxRows) provides when MaxRows >= amtLines - SkipLines.
-                            cCols(iC).sWords(iR) = cWord(iC)
+                            cCols(iC).sWords(iR) = cWord(iC) & ""
                         Case eType.list
-                            cRows(iR).WordIdx(iC) = cCols(iC).cList.Add(cWord(iC))
+                            cRows(iR).WordIdx(iC) = cCols(iC).cList.Add(cWord(iC) & "")
                         Case eType.none
                     End Select
                 Next iC
