@@ -12,7 +12,7 @@ Public Module StartedProgram
     ''' test's folder args(1).
     ''' </summary>
     Function Main(ByVal args() As String) As Integer
-        Dim started As New frmTIPSY
+        Dim started As frmTIPSY = Global.TIPSYcsv.My.MyProject.Forms.frmTIPSY
         started.Show()
         Select Case args(0)
             Case "links"
@@ -34,6 +34,8 @@ Public Module StartedProgram
                     Dim sm = loaded.cSpecMap(m)
                     Console.WriteLine(String.Join(" ", sm.Code, sm.FIZ, sm.cSiteSpecies.code, sm.cSpeciesTIPSY.code, sm.cSiteSpecies Is saved.cSpecMap(m).cSiteSpecies))
                 Next
+            Case Else
+                ReportJob.Drive(started, args(0), args(1))
         End Select
         Return 0
     End Function
