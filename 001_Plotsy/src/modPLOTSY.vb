@@ -20,6 +20,11 @@ Module modPLOTSY
     Private Const DefaultRowInc As Integer = 50
     Friend VersionDate As Date = #4/23/2018# 'LastEditDate
     Friend VersionType As String = "" '"Alpha", "Beta", "Production", and "" for very old versions
+    ' Read by the About box shared with Woodlot: its main line shows Plotsy's own version, and
+    ' Plotsy includes none of the other programs, so their lines stay empty.
+    Friend VersionWoodlot As String = VersionType & My.Application.Info.Version.ToString &
+        " (" & VersionDate.ToString("MMMM d, yyyy", System.Globalization.DateTimeFormatInfo.InvariantInfo) & ")"
+    Friend VersionPLOTSY, VersionTIPSY, VersionVDYP, VersionSINDEX, VersionExpires As String
 #End Region
 
 #Region " PUBLIC GLOBAL VARIABLES - SHARED WITH ALL PLOTSY CODE"
@@ -42,6 +47,7 @@ Module modPLOTSY
 
     Friend gPageWidth As Integer = 11000 '11 inches
     Friend gPageHeight As Integer = 8500 '8.5 inches
+    Friend gEmfType As Imaging.EmfType = Imaging.EmfType.EmfPlusDual 'EMF export
 
 #End Region
 
@@ -144,6 +150,12 @@ Module modPLOTSY
         Line = 4
         Area = 8
         Bar = 16
+
+        none = 0
+        points = Visible + Point
+        lines = Visible + Line
+        linespoints = Visible + Line + Point
+        bars = Visible + Bar
     End Enum
 
     ''' <summary>
@@ -205,6 +217,12 @@ Module modPLOTSY
         Graph = &H80
         Legend = &H100
         Table = &H200
+
+        ' The full redraw (frmEditTemplate's 1023): RefreshCurrentPage clears the page only for this
+        ' value. The main form asks for it under all three names.
+        all = &H3FF
+        TitleAndGraph = all
+        dt_gr_axes_keytext_data = all
     End Enum
 
     Enum eSelMode
@@ -2230,7 +2248,7 @@ Module modPLOTSY
                     ' kind, name, type, units, Y column, Y axis, theme column, theme string,
                     ' colour, line, shape, fill, outline, size (tokens 0 to 13).
                     Buffer &= .NameWithFields & tab
-                    Buffer &= .SeriesType.ToString() & tab
+                    Buffer &= .SeriesType.ToString("D") & tab
                     Buffer &= .Units & tab
                     Buffer &= .YColName & tab
                     Buffer &= .YAxisID.ToString("0") & tab
@@ -2238,7 +2256,7 @@ Module modPLOTSY
                     Buffer &= .ThemeString & tab
                     Buffer &= .Color & tab
                     Buffer &= .LineType & tab
-                    Buffer &= .ShapeType.ToString() & tab
+                    Buffer &= .ShapeType.ToString("D") & tab
                     Buffer &= .ShapeFillColor & tab
                     Buffer &= .ShapeOutColor & tab
                     Buffer &= .ShapeSize.ToString("0") & nl
