@@ -176,6 +176,33 @@ Public Module YieldProbe
                 cStand(0).cExForest.NCVolHaX10 & ":" & cStand(0).cReForest(0).Silvi.ToString)
         Next
     End Sub
+
+    Public Sub ViewYield(ByVal f As frmWoodlot, ByVal tmp As String)
+        ImportProject(f, tmp)
+        CalculateYields(f)
+        pathPlotsy = tmp
+        f.tabsWoodlot.SelectedIndex = 1
+        f.tvwResultants.SelectedNode = cResultant(0).node
+        Answers("frmYieldView") = Sub(fm)
+                                      Dim v As frmYieldView = CType(fm, frmYieldView)
+                                      Console.WriteLine("output=" & v.lsvData.Columns.Count & ":" & v.lsvData.Items.Count & ":" & v.lsvData.SelectedItems(0).Text)
+                                      v.tsbMode.PerformClick()
+                                      Console.WriteLine("input=" & v.lsvData.Columns.Count & ":" & v.lsvData.Items.Count & ":" & v.lsvData.SelectedItems(0).Text)
+                                      v.tsbCopy.PerformClick()
+                                      Console.WriteLine("copied=" & Clipboard.GetText.Split({vbCrLf, vbLf}, StringSplitOptions.None)(57))
+                                      v.tsbPlotsy.PerformClick()
+                                      fm.DialogResult = DialogResult.Cancel
+                                  End Sub
+        GetType(frmWoodlot).GetMethod("pnlGraphE_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.pnlGraphE, EventArgs.Empty})
+        f.cmdPlotsyF.PerformClick()
+        ' Plotsy reads what it is handed.
+        For Each tdt As String In IO.Directory.GetFiles(pathPlotsyTemp, "*.tdt")
+            Dim ds As New Plotsy.modPLOTSY.clsDataSource With {.Path = pathPlotsyTemp, .Filename = IO.Path.GetFileName(tdt)}
+            Plotsy.modPLOTSY.LoadDataSource(ds)
+            Console.WriteLine("plotsy=" & String.Join("|", ds.Filename, ds.AppType, ds.ViewTitle, ds.GraphXAxisColID, ds.ColAmt, ds.RowAmt, ds.Data(0, 100), ds.Data(1, 100), ds.Data(2, 100)))
+        Next
+        Console.WriteLine("message=" & cMessages.Last.msg)
+    End Sub
 End Module
 
 Public Class YieldCalculation
@@ -294,5 +321,24 @@ Public Class YieldRemoval
         Assert.Contains("unlot=True:False", o)
         Assert.Contains("nc50=NC,VDYP,VDYP,VDYP,VDYP:Greater than 50% dead! (120.0 m³/ha dead):800:DontHarvest", o)
         Assert.Contains("nc0=VDYP,VDYP,VDYP,VDYP,VDYP::0:ClearcutSame", o)
+    End Sub
+End Class
+
+Public Class YieldView
+    ''' <summary>
+    ''' A click on the existing yield graph opens the yield table at its culmination age (56) with
+    ''' the table's own rows, and the toggle shows ages 0 to 300; Copy Table puts the rows on the
+    ''' clipboard; Plot Yield and the future panel's Plotsy button write graph files that Plotsy's
+    ''' LoadDataSource reads (age, volume and height at 100), and start Plotsy, here not found.
+    ''' </summary>
+    <Fact>
+    Public Sub TheYieldTableIsShownCopiedAndHandedToPlotsy()
+        Dim o As String = RunProbe("YieldProbe.ViewYield")
+        Assert.Contains("output=9:301:56", o)
+        Assert.Contains("input=6:301:56", o)
+        Assert.Contains("copied=56" & vbTab & "453.7" & vbTab, o)
+        Assert.Contains("plotsy=92J001 1 (Existing Forest).tdt|Woodlot4-Yield|92J001 1 (Existing Forest)|0|4|300|100|659.7|35.66", o)
+        Assert.Contains("plotsy=92J001 1 (Future Forest).tdt|Woodlot4-Yield|92J001 1 (Future Forest)|0|4|300|100|883.3|36.4", o)
+        Assert.Contains("message=Plotsy not found: ", o)
     End Sub
 End Class
