@@ -450,14 +450,14 @@ Partial Public Class frmWoodlot
         BTP.inputFileName = base & ".dat"
         BTP.outputFileName = base & ".out"
         BTP.errorFileName = base & ".err"
-        ' Output from an earlier run is removed, including every .WGM file, so timTIPSY_Tick only
+        ' Output from an earlier run is removed, including every .wgm file, so timTIPSY_Tick only
         ' reacts to files this run writes.
         DeleteFile(pathTemp & BTP.batchFileName)
         DeleteFile(pathTemp & BTP.inputFileName)
         DeleteFile(pathTemp & BTP.outputFileName)
         DeleteFile(pathTemp & BTP.errorFileName)
         Dim NumRecords As Integer
-        For Each sFile As String In System.IO.Directory.GetFiles(pathTemp, "*.WGM")
+        For Each sFile As String In System.IO.Directory.GetFiles(pathTemp, "*.wgm")
             DeleteFile(sFile)
         Next sFile
         NumRecords = CreateInputDat(pathTemp, base)

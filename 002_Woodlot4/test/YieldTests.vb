@@ -151,8 +151,13 @@ Public Module YieldProbe
     Public Sub RemoveYields(ByVal f As frmWoodlot, ByVal tmp As String)
         ImportProject(f, tmp)
         CalculateYields(f)
+        ' Stand 3 regrows as "BL plant", whose yields now take the names the first run's "HW
+        ' natural" files have.
+        cStand(2).cReForest(0).cForest = cStand(3).cReForest(0).cForest
         f.tsmRemoveAllYields.PerformClick()
         Console.WriteLine("removed=" & f.tsbYields.Text & ":" & cYldGrp.Length & ":" & CInt(cStand(0).cExYield.eStatus))
+        CalculateYields(f)
+        Console.WriteLine("again=" & String.Join(":", cStand(2).cReForest(0).cYield.Filename, cStand(2).cReForest(0).cYield.cSpecData.Length, cStand(2).cReForest(0).cYield.Errors(0)))
         ' A yield imported from a .lot file, as LoadLOT leaves it.
         Dim lot As New clsYldGrp With {.YieldType = eYieldType.VDYP, .Row = "LOT"}
         lot.cYield = {New clsYield With {.cYldGrp = lot, .eStatus = modTIPSY.eStatus.DoNotUpdate}}
@@ -308,7 +313,8 @@ End Class
 
 Public Class YieldRemoval
     ''' <summary>
-    ''' Remove all yields leaves every yield to calculate again; Remove Lot yields gives a stand
+    ''' Remove all yields leaves every yield to calculate again, and the next run reads no file of the
+    ''' run before; Remove Lot yields gives a stand
     ''' with a .lot yield its calculated yield; Convert dead stands to NC turns the stand with 60%
     ''' dead into a non-commercial stand at 50% (its live VRI volume kept), leaves the stands
     ''' without VRI alone, and turns it back at 0.
@@ -316,7 +322,8 @@ Public Class YieldRemoval
     <Fact>
     Public Sub YieldsAreRemovedAndDeadStandsConvertedToNC()
         Dim o As String = RunProbe("YieldProbe.RemoveYields")
-        Assert.Contains("removed=Calculate Yields (9 to do):7:0", o)
+        Assert.Contains("removed=Calculate Yields (9 to do):6:0", o)
+        Assert.Contains("again=TIPSY-0004000.wgm:0:Error: unknown species 'BL'", o)
         Assert.Contains("lot=True", o)
         Assert.Contains("unlot=True:False", o)
         Assert.Contains("nc50=NC,VDYP,VDYP,VDYP,VDYP:Greater than 50% dead! (120.0 m³/ha dead):800:DontHarvest", o)
