@@ -314,10 +314,9 @@ End Class
 Public Class YieldRemoval
     ''' <summary>
     ''' Remove all yields leaves every yield to calculate again, and the next run reads no file of the
-    ''' run before; Remove Lot yields gives a stand
-    ''' with a .lot yield its calculated yield; Convert dead stands to NC turns the stand with 60%
-    ''' dead into a non-commercial stand at 50% (its live VRI volume kept), leaves the stands
-    ''' without VRI alone, and turns it back at 0.
+    ''' run before; Remove Lot yields gives a stand with a .lot yield its calculated yield; Convert
+    ''' dead stands to NC turns the stand with 60% dead into a non-commercial stand at 50% (its live
+    ''' VRI volume kept), leaves the stands without VRI alone, and turns it back at 0.
     ''' </summary>
     <Fact>
     Public Sub YieldsAreRemovedAndDeadStandsConvertedToNC()
