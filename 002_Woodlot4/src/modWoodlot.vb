@@ -409,8 +409,9 @@ Module modWoodlot
                 Return 0
         End Select
         If cForest.Imported OrElse (cForest.YieldType <> eYieldType.VDYP AndAlso cForest.YieldType <> eYieldType.TIPSY) Then
-            ' Imported and custom yields keep the table they were given.
-            If cForest.cYldGrp IsNot Nothing AndAlso cForest.cYldGrp.cYield.GetUpperBound(0) > -1 Then cYield = cForest.cYldGrp.cYield(0)
+            ' Imported and custom yields keep the table they were given, not one of another type.
+            If cForest.cYldGrp IsNot Nothing AndAlso cForest.cYldGrp.cYield.GetUpperBound(0) > -1 _
+                AndAlso (cForest.Imported OrElse cForest.cYldGrp.YieldType = cForest.YieldType) Then cYield = cForest.cYldGrp.cYield(0)
             If cYield IsNot Nothing Then cYield.tmpInUse = True
             Return 0
         End If

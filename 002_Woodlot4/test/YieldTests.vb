@@ -101,7 +101,9 @@ Public Module YieldProbe
         Dim old As clsYield = cStand(0).cExYield
         Answers("frmYield") = Sub(fm)
                                   Dim frm As frmYield = CType(fm, frmYield)
-                                  If frm.Text.Contains("Existing") Then
+                                  If frm.Text.Contains("92J001 3") Then
+                                      frm.cmbYieldType.SelectedIndex = eYieldType.Custom
+                                  ElseIf frm.Text.Contains("Existing") Then
                                       Dim boxes = frm.Controls.OfType(Of TextBox).Where(Function(t) t.Name = "txtPerc").ToArray
                                       boxes(0).Text = "70" : boxes(1).Text = "30"
                                       frm.txtRefAge.Text = "60"
@@ -122,6 +124,10 @@ Public Module YieldProbe
         Dim fy As clsYield = cStand(0).cReForest(0).cYield
         Console.WriteLine("future=" & fy.cYldGrp.Row & ":" & CInt(fy.eStatus) & ":" & (cStand(1).cReForest(0).cYield.cYldGrp Is fy.cYldGrp))
         Console.WriteLine("todo=" & f.tsbYields.Text)
+        ' Stand 3's existing forest made Custom, with no table imported yet, has no yield.
+        f.tvwResultants.SelectedNode = cResultant(2).node
+        GetType(frmWoodlot).GetMethod("pnlYieldE_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.pnlForestE, EventArgs.Empty})
+        Console.WriteLine("custom=" & cStand(2).cExForest.YieldType.ToString & ":" & (cStand(2).cExYield Is Nothing))
     End Sub
 
     Public Sub SiteIndex(ByVal f As frmWoodlot, ByVal tmp As String)
@@ -210,6 +216,8 @@ Public Module YieldProbe
     End Sub
 End Module
 
+' The tests that start the program take turns, so fewer programs open the display at once.
+<Collection("Started program")>
 Public Class YieldCalculation
     Private Shared ReadOnly Out As New Lazy(Of String)(Function() RunProbe("YieldProbe.Calculate"))
 
@@ -252,6 +260,7 @@ Public Class YieldCalculation
     End Sub
 End Class
 
+<Collection("Started program")>
 Public Class YieldEditing
     ''' <summary>
     ''' Saving the existing forest in frmYield with new species percents and reference age gives
@@ -266,6 +275,7 @@ Public Class YieldEditing
         Assert.Contains("percent=70:30", o)
         Assert.Contains("future=CP12.50.850.90     1200       0FD 100:0:True", o)
         Assert.Contains("todo=Calculate Yields (5 to do)", o)
+        Assert.Contains("custom=Custom:True", o)
     End Sub
 End Class
 
@@ -292,6 +302,7 @@ Public Class YieldRules
     End Sub
 End Class
 
+<Collection("Started program")>
 Public Class SiteIndexTool
     ''' <summary>
     ''' The site-index tool's result for Douglas-fir 25 m tall at total age 60 is written to the
@@ -311,6 +322,7 @@ Public Class SiteIndexTool
     End Sub
 End Class
 
+<Collection("Started program")>
 Public Class YieldRemoval
     ''' <summary>
     ''' Remove all yields leaves every yield to calculate again, and the next run reads no file of the
@@ -330,6 +342,7 @@ Public Class YieldRemoval
     End Sub
 End Class
 
+<Collection("Started program")>
 Public Class YieldView
     ''' <summary>
     ''' A click on the existing yield graph opens the yield table at its culmination age (56) with
