@@ -64,6 +64,7 @@ Public Class frmPolygon
 		cResultant(newResID).cStand = cStandFound
 		cResultant(newResID).tmpGlobalResID = newResID
 		UpdateAllClassifiers()
+		ReDim Preserve IsSelected(newResID)
 		grpMapsheet.SetClassifier(MapsheetID, newResID)
 	End Sub
 
@@ -75,7 +76,9 @@ Public Class frmPolygon
 			If msg = "" Then
 				CreatePolygon()
 			Else
+				' The dialog stays open, so a duplicate never closes it with OK.
 				MessageBox.Show(msg)
+				Me.DialogResult = DialogResult.None
 			End If
 		End If
 	End Sub

@@ -24,19 +24,37 @@ Partial Public Class frmWoodlot
     Friend Sub UpdateNode(ByVal ResID As Integer)
         If ResID < 0 OrElse ResID > cResultant.GetUpperBound(0) OrElse SortClassifier Is Nothing Then Exit Sub
         If nod.GetUpperBound(0) = -1 Then Exit Sub
+        ' An item added since the tree was built has no group node yet, so the tree is built again.
+        If SortClassifier.ResultantItemID(ResID) > nod.GetUpperBound(0) Then AddNodesToTreeview() : Exit Sub
         SetTempLand(ResID)
         Dim r As clsResultant = cResultant(ResID)
         If r.Deleted <> eDelete.none Then
             If r.node IsNot Nothing Then r.node.Remove() : r.node = Nothing
             Exit Sub
         End If
-        If r.node IsNot Nothing AndAlso r.node.Parent IsNot nod(Math.Max(SortClassifier.ResultantItemID(ResID), 0)) _
+        If r.node IsNot Nothing AndAlso r.node.Parent IsNot NodeGroup(ResID) _
             AndAlso r.cStand.cResultants.GetUpperBound(0) = 0 Then
             r.node.Remove() : r.node = Nothing
         End If
-        If r.node Is Nothing Then UpdateNodeStand(r.cStand.tmpGlobalStandID)
+        If r.node Is Nothing Then
+            ' The stand's other pieces are placed again with it, so their old nodes go first.
+            For Each x As clsResultant In r.cStand.cResultants
+                If x.node IsNot Nothing Then If x.node.Parent IsNot Nothing AndAlso x.node.Parent.Name.StartsWith("S") Then x.node.Parent.Remove() Else x.node.Remove()
+                x.node = Nothing
+            Next
+            UpdateNodeStand(r.cStand.tmpGlobalStandID)
+        End If
         SetNodeIcon(ResID)
     End Sub
+
+    ''' <summary>
+    ''' The node a resultant's stand goes under: its item of the grouping classifier, or the
+    ''' "- Not FMLB -" group for a non-FMLB resultant when the tree is grouped by another classifier.
+    ''' </summary>
+    Friend Function NodeGroup(ByVal ResID As Integer) As TreeNode
+        If SortClassifier IsNot grpFMLB AndAlso grpFMLB.ResultantItemID(ResID) <> 0 Then Return nodEx
+        Return nod(Math.Max(SortClassifier.ResultantItemID(ResID), 0))
+    End Function
 
     ''' <summary>
     ''' The node's image is selected.ico for a selected resultant, else its land type's icon.
@@ -121,6 +139,8 @@ Partial Public Class frmWoodlot
             Exit Sub
         End If
         HideResultant()
+        ' The stand's node goes with all its pieces; UpdateNode places them again below.
+        If r.node IsNot Nothing AndAlso r.node.Parent IsNot Nothing AndAlso r.node.Parent.Name.StartsWith("S") Then r.node.Parent.Remove()
         Dim sid As Integer = cStand.GetUpperBound(0) + 1
         ReDim Preserve cStand(sid)
         Dim S As New clsStand(sid)

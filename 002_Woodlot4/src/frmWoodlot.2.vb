@@ -452,6 +452,7 @@ Partial Public Class frmWoodlot
                 If totResultant > 1 Then
                     Dim strNode As String = "S" & s.ToString("00000")
                     Dim strStd As String = pfx & cStand(s).Poly_ID
+                    Dim nodStand As TreeNode = NodeGroup(rid).Nodes.Add(strNode, strStd)
                     SetNodeIcon(rid)
 
                     For ri As Integer = 0 To cStand(s).cResultants.GetUpperBound(0)
@@ -459,11 +460,11 @@ Partial Public Class frmWoodlot
                             Dim rid2 As Integer = cStand(s).cResultants(ri).tmpGlobalResID
                             Dim strRes As String = "R" & rid2.ToString("00000")
                             Dim strRes2 As String = ri.ToString("0")
-                            ' Every sub-polygon of a multi-resultant stand goes under the
-                            ' classifier node of the stand's first active resultant and carries
-                            ' the stand label. This keeps a stand's pieces together even when
-                            ' their classifier values differ.
-                            cResultant(rid2).node = nod(SortClassifier.ResultantItemID(rid)).Nodes.Add(strNode, strStd)
+                            ' Every sub-polygon of a multi-resultant stand goes under one stand
+                            ' node, in the classifier node of the stand's first active resultant.
+                            ' This keeps a stand's pieces together even when their classifier
+                            ' values differ.
+                            cResultant(rid2).node = nodStand.Nodes.Add(strRes, strRes2)
                             cResultant(rid2).node.Tag = cResultant(rid2)
 
                             SetNodeIcon(rid2)
@@ -472,8 +473,8 @@ Partial Public Class frmWoodlot
                     Next
                 Else
                     Dim strNode As String = "R" & rid.ToString("00000")
-                    Dim strStd As String = rid.ToString("0")
-                    cResultant(rid).node = nod(SortClassifier.ResultantItemID(rid)).Nodes.Add(strNode, strStd)
+                    Dim strStd As String = pfx & cStand(s).Poly_ID
+                    cResultant(rid).node = NodeGroup(rid).Nodes.Add(strNode, strStd)
                     cResultant(rid).node.Tag = cResultant(rid)
 
                     SetNodeIcon(rid)

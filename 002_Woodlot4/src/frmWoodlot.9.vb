@@ -136,7 +136,7 @@ Partial Public Class frmWoodlot
             'this is another deletion method, mark it then delete it by rebuilding the treeview
             cResultant(ResID).Deleted = eDelete.recycle
             'delete the node
-            tvwResultants.Nodes.Remove(cResultant(ResID).node)
+            UpdateNode(ResID)
             tvwResultants.Refresh()
             ShowSelectedNode()
         End If
@@ -232,7 +232,8 @@ Partial Public Class frmWoodlot
             ' Tabs become spaces so the stored label never holds a tab.
             cResultant(ResID).encMapLabelOverride = c.txtLabel.Text.Trim.Replace(vbCrLf, "\").Replace(vbTab, " ")
 
-            'make sure the node is correct
+            'make sure the node is correct: it is placed again under its new name
+            If cResultant(ResID).node IsNot Nothing Then cResultant(ResID).node.Remove() : cResultant(ResID).node = Nothing
             UpdateNode(ResID)
             If ReSelectNode Then
                 'select the node in the tree
@@ -340,8 +341,9 @@ Partial Public Class frmWoodlot
                 ReDim Preserve cResultant(ResultantID).cStand.cResultants(0 To standIdx)
                 cResultant(ResultantID).cStand.cResultants(standIdx) = cResultant(upper)
                 cResultant(upper).cStand = cResultant(ResultantID).cStand
-                'add it to the classifiers
+                'add it to the classifiers and the selection
                 UpdateAllClassifiers()
+                ReDim Preserve IsSelected(upper)
                 ' The new resultant inherits the source's classifier items, and below its mapsheet
                 ' and FMLB items, so it groups with the original.
                 For Each cls As clsClassifier In cClassifiers
