@@ -47,9 +47,8 @@ Public Class frmClassifier
                     .cItems(.cItems.GetUpperBound(0)).Name = sNewName
                     .ItemNames(.ItemNames.GetUpperBound(0)) = sNewName
                     .SortItems()
-                    .cmb.Items.Clear()
-                    .cmb.Items.AddRange(.ItemNames)
-                    .cmb.SelectedIndex = .ItemNames.GetUpperBound(0)
+                    ' Added at the end, so the shown polygon keeps its own item.
+                    .cmb.Items.Add(sNewName)
                     Me.lstItems.Items.Clear()
                     Me.lstItems.Items.AddRange(curClassifier.cItems)
                 Else
@@ -108,7 +107,7 @@ Public Class frmClassifier
             ' cResultant is indexed by the same positions as ResultantItemID, so it must have at
             ' least as many entries.
             For i = 0 To .ResultantItemID.GetUpperBound(0)
-                If Not modFile.cResultant(i).Deleted Then
+                If modFile.cResultant(i).Deleted = eDelete.none Then
                     If .ResultantItemID(i) = iItemIndex Then
                         iUsed += 1
                     End If
@@ -142,7 +141,8 @@ Public Class frmClassifier
             ReDim Preserve .ItemNames(.cItems.GetUpperBound(0))
             .cmb.Items.Clear()
             .cmb.Items.AddRange(.ItemNames)
-            .cmb.SelectedIndex = .ItemNames.GetUpperBound(0)
+            ' The shown polygon keeps its own item, or item 0 where that was deleted.
+            .cmb.SelectedIndex = If(curResID = -1, 0, .ResultantItemID(curResID))
             Me.lstItems.Items.Clear()
             Me.lstItems.Items.AddRange(curClassifier.cItems)
         End With

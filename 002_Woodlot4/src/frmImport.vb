@@ -634,7 +634,7 @@ Public Class frmImport
                                                     ' no file column behind it. So file value i-1 is
                                                     ' compared with stored classifier i.
                                                     For i = 1 To cClassifiers.GetUpperBound(0)
-                                                        If tmpValue.GetUpperBound(0) > (i - 1) Then
+                                                        If tmpValue.GetUpperBound(0) >= (i - 1) Then
                                                             If String.Compare(tmpValue(i - 1), cLinkStand(mpspos).cLinkRes(rpos).classifier(i), True) <> 0 Then
                                                                 classmatch = False
                                                                 Exit For

@@ -218,7 +218,8 @@ Partial Public Class frmWoodlot
     End Sub
 
     ''' <summary>
-    ''' Refills one grid row from its resultant and shows whether it is selected.
+    ''' Refills one grid row from its resultant and shows whether it is selected; the
+    ''' resultant's tree node follows.
     ''' </summary>
     Friend Sub UpdateRow(ByVal grd As DataGridView, ByVal RowID As Integer, ByVal Desc As Boolean)
         If RowID < 0 OrElse RowID >= grd.Rows.Count Then Exit Sub
@@ -233,6 +234,7 @@ Partial Public Class frmWoodlot
         Else
             row.DefaultCellStyle.BackColor = Color.Empty
         End If
+        UpdateNode(r)
     End Sub
 
     ''' <summary>

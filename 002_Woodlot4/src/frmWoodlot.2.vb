@@ -171,8 +171,9 @@ Partial Public Class frmWoodlot
         d.Multiselect = False
         d.InitialDirectory = pathImport
         If d.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            Dim Path As String = d.FileName.Substring(0, d.FileName.LastIndexOf("\") + 1)
-            Dim ImportFilename As String = d.FileName.Substring(d.FileName.LastIndexOf("\") + 1)
+            ' The dialog gives "/" on Mono where Windows gives "\".
+            Dim Path As String = d.FileName.Substring(0, d.FileName.LastIndexOfAny("\/".ToCharArray) + 1)
+            Dim ImportFilename As String = d.FileName.Substring(d.FileName.LastIndexOfAny("\/".ToCharArray) + 1)
             SaveImportPath(Path)
             If cProject.ImportFilename = "" Then
                 cProject.ImportFilename = ImportFilename
@@ -623,7 +624,7 @@ Partial Public Class frmWoodlot
                     MapSelectedResultantdID = BitConverter.ToInt32(c, 0) - 1
                 End If
             End If
-            If MapSelectedResultantdID > 0 And MapSelectedResultantdID <= cResultant.GetUpperBound(0) Then
+            If MapSelectedResultantdID >= 0 And MapSelectedResultantdID <= cResultant.GetUpperBound(0) Then
                 lblResultant.Text = GetResultantName(MapSelectedResultantdID)
                 If z IsNot cResultant(MapSelectedResultantdID).cStand.cVRI Then
                     z = cResultant(MapSelectedResultantdID).cStand.cVRI

@@ -51,7 +51,13 @@ Partial Public Class frmWoodlot
     End Sub
 
     Private Sub tvwResultants_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles tvwResultants.KeyDown
-
+        ' As in the grid, Enter and Space do what a double-click does: toggle the polygon's
+        ' selection. The arrow keys move through the tree on their own.
+        Select Case e.KeyCode
+            Case Keys.Enter, Keys.Space
+                e.Handled = True
+                SelectCurrentNode()
+        End Select
     End Sub
     Private Sub ShowSelectedNode()
 

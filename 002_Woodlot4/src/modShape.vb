@@ -1697,7 +1697,9 @@ Friend Module modShape
                 End If
                 Call dbfToClassifier(shpID, resID)
                 If ImpShape = True Then
-                    Call CopyShapeToStand(shpID, cResultant(resID).cShape, True)
+                    ' The first row linked to a resultant replaces its shape; later rows of it add
+                    ' their pieces.
+                    Call CopyShapeToStand(shpID, cResultant(resID).cShape, curMap.cShape(shpID).cLinkRes.iRowID(0) <> shpID)
                     CalculateCentroid(cResultant(resID).cShape)
                     ' A GrossArea of -1 makes ConvertVRItoStand keep it instead of copying the VRI
                     ' database area.
