@@ -36,6 +36,14 @@ Public Module PolygonProbe
         Find(Of Button)(d, Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
     End Sub
 
+    ''' <summary>Exports a filter to the file with one button and imports it again with the other.</summary>
+    Friend Sub ExportImport(ByVal export As Button, ByVal import As Button, ByVal file As String)
+        Answer(Sub(m) OpenFile(m, file))
+        export.PerformClick()
+        Answer(Sub(m) OpenFile(m, file))
+        import.PerformClick()
+    End Sub
+
     ''' <summary>Types the text into an input box and presses OK.</summary>
     Friend Sub Reply(ByVal d As Form, ByVal text As String)
         Find(Of TextBox)(d, Function(t) True).Text = text
@@ -89,10 +97,12 @@ Public Module PolygonProbe
     End Sub
 
     ''' <summary>
-    ''' File > Import (shp) of stands.shp in tmp: setup may change the import dialog's options before
-    ''' Import is pressed; the dialog's findings and the summary box are printed.
+    ''' Writes stands.shp in tmp (see WriteStands) and imports it with File > Import (shp): setup may
+    ''' change the import dialog's options before Import is pressed; the dialog's findings are
+    ''' printed and the summary box closed.
     ''' </summary>
-    Friend Sub Import(ByVal f As frmWoodlot, ByVal tmp As String, Optional ByVal setup As Action(Of frmImport) = Nothing)
+    Friend Sub Import(ByVal f As frmWoodlot, ByVal tmp As String, Optional ByVal setup As Action(Of frmImport) = Nothing, Optional ByVal change As Action(Of Dictionary(Of String, String())) = Nothing)
+        WriteStands(tmp, change)
         Answer(Sub(d) OpenFile(d, tmp & "stands.shp"))
         Answer(Sub(d)
                    Dim fi As frmImport = DirectCast(d, frmImport)
@@ -134,7 +144,6 @@ Public Module PolygonProbe
     End Function
 
     Public Sub ImportShapes(ByVal f As frmWoodlot, ByVal tmp As String)
-        WriteStands(tmp)
         Import(f, tmp)
         Console.WriteLine("file=" & cProject.ImportFilename & " " & pathImport)
         Dump("res", eColumn.Mapsheet, eColumn.Polygon, eColumn.AreaGross, eColumn.AreaNet, CType(2001, eColumn), eColumn.SpCd1, eColumn.SpPt1, eColumn.SpCd2, eColumn.SiteIndex, eColumn.YearEstablished, eColumn.BEC)
@@ -163,26 +172,22 @@ Public Module PolygonProbe
 
     Public Sub ImportLinks(ByVal f As frmWoodlot, ByVal tmp As String)
         ' Both rows are pieces of polygon 11, of two owners.
-        WriteStands(tmp, Sub(v) v("POLY_ID") = {"11", "11"})
         Import(f, tmp, Sub(fi)
                            fi.chkLinkClass.Checked = False
                            Console.WriteLine("nolink=" & String.Join(",", fi.lstRows.Items.Cast(Of Object)))
                            fi.chkLinkClass.Checked = True
-                       End Sub)
+                       End Sub, Sub(v) v("POLY_ID") = {"11", "11"})
         Console.WriteLine("stands=" & cStand.Length & ":" & cStand(0).cResultants.Length)
         Dump("res", eColumn.Polygon, eColumn.AreaGross, CType(2001, eColumn))
     End Sub
 
     Public Sub Reimport(ByVal f As frmWoodlot, ByVal tmp As String)
-        WriteStands(tmp)
         Import(f, tmp)
-        WriteStands(tmp, Sub(v) v("SITE_INDEX") = {"19.0", "21.0"})
-        Import(f, tmp, Sub(fi) fi.optOverwrite.Checked = True)
+        Import(f, tmp, Sub(fi) fi.optOverwrite.Checked = True, Sub(v) v("SITE_INDEX") = {"19.0", "21.0"})
         Dump("res", eColumn.Polygon, eColumn.AreaGross, eColumn.SiteIndex)
     End Sub
 
     Public Sub MapView(ByVal f As frmWoodlot, ByVal tmp As String)
-        WriteStands(tmp)
         Import(f, tmp)
         f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Map
         For t As Integer = 0 To f.tslMapTheme.Items.Count - 1
@@ -226,7 +231,6 @@ Public Module PolygonProbe
     End Sub
 
     Public Sub PolygonView(ByVal f As frmWoodlot, ByVal tmp As String)
-        WriteStands(tmp)
         Import(f, tmp)
         f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Resultant
         Tree(f, "fmlb")
@@ -255,7 +259,6 @@ Public Module PolygonProbe
     End Sub
 
     Public Sub AttributeEdits(ByVal f As frmWoodlot, ByVal tmp As String)
-        WriteStands(tmp)
         Import(f, tmp)
         f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Resultant
         f.tvwResultants.SelectedNode = cResultant(0).node
@@ -278,7 +281,6 @@ Public Module PolygonProbe
     End Sub
 
     Public Sub ManagePolygons(ByVal f As frmWoodlot, ByVal tmp As String)
-        WriteStands(tmp)
         Import(f, tmp)
         f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Resultant
         f.tvwResultants.SelectedNode = cResultant(1).node
@@ -340,7 +342,6 @@ Public Module PolygonProbe
     End Sub
 
     Public Sub Selection(ByVal f As frmWoodlot, ByVal tmp As String)
-        WriteStands(tmp)
         Import(f, tmp)
         f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Resultant
         f.tvwResultants.SelectedNode = cResultant(0).node
@@ -371,7 +372,6 @@ Public Module PolygonProbe
     End Sub
 
     Public Sub Classifiers(ByVal f As frmWoodlot, ByVal tmp As String)
-        WriteStands(tmp)
         Import(f, tmp)
         f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Resultant
         f.tvwResultants.SelectedNode = cResultant(1).node
@@ -411,10 +411,16 @@ Public Module PolygonProbe
         EditClassifier(owner)
         f.tvwResultants.SelectedNode = cResultant(1).node
         Dump("del", CType(2001, eColumn))
+        ' The new classifier is deleted: out of the Group By list, its label marked.
+        Answer(Sub(d)
+                   DirectCast(d, frmClassifier).chkDelete.Checked = True
+                   DirectCast(d, frmClassifier).cmdOK.PerformClick()
+               End Sub)
+        EditClassifier(cClassifiers(2))
+        Console.WriteLine("deleted=" & cClassifiers(2).lbl.Text & "|" & String.Join(",", f.cmbClassifier.Items.Cast(Of Object)))
     End Sub
 
     Public Sub TabularView(ByVal f As frmWoodlot, ByVal tmp As String)
-        WriteStands(tmp)
         Import(f, tmp)
         f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Tabular
         ' A column filter of mapsheet, polygon, species 1 and owner, exported and imported again.
@@ -429,10 +435,7 @@ Public Module PolygonProbe
                    c.cmdAdd.PerformClick()
                    c.lstCols.SelectedIndex = 2
                    c.cmdRemove.PerformClick()
-                   Answer(Sub(m) OpenFile(m, tmp & "mine.wcf"))
-                   c.cmdExport.PerformClick()
-                   Answer(Sub(m) OpenFile(m, tmp & "mine.wcf"))
-                   c.cmdImport.PerformClick()
+                   ExportImport(c.cmdExport, c.cmdImport, tmp & "mine.wcf")
                    c.cmdOK.PerformClick()
                End Sub)
         Fire(f, "cmdColumnsEdit_Click")
@@ -452,10 +455,7 @@ Public Module PolygonProbe
                               r.cmdOK.PerformClick()
                           End Sub)
                    c.cmdFilterAdd.PerformClick()
-                   Answer(Sub(m) OpenFile(m, tmp & "old.wrf"))
-                   c.cmdExport.PerformClick()
-                   Answer(Sub(m) OpenFile(m, tmp & "old.wrf"))
-                   c.cmdImport.PerformClick()
+                   ExportImport(c.cmdExport, c.cmdImport, tmp & "old.wrf")
                    c.cmdOK.PerformClick()
                End Sub)
         Fire(f, "cmdRowsEdit_Click")
@@ -506,7 +506,6 @@ Public Module PolygonProbe
     End Sub
 
     Public Sub MessageLog(ByVal f As frmWoodlot, ByVal tmp As String)
-        WriteStands(tmp)
         Import(f, tmp)
         Fire(f, "lblStatus_Click")
         Dim m As frmMsg = Woodlot4.My.MyProject.Forms.frmMsg
@@ -644,6 +643,7 @@ Public Class PolygonTests
         Assert.Contains("res1=Jonas", out)
         Assert.Contains("del0=- none -", out)
         Assert.Contains("del1=Jonas", out)
+        Assert.Contains("deleted=Site: (deleted)|FMLB,Mapsheet,Owner name", out)
     End Sub
 
     <Fact>
