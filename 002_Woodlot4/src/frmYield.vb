@@ -135,9 +135,9 @@ Public Class frmYield
                 If curForest.Species(s) IsNot Nothing AndAlso curForest.Species(s).SpecVRI IsNot Nothing Then
                     Select Case cmbYieldType.SelectedIndex
                         Case Is = eYieldType.VDYP
-                            cSpecCont(s).spec.SelectedItem = curForest.Species(s).SpecVRI.cSpecVDYP
+                            cSpecCont(s).spec.SelectedItem = curForest.Species(s).SpecVRI
                         Case Is = eYieldType.TIPSY
-                            cSpecCont(s).spec.SelectedItem = curForest.Species(s).SpecVRI.cSpecTIPSY
+                            cSpecCont(s).spec.SelectedItem = curForest.Species(s).SpecVRI
                     End Select
                 End If
             Next

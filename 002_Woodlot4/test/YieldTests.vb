@@ -108,6 +108,8 @@ Public Module YieldProbe
                                       boxes(0).Text = "70" : boxes(1).Text = "30"
                                       frm.txtRefAge.Text = "60"
                                   Else
+                                      frm.cmbYieldType.SelectedIndex = eYieldType.VDYP
+                                      frm.cmbYieldType.SelectedIndex = eYieldType.TIPSY
                                       frm.txtDensity.Text = "1200"
                                       frm.txtOAF2.Text = "0.90"
                                   End If
@@ -122,7 +124,8 @@ Public Module YieldProbe
         Console.WriteLine("edited=" & (y IsNot old) & ":" & CInt(y.eStatus) & ":" & y.BECSIAGE & ":" & (y.cYldGrp.Row <> old.cYldGrp.Row) & ":" & (cStand(3).cExYield Is old))
         Console.WriteLine("percent=" & cStand(0).cExForest.Species(0).Percent & ":" & cStand(0).cExForest.Species(1).Percent)
         Dim fy As clsYield = cStand(0).cReForest(0).cYield
-        Console.WriteLine("future=" & fy.cYldGrp.Row & ":" & CInt(fy.eStatus) & ":" & (cStand(1).cReForest(0).cYield.cYldGrp Is fy.cYldGrp))
+        Console.WriteLine("future=" & fy.cYldGrp.Row & ":" & CInt(fy.eStatus) & ":" & (cStand(1).cReForest(0).cYield.cYldGrp Is fy.cYldGrp) & ":" &
+            String.Join(",", cStand(0).cReForest(0).cForest.Species.Select(Function(sp) If(sp.SpecVRI Is Nothing, "none", sp.SpecVRI.Code))))
         Console.WriteLine("todo=" & f.tsbYields.Text)
         ' Stand 3's existing forest made Custom, with no table imported yet, has no yield.
         f.tvwResultants.SelectedNode = cResultant(2).node
@@ -265,7 +268,8 @@ Public Class YieldEditing
     ''' <summary>
     ''' Saving the existing forest in frmYield with new species percents and reference age gives
     ''' the stand a new yield to calculate, while stand 4 keeps the yield it shared; saving the shared
-    ''' future forest with a new density and OAF2 gives both its stands new yields from that row.
+    ''' future forest with a new density and OAF2 (and its species kept through a change of type and
+    ''' back) gives both its stands new yields from that row.
     ''' </summary>
     <Fact>
     Public Sub AYieldSavedInTheEditorIsPreparedAgain()
@@ -273,7 +277,7 @@ Public Class YieldEditing
         Assert.Contains("dialog=frmYield", o)
         Assert.Contains("edited=True:0:CWH  28.0060:True:True", o)
         Assert.Contains("percent=70:30", o)
-        Assert.Contains("future=CP12.50.850.90     1200       0FD 100:0:True", o)
+        Assert.Contains("future=CP12.50.850.90     1200       0FD 100:0:True:FD", o)
         Assert.Contains("todo=Calculate Yields (5 to do)", o)
         Assert.Contains("custom=Custom:True", o)
     End Sub
