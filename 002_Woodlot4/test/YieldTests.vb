@@ -7,15 +7,15 @@ Imports Woodlot4.modWoodlot
 ''' <summary>
 ''' The yield jobs, run by RunProbe in the started program on a project imported from a CSV in
 ''' the program's own format: five coastal stands with existing VDYP yields and three future
-''' TIPSY forests (stands 1 and 2 share "FD plant"; stand 4 repeats stand 1's existing forest;
-''' "BL plant" has a species the batch program lacks; stand 5 has no site index). The stand-ins
-''' for VDYP and TIPSY compute the yields.
+''' TIPSY forests (stands 1 and 2 share "FD plant"; stand 2 is utilized as 3G, the others as the
+''' project's 2G; stand 4 repeats stand 1's existing forest; "BL plant" has a species the batch
+''' program lacks; stand 5 has no site index). The stand-ins for VDYP and TIPSY compute the yields.
 ''' </summary>
 Public Module YieldProbe
     Private ReadOnly Project() As String = {
-        "Mapsheet,Polygon,AreaGross,BEC,YearEstab,SiteIndex,YieldMeth,SpCd1,SpPt1,SpCd2,SpPt2,Closure,RefAge,Silvi,YieldName2",
+        "Mapsheet,Polygon,AreaGross,BEC,YearEstab,SiteIndex,YieldMeth,SpCd1,SpPt1,SpCd2,SpPt2,Closure,RefAge,Silvi,YieldName2,UtilizFile",
         "92J001,1,12.5,CWH,1960,28,VDYP,FD,80,HW,20,60,50,REFOREST,FD plant",
-        "92J001,2,8,CWH,1940,24,VDYP,HW,70,CW,30,70,50,REFOREST,FD plant",
+        "92J001,2,8,CWH,1940,24,VDYP,HW,70,CW,30,70,50,REFOREST,FD plant,3G",
         "92J001,3,5,CWH,1980,20,VDYP,CW,100,,,50,30,REFOREST,HW natural",
         "92J001,4,6,CWH,1960,28,VDYP,FD,80,HW,20,60,50,REFOREST,BL plant",
         "92J001,5,3,CWH,1990,0,VDYP,PL,100,,,40,50,CC-NoChange,",
@@ -88,6 +88,7 @@ Public Module YieldProbe
         ImportProject(f, tmp)
         CalculateYields(f)
         PrintYields()
+        Console.WriteLine("runs=" & String.Join(",", modVDYP.cVDYP.Select(Function(v) v.cUtil.Code & ":" & v.count)))
         ' Which stands share a yield group and a yield.
         Console.WriteLine("groups=" & cYldGrp.Length)
         Console.WriteLine("ex1is4=" & (cStand(0).cExYield Is cStand(3).cExYield))
@@ -225,16 +226,17 @@ Public Class YieldCalculation
     Private Shared ReadOnly Out As New Lazy(Of String)(Function() RunProbe("YieldProbe.Calculate"))
 
     ''' <summary>
-    ''' Calculate Yields runs VDYP (CreateVDYPcsv, the stand-in, ReadVDYPcsv and ReadVDYPerr) and
-    ''' TIPSY (CreateInputDat, the stand-in, LoadWGMFile and LoadTIPSYerr): each computed yield comes
-    ''' back with ages 0 to 300 and volume and height rising with age, and the two that can't be
-    ''' computed keep their error and stay to do.
+    ''' Calculate Yields runs VDYP once per utilization (CreateVDYPcsv, the stand-in, ReadVDYPcsv and
+    ''' ReadVDYPerr) and TIPSY (CreateInputDat, the stand-in, LoadWGMFile and LoadTIPSYerr): each
+    ''' computed yield comes back with ages 0 to 300 and volume and height rising with age, and the
+    ''' two that can't be computed keep their error and stay to do.
     ''' </summary>
     <Fact>
     Public Sub VdypAndTipsyYieldsComeBackCompleteThroughTheStandIns()
         Dim o As String = Out.Value
         Assert.Contains("before=Calculate Yields (9 to do)", o)
         Assert.Contains("after=Calculate Yields (2 to do)", o)
+        Assert.Contains("runs=3G:1,2G:3", o)
         Dim ylds = o.Split({vbLf}, StringSplitOptions.None).Where(Function(l) l.StartsWith("yield=")).Select(Function(l) l.Substring(6).Trim.Split("|"c)).ToArray
         Assert.Equal(4, ylds.Where(Function(y) y(0) = "VDYP").Count)
         Assert.Equal(4, ylds.Where(Function(y) y(0) = "TIPSY").Count)
