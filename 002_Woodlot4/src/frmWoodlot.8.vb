@@ -469,13 +469,11 @@ Partial Public Class frmWoodlot
         Dim iPos As Integer
         Dim sLOTPath As String
 
-        CloseProject()
-
         Dim ofd_LOT As New OpenFileDialog
         ofd_LOT.Filter = "Woodlot 3.2 (*.lot)|*.lot"
         ofd_LOT.Multiselect = False
         ofd_LOT.InitialDirectory = pathSave
-        If ofd_LOT.ShowDialog = DialogResult.OK Then
+        If ofd_LOT.ShowDialog = DialogResult.OK AndAlso CloseProject() Then
 
             ' Splits at the last backslash into file name and folder; the folder keeps its
             ' trailing backslash.

@@ -265,7 +265,7 @@ Module modCSV
                         Dim curTIPSYFor As clsForest
                         curVDYPFor = Nothing
                         curTIPSYFor = Nothing
-                        Select Case RawCol(ExistingMgntNum).Trim.ToUpper
+                        Select Case If(ExistingMgntNum = -1, "", RawCol(ExistingMgntNum)).Trim.ToUpper
                             Case "VDYP", "0", "V"
                                 AddForest(cResultant(ResultID).cStand.cExForest, cResultant(ResultID).cStand, 0)
                                 curVDYPFor = cResultant(ResultID).cStand.cExForest
@@ -283,7 +283,7 @@ Module modCSV
                         ' When the future model matches the existing one, the existing forest
                         ' serves both rotations. A separate rotation-1 forest under cReForest(0)
                         ' is created only when the two models differ.
-                        Select Case RawCol(FutureMgntNum).Trim.ToUpper
+                        Select Case If(FutureMgntNum = -1, "", RawCol(FutureMgntNum)).Trim.ToUpper
                             Case "VDYP", "0", "V"
                                 curVDYPFor = cResultant(ResultID).cStand.cExForest
                                 If Not curTIPSYFor Is Nothing Then
@@ -297,6 +297,9 @@ Module modCSV
                                     curTIPSYFor = cResultant(ResultID).cStand.cReForest(0).cForest
                                 End If
                         End Select
+                        ' A row without a management value still gets the harvest entry that SILVI and the
+                        ' check below use.
+                        If cResultant(ResultID).cStand.cReForest.GetUpperBound(0) = -1 Then ReDim cResultant(ResultID).cStand.cReForest(0) : cResultant(ResultID).cStand.cReForest(0) = New clsReForest
                         For iCol = 0 To LastCol
                             'import the columns.
                             If iCol <> NameColumn Then

@@ -176,7 +176,7 @@ Partial Module modFile
                             Exit For
                         End If
                     Next
-                Case itm = "OAF1" : .OAF2 = Convert.ToInt32(dta(0))
+                Case itm = "OAF1" : .OAF1 = Convert.ToInt32(dta(0))
                 Case itm = "OAF2"
                     ' "DWB" and sOldDWB are both stored as -2; any other text must be a whole
                     ' number or Convert.ToInt32 throws.

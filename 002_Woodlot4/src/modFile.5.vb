@@ -433,8 +433,8 @@ Partial Module modFile
             If Not dlgSaveFile.FileName.EndsWith(WLTextention) Then dlgSaveFile.FileName = dlgSaveFile.FileName & WLTextention
 
             Dim lastslash As Integer
-            lastslash = dlgSaveFile.FileName.LastIndexOf("\"c)
-            ' Splits at the last backslash, and Path keeps it: "D:\Plans\x.wlt" gives "x.wlt" and
+            lastslash = dlgSaveFile.FileName.LastIndexOf(Path.DirectorySeparatorChar)
+            ' Splits at the last separator, and Path keeps it: "D:\Plans\x.wlt" gives "x.wlt" and
             ' "D:\Plans\".
             cProject.SavedFilename = dlgSaveFile.FileName.Substring(lastslash + 1)
             cProject.Path = dlgSaveFile.FileName.Substring(0, lastslash + 1)

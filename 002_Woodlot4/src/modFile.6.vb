@@ -200,12 +200,11 @@ Retry:
                         Case eWLTsect.Project
                             LoadProject(line)
                         Case eWLTsect.Selected
-                            ' Values go through Double first, so "3.0" is accepted. Index 0 is
-                            ' never marked selected.
+                            ' Values go through Double first, so "3.0" is accepted.
                             If gIsNumeric(line) Then
                                 Dim tSel As Integer = Convert.ToInt32(Convert.ToDouble(line))
                                 If tSel > IsSelected.GetUpperBound(0) Then ReDim Preserve IsSelected(0 To tSel)
-                                If tSel > 0 And tSel <= IsSelected.GetUpperBound(0) Then IsSelected(tSel) = True
+                                If tSel >= 0 And tSel <= IsSelected.GetUpperBound(0) Then IsSelected(tSel) = True
                             End If
                         Case eWLTsect.OrderIdx
                             If gIsNumeric(line) Then

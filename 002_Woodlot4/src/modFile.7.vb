@@ -198,7 +198,7 @@ Partial Module modFile
               ElseIf StartOf = "*YieldErrors" Then
                 l += 1 'skip flag
                 Do Until lns(l).StartsWith("*")
-                  If lns(l).StartsWith("Warning:") Then
+                  If Not lns(l).StartsWith("Warning:") Then
                     ReDim Preserve .Errors(.Errors.GetUpperBound(0) + 1)
                     .Errors(.Errors.GetUpperBound(0)) = lns(l).Trim
                   Else

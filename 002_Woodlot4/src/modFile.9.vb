@@ -310,7 +310,7 @@ Partial Module modFile
             .SiteIndex = Convert.ToDouble(itm(15))
             .DatabaseArea = Convert.ToInt32(itm(16))
             .EstSiteIndex = Convert.ToDouble(itm(17))
-            If .EstSiteIndexRefSpec IsNot Nothing Then
+            If .EstSiteIndexRefSpec Is Nothing Then
                 For i = 0 To cSpecVRI.GetUpperBound(0)
                     If String.Compare(cSpecVRI(i).Code, itm(18), True) = 0 Then
                         .EstSiteIndexRefSpec = cSpecVRI(i)

@@ -23,7 +23,7 @@ Module modFuture
         For n = 0 To cResultant.GetUpperBound(0)
             If cResultant(n).Deleted = eDelete.none Then
                 For j = 0 To n - 1
-                    If String.Compare(cResultant(n).UniqueID, cResultant(n).UniqueID, True) = 0 Then Exit For
+                    If String.Compare(cResultant(n).UniqueID, cResultant(j).UniqueID, True) = 0 Then Exit For
                 Next
             End If
         Next
