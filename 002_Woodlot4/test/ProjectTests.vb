@@ -157,7 +157,7 @@ Public Module ProjectProbe
         Loop
         For Each g As clsYldGrp In cYldGrp
             For Each y As clsYield In g.cYield
-                Console.WriteLine("yield=" & g.YieldType.ToString & ":" & y.BECSIAGE & ":" & y.eStatus.ToString & ":" & (y.ModelVersion = If(g.YieldType = eYieldType.VDYP, VersionVDYP, VersionTIPSY)) & ":" & y.cSpecData.Length)
+                Console.WriteLine("yield=" & g.YieldType.ToString & ":" & y.BECSIAGE & ":" & (y.eStatus = modTIPSY.eStatus.Complete) & ":" & (y.ModelVersion = If(g.YieldType = eYieldType.VDYP, VersionVDYP, VersionTIPSY)) & ":" & y.cSpecData.Length)
             Next
         Next
         Console.WriteLine("todo=" & f.tsbYields.Text)
@@ -337,7 +337,7 @@ Public Class ProjectTests
                                                                        End Sub)
         Assert.Contains("dialog=Recalculate Outdated Yields", out)
         For Each y As String In {"VDYP:CWH  28.0050", "VDYP:CWH  24.0050", "VDYP:CWH  30.0050", "TIPSY:CWH  28.0050", "TIPSY:CWH  24.0050"}
-            Assert.Contains("yield=" & y & ":Complete:True:301", out)
+            Assert.Contains("yield=" & y & ":True:True:301", out)
         Next
         Assert.Contains("todo=Calculate Yields (0 to do)", out)
     End Sub
