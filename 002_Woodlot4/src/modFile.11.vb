@@ -544,7 +544,7 @@ Partial Module modFile
         ' cell. The last two stand for the two rotation columns written after the silviculture
         ' block.
         Dim StandLevel As String = ""
-        If cProject.UsingUniqueID <> eUnique.ResultantID Then StandLevel = StandLevel & delim
+        If cProject.UsingUniqueID = eUnique.UniqueID OrElse cProject.UsingUniqueID = eUnique.RowID Then StandLevel = StandLevel & delim
         If cProject.UsingSort Then StandLevel = StandLevel & delim
         For col As Integer = 0 To TitleBydefault.GetUpperBound(0)
             StandLevel = StandLevel & delim

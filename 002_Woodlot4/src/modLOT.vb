@@ -574,6 +574,8 @@ Module modLOT
 
                 With yc
                     .Header = "Imported from .LOT file"
+                    ' The table read here is kept, as a custom table is, and shown as calculated.
+                    .eStatus = eStatus.DoNotUpdate
 
                     Dim yearinc As Integer = Vmin
 
@@ -681,6 +683,7 @@ Module modLOT
             End If
             With Xvol
                 .Header = "Imported from WOODLOT"
+                .eStatus = eStatus.DoNotUpdate
                 Dim yearinc As Integer = Tmin
 
                 ' Tcnt is an upper bound: Tcnt + 1 rows starting at age Tmin and stepping by Tinc.

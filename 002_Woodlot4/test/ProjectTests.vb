@@ -259,7 +259,7 @@ Public Module ProjectProbe
     End Sub
 
     Private Function Table(ByVal y As clsYield) As String
-        Return String.Join(" ", y.cSpecData.Select(Function(d) d.Age & "/" & d.VolumeTotx10 & "/" & d.Heightx100 & "/" & String.Join(",", d.SpecVolx10)))
+        Return y.eStatus.ToString & " " & String.Join(" ", y.cSpecData.Select(Function(d) d.Age & "/" & d.VolumeTotx10 & "/" & d.Heightx100 & "/" & String.Join(",", d.SpecVolx10)))
     End Function
 
     Public Sub ImportLot(ByVal f As frmWoodlot, ByVal tmp As String)
@@ -350,8 +350,8 @@ Public Class ProjectTests
         Assert.Contains("stand=092B001 7:25000:1964:260:VDYP FD70 HW30:ClearcutNew:TIPSY FD100:Private", out)
         Assert.Contains("stand=092B001 8:40000:1989:180:TIPSY PL100:DontHarvest:-:Other", out)
         Assert.Contains("project=W1234:2004:85:95:1200:Coast:True", out)
-        Assert.Contains("vdyp=10/500/600/350,150,0,0,0,0 20/1000/1200/700,300,0,0,0,0 30/1500/1800/1050,450,0,0,0,0", out)
-        Assert.Contains("tipsy=10/300/500/300,0,0,0,0,0 20/600/1000/600,0,0,0,0,0", out)
+        Assert.Contains("vdyp=DoNotUpdate 10/500/600/350,150,0,0,0,0 20/1000/1200/700,300,0,0,0,0 30/1500/1800/1050,450,0,0,0,0", out)
+        Assert.Contains("tipsy=DoNotUpdate 10/300/500/300,0,0,0,0,0 20/600/1000/600,0,0,0,0,0", out)
     End Sub
 
     <Fact>
