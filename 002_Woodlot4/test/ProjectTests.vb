@@ -142,6 +142,7 @@ Public Module ProjectProbe
         f.tsmRecent.DropDownItems.Cast(Of ToolStripItem).First(Function(m) m.Text.EndsWith("plan.wlt")).PerformClick()
         Console.WriteLine("recent=" & cProject.SavedFilename & ":" & cResultant.Length)
     End Sub
+
     Public Sub OpenRecalculates(ByVal f As frmWoodlot, ByVal tmp As String)
         WriteStands(tmp & "stands.txt")
         Answer(tmp & "stands.txt", tmp & "plan.wlt", tmp & "plan.wlt")
@@ -174,6 +175,8 @@ Public Module ProjectProbe
         f.tsmSaveProjectDefault.PerformClick()
         f.txtTenure.Text = "W0099"
         f.cmbCoastInterior.SelectedIndex = 1
+        LoadClassifier({"*Group", "0", "Block", "North"})
+        cPriority(2).InUse = True
         f.tsmNew.PerformClick()
         With cProject
             Console.WriteLine("project=" & .Tenure & ":" & .UserName & ":" & .CoastInterior.ToString & ":" & .ProjectBaseYear & ":" & .DefaultBEC.code & ":" & .MinCutAge & ":" & .DefaultUtilizationFile.Code & ":" & f.txtTenure.Text & ":" & f.cmbUtilization.Items.Count)
@@ -190,6 +193,7 @@ Public Module ProjectProbe
         f.tsmExit.PerformClick()
         Console.WriteLine("closed=" & f.IsDisposed & ":" & rgkWoodlot.GetValue("ScreenLeft") & ":" & IO.File.Exists(tmp & "first.wlt"))
     End Sub
+
     ''' <summary>
     ''' Writes each value in the binary layout LoadLOT reads: Short, Integer, Single and Double as
     ''' themselves, a string as its characters, one byte each.
@@ -278,6 +282,7 @@ Public Module ProjectProbe
         Console.WriteLine("vdyp=" & Table(cStand(0).cExYield))
         Console.WriteLine("tipsy=" & Table(cStand(0).cReForest(0).cYield))
     End Sub
+
     Public Sub ImportWoodlot3Csv(ByVal f As frmWoodlot, ByVal tmp As String)
         IO.File.WriteAllLines(tmp & "w3.csv", {"Woodlot 3 export", "NAME,AREA,AGE,SILVI,FIZ,EXISTINGMGNT,FUTUREMGNT,VSITEINDEX,VS1,VP1,VS2,VP2,TS1,TP1,HAR1",
             """092B001 1"",3.5,45,C,B,VDYP,TIPSY,24,FD,60,HW,40,FD,100,70", """092B001 2 A"",1.2,1985,P,B,VDYP,VDYP,20,PL,100,,,,,90"})
@@ -306,7 +311,8 @@ Public Class ProjectTests
     <Fact>
     Public Sub NewProjectTakesTheSavedProjectDefaultsAndExitKeepsThePlacement()
         Dim out As String = RunProbe("ProjectProbe.NewProjectDefaults")
-        ' The changed project is saved first (Yes), then the new one shows the saved defaults.
+        ' The changed project is saved first (Yes), then the new one shows the saved defaults and
+        ' only the default classifiers and priorities.
         Assert.Contains("file=Save As:", out)
         Assert.Contains("project=W0042:Pat:Interior:2024:IDF:70:2G:W0042:2", out)
         Assert.Contains("species=VRI:24:7", out)
@@ -330,6 +336,7 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub OpeningRecalculatesOutdatedYieldsThroughTheStandIns()
+        ' The started program finds the stand-ins through these, as in the README's start command.
         Dim out As String = RunProbe("ProjectProbe.OpenRecalculates", Sub(tmp)
                                                                            Dim root As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../stubs")) & "/"
                                                                            Environment.SetEnvironmentVariable("WOODLOT_VDYP", root & "vdyp7console/bin/Debug/net48/")
