@@ -71,6 +71,8 @@ Partial Public Class frmWoodlot
         chkYieldGraph.Visible = (curResID <> -1)
         tooPolygon.Visible = (curScreen = eScreen.Resultant)
         tooMap.Visible = (curScreen = eScreen.Map)
+        ' The panel is kept tall enough for the lowest toolbar shown, which hidden ones may push down.
+        ToolStripContainer1.TopToolStripPanel.MinimumSize = New Size(0, (From t In New ToolStrip() {mnuMenu, tooMain, tooPolygon, tooMap} Where t.Visible Select t.Bottom).Max)
 
         tsbRenamePolygon.Enabled = (curResID <> -1)
         tsbPolygonSplit.Enabled = (curResID <> -1)
@@ -469,13 +471,11 @@ Partial Public Class frmWoodlot
         Dim iPos As Integer
         Dim sLOTPath As String
 
-        CloseProject()
-
         Dim ofd_LOT As New OpenFileDialog
         ofd_LOT.Filter = "Woodlot 3.2 (*.lot)|*.lot"
         ofd_LOT.Multiselect = False
         ofd_LOT.InitialDirectory = pathSave
-        If ofd_LOT.ShowDialog = DialogResult.OK Then
+        If ofd_LOT.ShowDialog = DialogResult.OK AndAlso CloseProject() Then
 
             ' Splits at the last backslash into file name and folder; the folder keeps its
             ' trailing backslash.
