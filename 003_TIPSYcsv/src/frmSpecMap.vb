@@ -101,6 +101,10 @@ Public Class frmSpecMap
                 Else
                     .FIZ = "~"
                 End If
+                .cSiteSpecies = fSpecMap.cmbSiteCurve.SelectedItem
+                .SiteCurve = .cSiteSpecies.code
+                .cSpeciesTIPSY = fSpecMap.cmbVolumeCurve.SelectedItem
+                .VolCurve = .cSpeciesTIPSY.code
                 CreateItem(lsvMapping.SelectedItems(0), smBTP.cSpecMap(index))
                 lsvMapping.Refresh()
             End If

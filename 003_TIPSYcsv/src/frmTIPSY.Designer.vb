@@ -263,6 +263,7 @@ Partial Class frmTIPSY
         Me.chkHeaderRow.AutoSize = True
         Me.chkHeaderRow.ForeColor = System.Drawing.SystemColors.ControlText
         Me.chkHeaderRow.Location = New System.Drawing.Point(12, 57)
+        Me.chkHeaderRow.Checked = True
         Me.chkHeaderRow.Name = "chkHeaderRow"
         Me.chkHeaderRow.Size = New System.Drawing.Size(89, 17)
         Me.chkHeaderRow.TabIndex = 25
@@ -277,7 +278,6 @@ Partial Class frmTIPSY
         Me.numHeader.Size = New System.Drawing.Size(59, 20)
         Me.numHeader.TabIndex = 23
         Me.numHeader.Value = New Decimal(New Integer() {1, 0, 0, 0})
-        Me.numHeader.Visible = False
         '
         'Label5
         '
@@ -296,7 +296,7 @@ Partial Class frmTIPSY
         Me.numStart.Name = "numStart"
         Me.numStart.Size = New System.Drawing.Size(59, 20)
         Me.numStart.TabIndex = 21
-        Me.numStart.Value = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.numStart.Value = New Decimal(New Integer() {2, 0, 0, 0})
         '
         'Label3
         '
@@ -362,7 +362,6 @@ Partial Class frmTIPSY
         Me.cmdFilesRemove.Size = New System.Drawing.Size(25, 24)
         Me.cmdFilesRemove.TabIndex = 35
         Me.cmdFilesRemove.UseVisualStyleBackColor = True
-        Me.cmdFilesRemove.Visible = False
         '
         'cmdFilesAdd
         '
@@ -466,7 +465,6 @@ Partial Class frmTIPSY
         Me.cmdColInRemove.Size = New System.Drawing.Size(25, 24)
         Me.cmdColInRemove.TabIndex = 35
         Me.cmdColInRemove.UseVisualStyleBackColor = True
-        Me.cmdColInRemove.Visible = False
         '
         'cmdColInAdd
         '
@@ -478,7 +476,6 @@ Partial Class frmTIPSY
         Me.cmdColInAdd.Size = New System.Drawing.Size(25, 24)
         Me.cmdColInAdd.TabIndex = 33
         Me.cmdColInAdd.UseVisualStyleBackColor = True
-        Me.cmdColInAdd.Visible = False
         '
         'cmdColInEdit
         '
@@ -490,7 +487,6 @@ Partial Class frmTIPSY
         Me.cmdColInEdit.Size = New System.Drawing.Size(25, 24)
         Me.cmdColInEdit.TabIndex = 34
         Me.cmdColInEdit.UseVisualStyleBackColor = True
-        Me.cmdColInEdit.Visible = False
         '
         'grpColumnEdit
         '

@@ -6,21 +6,38 @@ Public Class frmTIPSY
 
     Dim tmpBTP As clsBTP = Nothing
     Private Sub ParseCSV(ByVal lns() As String, ByVal cBTP As clsBTP)
-        Dim NumRows As Integer, i As Integer
+        ' Fixed-width lines have no header: their columns are the batch set-up's active ones.
+        ' Without a header row the first data row names the columns.
+        If eMode = enumMode.BTP Or eMode = enumMode.FIXED Then
+            ColumnsFromBTP(cBTP)
+        Else
+            Call ProcessHeader(lns(If(HeaderRow < 0, DataFirstRow, HeaderRow)))
+        End If
+
+        lstInput.Items.Clear()
+        lstInput.Items.AddRange(cCols)
+
+        ShowDataConvert(lns, cBTP)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the rows from DataFirstRow on in the fixed-width layout of the mapped columns, of
+    ''' which CreateOut needs one at least.
+    ''' </summary>
+    Private Sub ShowDataConvert(ByVal lns() As String, ByVal cBTP As clsBTP)
+        Dim NumRows As Integer
 
         ' This counts the data lines after the header. Example: 10 lines with DataFirstRow = 1
         ' give 9 rows.
         NumRows = lns.GetUpperBound(0) + 1 - DataFirstRow
 
-        Call ProcessHeader(lns(HeaderRow))
+        txtDataConvert.Text = ""
+        If Not Array.Exists(cCols, Function(c) c.cField IsNot Nothing) Then Exit Sub
 
         'create/resize all arrays
         Call ResetWords(NumRows) 'resize and clear all arrays
 
-        lstInput.Items.Clear()
-        lstInput.Items.AddRange(cCols)
-
-        Dim cols As clsRow() = ConvertToRows(lns, NumRows, cBTP, DataFirstRow, "", Nothing)
+        Dim cols As clsRow() = ConvertToRows(lns, lns.GetUpperBound(0), cBTP, DataFirstRow, "", Nothing)
 
         Dim strings As String() = CreateOut(cols)
 
@@ -352,6 +369,11 @@ Public Class frmTIPSY
             filename = filename.Substring(0, idx)
 
             Call CreateBTP(tBTP)
+            ' The species mapping is the project's, as edited in Species Mapping.
+            If tmpBTP IsNot Nothing Then
+                tBTP.cSpecMap = tmpBTP.cSpecMap
+                tBTP.num_conversions = tmpBTP.num_conversions
+            End If
             tBTP.batchFileName = filename & ".btp"
             tBTP.inputFileName = filename & ".dat"
             tBTP.outputFileName = filename & ".out"
@@ -363,10 +385,13 @@ Public Class frmTIPSY
             tBTP.tableformat = 2
 
 
-            Call ResetWords(cFiles(PreviewFileID).sLines.GetUpperBound(0))
-            ' This converts only the preview lines held in cFiles(PreviewFileID), starting at row
-            ' 1.
-            Dim cols As clsRow() = ConvertToRows(cFiles(PreviewFileID).sLines, cFiles(PreviewFileID).sLines.GetUpperBound(0), tBTP, 1, "", Nothing)
+            ' The preview holds at most MaxPreviewRows + 1 lines, so a file it did not reach the end
+            ' of is read whole. Rows start at DataFirstRow, and fixed-width input is cut at the
+            ' project's batch columns.
+            Dim lines As String() = cFiles(PreviewFileID).sLines
+            If Not cFiles(PreviewFileID).bComplete Then lines = System.IO.File.ReadAllLines(cFiles(PreviewFileID).Filename)
+            Call ResetWords(lines.GetUpperBound(0))
+            Dim cols As clsRow() = ConvertToRows(lines, lines.GetUpperBound(0), tmpBTP, DataFirstRow, "", Nothing)
             Dim lns As String() = CreateOut(cols)
 
             ' The .dat file is written before the project is saved, and the .out file gets
@@ -441,6 +466,9 @@ Public Class frmTIPSY
                 If Files.GetUpperBound(0) = 0 Then
                     Call LoadBTP(tmpBTP, Files(0))
                     lblBTP.Text = Files(0)
+                    ' Its input has no header row, and its data starts after SkipLines lines.
+                    chkHeaderRow.Checked = False
+                    numStart.Value = tmpBTP.SkipLines + 1
                     Dim cfile As New clsFile(Files(0))
                     Dim inputfile As String = tmpBTP.inputFileName
                     ' If the stored input path is gone, a file of the same name is tried in the
@@ -450,7 +478,7 @@ Public Class frmTIPSY
                         LoadInputFile(inputfile)
                     Else
                         'look in <btppath>\file.dat for input
-                        inputfile = cfile.sPath & "\" & inputfile.Substring(inputfile.LastIndexOf("\"c) + 1).Trim
+                        inputfile = cfile.sPath & "\" & inputfile.Substring(inputfile.LastIndexOfAny({"\"c, "/"c}) + 1).Trim
                         If System.IO.File.Exists(inputfile) = True Then
                             LoadInputFile(inputfile)
                         End If
@@ -589,6 +617,26 @@ Public Class frmTIPSY
 
         End If
 
+    End Sub
+
+    Private Sub cmdFilesRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFilesRemove.Click
+        If lstFiles.SelectedIndex = -1 Then Exit Sub
+        Dim files As New List(Of clsFile)(cFiles)
+        files.RemoveAt(lstFiles.SelectedIndex)
+        cFiles = files.ToArray
+        lstFiles.DataSource = cFiles
+        txtInputData.Text = ""
+
+        ' The preview is made anew from the files left: the TIP files' table, else the first file.
+        If cFiles.GetUpperBound(0) > -1 Then
+            If eMode = enumMode.TIP Then
+                Call TIPtoCSV()
+                txtInputData.Lines = cFiles(PreviewFileID).sLines
+            Else
+                PreviewFileID = 0
+                LoadPreview()
+            End If
+        End If
     End Sub
 
     Friend Sub TIPtoCSV()
@@ -743,7 +791,7 @@ Public Class frmTIPSY
         cFiles(PreviewFileID).bPreview = True
         ' The combined table for all TIP files is stored on cFiles(0) only. That entry becomes the
         ' preview with file count + 1 lines.
-        cFiles(PreviewFileID).sLines = sb.ToString.Split(New String() {ControlChars.NewLine}, StringSplitOptions.None)
+        cFiles(PreviewFileID).sLines = sb.ToString.Split(New String() {Environment.NewLine}, StringSplitOptions.None)
 
     End Sub
     Private Function GetFiles(ByVal sTitle As String, ByVal sFilter As String, Optional ByRef FilterIndex As Integer = 0, Optional ByVal multipeFiles As Boolean = True) As String()
@@ -814,8 +862,9 @@ Public Class frmTIPSY
 
 
         Select Case eMode
-            Case enumMode.TIP, enumMode.DELIMITED
+            Case enumMode.TIP, enumMode.DELIMITED, enumMode.BTP, enumMode.FIXED
                 If PreviewFileID <= cFiles.GetUpperBound(0) AndAlso cFiles(PreviewFileID).bPreview Then
+                    If tmpBTP Is Nothing Then CreateBTP(tmpBTP)
                     ParseCSV(cFiles(PreviewFileID).sLines, tmpBTP)
                     tabs.SelectedTab = tabInputColumns
                 End If
@@ -823,6 +872,99 @@ Public Class frmTIPSY
 
         End Select
 
+    End Sub
+
+''' <summary>
+    ''' The File Settings set the 1-based header line (none when unchecked) and first data line,
+    ''' and the delimiter, that Find Columns, Save BTP and the report read.
+    ''' </summary>
+    Private Sub chkHeaderRow_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkHeaderRow.CheckedChanged, numHeader.ValueChanged
+        numHeader.Visible = chkHeaderRow.Checked
+        HeaderRow = If(chkHeaderRow.Checked, CInt(numHeader.Value) - 1, -1)
+    End Sub
+
+    Private Sub numStart_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles numStart.ValueChanged
+        DataFirstRow = CInt(numStart.Value) - 1
+    End Sub
+
+    Private Sub cmbDelim_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbDelim.SelectedIndexChanged, txtDelimOther.TextChanged
+        Dim cDel As clsDelim = CType(cmbDelim.SelectedItem, clsDelim)
+        If cDel Is Nothing Then Exit Sub
+        ' Other takes the character typed beside it.
+        txtDelimOther.Visible = (cDel.eDelim = eDelim.Other)
+        Delimiter = If(cDel.eDelim = eDelim.Other, txtDelimOther.Text, cDel.cDelim)
+    End Sub
+
+    Dim ShowingColumn As Boolean = False
+    ''' <summary>
+    ''' Shows the chosen input column in grpColumnEdit: its name, whether it is imported, the batch
+    ''' field it fills and, for fixed-width input, where that field lies in the line. Changes there
+    ''' apply to the column as they are made.
+    ''' </summary>
+    Private Sub cmdColInEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdColInEdit.Click
+        If lstInput.SelectedIndex = -1 Then Exit Sub
+        If tmpBTP Is Nothing Then CreateBTP(tmpBTP)
+        If cmbType.Items.Count = 0 Then
+            For Each field In cBTPinField
+                If Not field.Hidden Then cmbType.Items.Add(CType(field.eBTP, eBTP))
+            Next
+        End If
+
+        ShowingColumn = True
+        With cCols(lstInput.SelectedIndex)
+            txtName.Text = .sName
+            chkProcess.Checked = .cField IsNot Nothing
+            cmbType.SelectedIndex = -1
+            If .cField IsNot Nothing AndAlso .cField.eBTP <= eBTPinput.CustFertType_8 Then
+                cmbType.SelectedItem = CType(.cField.eBTP, eBTP)
+                With tmpBTP.cBTPCols(.cField.eBTP)
+                    numFrom.Value = Math.Max(.start_col, 1S)
+                    numWidth.Value = Math.Max(.end_col - .start_col + 1, 1)
+                End With
+            End If
+        End With
+        ShowingColumn = False
+        grpColumnEdit.Visible = True
+    End Sub
+
+    Private Sub ColumnEdit_Changed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtName.TextChanged, chkProcess.CheckedChanged, cmbType.SelectedIndexChanged, numFrom.ValueChanged, numWidth.ValueChanged
+        If ShowingColumn Or lstInput.SelectedIndex = -1 Then Exit Sub
+        Dim col As clsColumn = cCols(lstInput.SelectedIndex)
+        Dim bFixed As Boolean = (eMode = enumMode.BTP Or eMode = enumMode.FIXED)
+        col.sName = txtName.Text
+        ' A fixed-width column's place is its batch column's, so the one it leaves is let go.
+        If bFixed AndAlso col.cField IsNot Nothing Then tmpBTP.cBTPCols(col.cField.eBTP).active = 0
+        If Not chkProcess.Checked Then
+            col.cField = Nothing
+            col.eTy = eType.none
+        ElseIf cmbType.SelectedItem IsNot Nothing Then
+            col.cField = cBTPinField(CInt(cmbType.SelectedItem))
+            col.eTy = FieldType(col.cField.eBTP)
+        End If
+        If bFixed AndAlso col.cField IsNot Nothing Then
+            With tmpBTP.cBTPCols(col.cField.eBTP)
+                .active = 1
+                .start_col = CShort(numFrom.Value)
+                .end_col = CShort(numFrom.Value + numWidth.Value - 1)
+            End With
+        End If
+        lstInput.Items(lstInput.SelectedIndex) = col
+        If PreviewFileID <= cFiles.GetUpperBound(0) Then ShowDataConvert(cFiles(PreviewFileID).sLines, tmpBTP)
+    End Sub
+
+    Private Sub cmdColInAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdColInAdd.Click
+        ' A new column follows the last one of the line; a fixed-width one is placed in grpColumnEdit.
+        ReDim Preserve cCols(cCols.GetUpperBound(0) + 1)
+        cCols(cCols.GetUpperBound(0)) = New clsColumn("Column " & cCols.Length.ToString)
+        lstInput.Items.Add(cCols(cCols.GetUpperBound(0)))
+        lstInput.SelectedIndex = cCols.GetUpperBound(0)
+        cmdColInEdit_Click(sender, e)
+    End Sub
+
+    Private Sub cmdColInRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdColInRemove.Click
+        ' The column keeps its place in the line but fills no batch field.
+        cmdColInEdit_Click(sender, e)
+        chkProcess.Checked = False
     End Sub
 
     Private Sub cmdTransposedReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdTransposedReport.Click

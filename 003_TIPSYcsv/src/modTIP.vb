@@ -587,9 +587,9 @@ Module modTIP
         ' only if every read before it succeeds.
         Dim br As System.IO.BinaryReader = New System.IO.BinaryReader(System.IO.File.Open(filename, IO.FileMode.Open, IO.FileAccess.Read))
 
-        ' Only the text after the last backslash is kept; a name with no backslash is kept whole,
-        ' and forward slashes are not split.
-        cTIP.sFilename = filename.Substring(filename.LastIndexOf("\"c) + 1)
+        ' Only the text after the last backslash or slash is kept; a name with neither is kept
+        ' whole.
+        cTIP.sFilename = filename.Substring(filename.LastIndexOfAny({"\"c, "/"c}) + 1)
         ' Every read below follows the exact byte order of the file, so fields cannot be reordered
         ' or skipped without moving all later data.
         cTIP.signature = br.ReadInt16

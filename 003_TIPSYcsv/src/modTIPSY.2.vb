@@ -26,6 +26,26 @@ Partial Module modTIPSY
             Return sName
         End Function
     End Class
+    ''' <summary>
+    ''' How a batch field's words are kept, as ProcessHeader keeps them: codes (species, FIZ,
+    ''' planted or natural, BEC zone) as a list of distinct words, all else per row.
+    ''' </summary>
+    Friend Function FieldType(ByVal field As eBTPinput) As modProcess.eType
+        Select Case field
+            Case eBTPinput.Species_1 To eBTPinput.Species_8, eBTPinput.FIZ, eBTPinput.PN, eBTPinput.BEC : Return modProcess.eType.list
+            Case Else : Return modProcess.eType.str
+        End Select
+    End Function
+    ''' <summary>
+    ''' Fixed-width input has no header row: its columns are the batch set-up's active columns.
+    ''' </summary>
+    Friend Sub ColumnsFromBTP(ByVal cBTP As modBTP.clsBTP)
+        Dim cols As New List(Of clsColumn)
+        For Each bc In cBTP.cBTPCols
+            If bc.active <> 0 Then cols.Add(New clsColumn(bc.eBTP.ToString) With {.cField = cBTPinField(bc.eBTP), .eTy = FieldType(bc.eBTP)})
+        Next
+        cCols = cols.ToArray
+    End Sub
     Public Class clsList
         Friend cWords() As clsWord = {}
         ''' <summary>

@@ -533,7 +533,19 @@ Module modTIPSY
                 iR += 1
                 cRows(iR) = New clsRow
                 Dim cWord(cCols.GetUpperBound(0)) As String
-                SplitCSV(lns(iL), cWord)
+                If eMode = enumMode.BTP Or eMode = enumMode.FIXED Then
+                    ' Fixed-width lines: each mapped column is cut at its batch column's 1-based
+                    ' start and end in cBTP.
+                    For iC As Integer = 0 To cCols.GetUpperBound(0)
+                        If cCols(iC).cField IsNot Nothing Then
+                            With cBTP.cBTPCols(cCols(iC).cField.eBTP)
+                                cWord(iC) = Mid(lns(iL), .start_col, .end_col - .start_col + 1).Trim
+                            End With
+                        End If
+                    Next iC
+                Else
+                    SplitCSV(lns(iL), cWord)
+                End If
                 If InputDelim <> "" AndAlso cPart IsNot Nothing Then
                     ' xInputColums is indexed by the source line number, not the row number. The
                     ' fields are rejoined without their CSV quoting.
@@ -564,8 +576,9 @@ Module modTIPSY
             Select Case cCols(iC).eTy
                 Case eType.str
                     For iRw As Integer = 0 To iR
-                        ' iLongestWord is only ever raised here, never lowered.
-                        If cCols(iC).iLongestWord < cCols(iC).sWords(iRw).Length Then cCols(iC).iLongestWord = cCols(iC).sWords(iRw).Length
+                        ' iLongestWord is only ever raised here, never lowered. A column a short
+                        ' line did not supply holds Nothing, which Len counts as 0.
+                        If cCols(iC).iLongestWord < Len(cCols(iC).sWords(iRw)) Then cCols(iC).iLongestWord = Len(cCols(iC).sWords(iRw))
                     Next iRw
                 Case eType.list
                     For iCl As Integer = 0 To cCols(iC).cList.cWords.GetUpperBound(0)
@@ -578,15 +591,16 @@ Module modTIPSY
     End Function
 
     ''' <summary>
-    ''' Splits one CSV line into wrd, which must already be sized to the most fields wanted. A
-    ''' doubled quote inside a quoted field yields one quote. Spaces right after a comma are
-    ''' skipped, but spaces before a comma are kept.
+    ''' Splits one line at the chosen Delimiter into wrd, which must already be sized to the most
+    ''' fields wanted. A doubled quote inside a quoted field yields one quote. Spaces right after
+    ''' a delimiter are skipped, but spaces before one are kept.
     ''' </summary>
     Friend Sub SplitCSV(lin As String, ByRef wrd() As String)
         '"Zone","Slope","Aspect","VRIKey",
         Dim i() As Char = lin.ToCharArray
         Dim Quoted As Boolean = False
         Dim w As Integer = 0
+        wrd(0) = ""
         For iC As Integer = 0 To i.GetUpperBound(0)
             Select Case i(iC)
                 Case """"c
@@ -601,12 +615,14 @@ Module modTIPSY
                         Else
                             Quoted = False
                         End If
+                    ElseIf iC = 0 Then
+                        Quoted = True
                     Else
                         wrd(w) &= """"
                     End If
-                Case ","c
+                Case CChar(Delimiter)
                     If Quoted Then
-                        wrd(w) &= ","
+                        wrd(w) &= i(iC)
                     Else
                         w += 1
                         ' Fields beyond the capacity of wrd are dropped, and wrd then keeps its
@@ -616,10 +632,9 @@ Module modTIPSY
                         While iC < i.GetUpperBound(0)
                             Select Case i(iC + 1)
                                 Case " "c : iC += 1
-                                ' A quote opens a quoted field only when it follows a comma, after
-                                ' any skipped spaces. Elsewhere outside quotes it is kept as a
-                                ' literal character (see below), including a quote at the very
-                                ' start of the line.
+                                ' A quote opens a quoted field when it follows a delimiter, after
+                                ' any skipped spaces, or starts the line. Elsewhere outside quotes
+                                ' it is kept as a literal character (see above).
                                 Case """"c : iC += 1 : Quoted = True : Exit While
                                 Case Else : Exit While
                             End Select

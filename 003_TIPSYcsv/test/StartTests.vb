@@ -34,6 +34,9 @@ Public Module StartedProgram
                     Dim sm = loaded.cSpecMap(m)
                     Console.WriteLine(String.Join(" ", sm.Code, sm.FIZ, sm.cSiteSpecies.code, sm.cSpeciesTIPSY.code, sm.cSiteSpecies Is saved.cSpecMap(m).cSiteSpecies))
                 Next
+            Case Else
+                Jobs.Drive(started, args(0), args(1))
+                started.Dispose()
         End Select
         Return 0
     End Function
