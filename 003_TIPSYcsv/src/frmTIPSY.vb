@@ -897,11 +897,11 @@ Public Class frmTIPSY
 
     Dim ShowingColumn As Boolean = False
     ''' <summary>
-    ''' Shows the chosen input column in grpColumnEdit: its name, whether it is imported, the batch
+    ''' Shows the input column chosen in lstInput in grpColumnEdit: its name, whether it is imported, the batch
     ''' field it fills and, for fixed-width input, where that field lies in the line. Changes there
     ''' apply to the column as they are made.
     ''' </summary>
-    Private Sub cmdColInEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdColInEdit.Click
+    Private Sub cmdColInEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdColInEdit.Click, lstInput.SelectedIndexChanged
         If lstInput.SelectedIndex = -1 Then Exit Sub
         If tmpBTP Is Nothing Then CreateBTP(tmpBTP)
         If cmbType.Items.Count = 0 Then
@@ -925,6 +925,7 @@ Public Class frmTIPSY
         End With
         ShowingColumn = False
         grpColumnEdit.Visible = True
+        grpColumnEdit.BringToFront()
     End Sub
 
     Private Sub ColumnEdit_Changed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtName.TextChanged, chkProcess.CheckedChanged, cmbType.SelectedIndexChanged, numFrom.ValueChanged, numWidth.ValueChanged
@@ -958,12 +959,10 @@ Public Class frmTIPSY
         cCols(cCols.GetUpperBound(0)) = New clsColumn("Column " & cCols.Length.ToString)
         lstInput.Items.Add(cCols(cCols.GetUpperBound(0)))
         lstInput.SelectedIndex = cCols.GetUpperBound(0)
-        cmdColInEdit_Click(sender, e)
     End Sub
 
     Private Sub cmdColInRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdColInRemove.Click
-        ' The column keeps its place in the line but fills no batch field.
-        cmdColInEdit_Click(sender, e)
+        ' The chosen column keeps its place in the line but fills no batch field.
         chkProcess.Checked = False
     End Sub
 

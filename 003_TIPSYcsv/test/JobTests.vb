@@ -84,11 +84,11 @@ Public Module Jobs
                     started.cmdNew.PerformClick()
                     Console.WriteLine(String.Join("|", eMode, started.cmdNew.Text, started.grpTemplate.Visible, String.Join(",", started.cmbDelim.Items.Cast(Of Object))))
                 Next
-                ' A batch file whose input lies in another (Windows) folder: the .dat of that name
+                ' A batch file whose input was moved from the folder it names: the .dat of that name
                 ' beside it is previewed, and Find Columns cuts it at the batch columns.
                 Dim btp As modBTP.clsBTP = Nothing
                 CreateBTP(btp)
-                btp.inputFileName = "C:\old place\stands.dat"
+                btp.inputFileName = "/old place/stands.dat"
                 btp.SkipLines = 1
                 For Each col As Integer() In {({modBTP.eBTP.TableNum, 1, 3}), ({modBTP.eBTP.Species_1, 5, 7}), ({modBTP.eBTP.SIndex_1, 9, 12})}
                     btp.cBTPCols(col(0)).active = 1
