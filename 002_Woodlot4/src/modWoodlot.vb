@@ -33,7 +33,7 @@ Module modWoodlot
     Friend rgkRecentFiles As Microsoft.Win32.RegistryKey
     Friend rgkColumnWidths As Microsoft.Win32.RegistryKey
 
-    ' Every folder ends with "\".
+    ' Every folder ends with a separator.
     Friend pathProg As String = ""
     Friend pathTemp As String = ""
     Friend pathSave As String = ""
@@ -61,7 +61,7 @@ Module modWoodlot
 
     Private Function EndSlash(ByVal path As String) As String
         If path.EndsWith("\") OrElse path.EndsWith("/") Then Return path
-        Return path & "\"
+        Return path & IO.Path.DirectorySeparatorChar
     End Function
 
     ''' <summary>
@@ -79,7 +79,7 @@ Module modWoodlot
     ''' </summary>
     Friend Sub SetPaths()
         pathProg = EndSlash(Application.StartupPath)
-        pathTemp = EndSlash(My.Computer.FileSystem.SpecialDirectories.Temp) & "Woodlot4\"
+        pathTemp = EndSlash(EndSlash(My.Computer.FileSystem.SpecialDirectories.Temp) & "Woodlot4")
         pathPlotsyTemp = EndSlash(My.Computer.FileSystem.SpecialDirectories.Temp) & "Plotsy\"
         pathMyDocWL = EndSlash(My.Computer.FileSystem.SpecialDirectories.MyDocuments) & "Woodlot4\"
         pathColFilter = pathMyDocWL & "Column Filters\"
@@ -409,8 +409,9 @@ Module modWoodlot
                 Return 0
         End Select
         If cForest.Imported OrElse (cForest.YieldType <> eYieldType.VDYP AndAlso cForest.YieldType <> eYieldType.TIPSY) Then
-            ' Imported and custom yields keep the table they were given.
-            If cForest.cYldGrp IsNot Nothing AndAlso cForest.cYldGrp.cYield.GetUpperBound(0) > -1 Then cYield = cForest.cYldGrp.cYield(0)
+            ' Imported and custom yields keep the table they were given, not one of another type.
+            If cForest.cYldGrp IsNot Nothing AndAlso cForest.cYldGrp.cYield.GetUpperBound(0) > -1 _
+                AndAlso (cForest.Imported OrElse cForest.cYldGrp.YieldType = cForest.YieldType) Then cYield = cForest.cYldGrp.cYield(0)
             If cYield IsNot Nothing Then cYield.tmpInUse = True
             Return 0
         End If

@@ -4,7 +4,7 @@ Option Explicit On
 
 Public Class frmTIPSY
 
-    Dim tmpBTP As clsBTP = Nothing
+    Friend tmpBTP As clsBTP = Nothing
     Private Sub ParseCSV(ByVal lns() As String, ByVal cBTP As clsBTP)
         ' Fixed-width lines have no header: their columns are the batch set-up's active ones.
         ' Without a header row the first data row names the columns.
@@ -321,7 +321,7 @@ Public Class frmTIPSY
                     ImportPartID = 0 'resets for next project
                     Call refreshParts()
                     Call ShowComplete()
-                    Exit Sub
+                    Exit While
                 End If
             End While
 

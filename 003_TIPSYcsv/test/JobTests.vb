@@ -78,7 +78,7 @@ End Class
 Public Module Jobs
     Friend Sub Drive(started As frmTIPSY, job As String, folder As String)
         Select Case job
-            Case "new"
+            Case "newproject"
                 For Each opt As Func(Of frmNew, RadioButton) In {Function(d As frmNew) d.optEmpty, Function(d As frmNew) d.optTIP, Function(d As frmNew) d.optDAT, Function(d As frmNew) d.optCSV}
                     Answers.Expect(Answers.NewProject(opt))
                     started.cmdNew.PerformClick()
@@ -102,7 +102,7 @@ Public Module Jobs
                 Console.WriteLine(String.Join("|", eMode, started.cmdNew.Text, started.lblBTP.Text = folder & "/stands.btp", started.txtInputData.Lines(1)))
                 started.cmdAuto.PerformClick()
                 Console.WriteLine(String.Join("|", started.txtDataConvert.Lines))
-            Case "tip"
+            Case "tipfiles"
                 Tip(folder & "/a.tip", 7, "FD", 25)
                 Tip(folder & "/b.tip", 8, "PL", 18)
                 Answers.Expect(Answers.NewProject(Function(d) d.optTIP), Answers.Choose(folder & "/a.tip"), Answers.Choose(folder & "/b.tip"))
@@ -153,14 +153,14 @@ Public Module Jobs
                     started.numWidth.Value = col(2)
                 Next
                 Console.WriteLine(String.Join("|", started.txtDataConvert.Lines))
-            Case "save", "mapping"
+            Case "save", "specmap"
                 IO.File.WriteAllLines(folder & "/stands.csv", {"row,s1,p1,lead_sp_si,fiz,density", "1,FD,100,25,C,1600", "2,PL,100,18,I,1200", "3,HW,100,21.5,C,900", "4,SW,100,16,I,1400"})
                 MaxPreviewRows = 2
                 Answers.Expect(Answers.NewProject(Function(d) d.optCSV), Answers.Choose(folder & "/stands.csv"))
                 started.cmdNew.PerformClick()
                 started.cmdFilesAdd.PerformClick()
                 started.cmdAuto.PerformClick()
-                If job = "mapping" Then
+                If job = "specmap" Then
                     ' Fd's curves become lodgepole pine's; a new code ZZ gets white spruce's.
                     Dim pick = Function(c As ComboBox, code As String) c.Items.Cast(Of Object).First(Function(i) i.ToString.StartsWith(code & " - "))
                     Answers.Expect(Sub(f)
@@ -190,18 +190,20 @@ Public Module Jobs
                 started.tsmSaveBTP.PerformClick()
                 Dim saved As modBTP.clsBTP = Nothing
                 modBTP.LoadBTP(saved, folder & "/run.btp")
-                If job = "mapping" Then
+                If job = "specmap" Then
                     For Each sm In saved.cSpecMap.Where(Function(m) m.Code = "FD" Or m.Code = "ZZ")
                         Console.WriteLine(String.Join(" ", sm.Code, sm.FIZ, sm.SiteCurve, sm.VolCurve))
                     Next
-                    Return
+                Else
+                    Console.WriteLine(IO.File.ReadAllText(folder & "/run.out"))
+                    ' Each .dat row cut at the saved batch columns.
+                    For Each ln In IO.File.ReadAllLines(folder & "/run.dat")
+                        Console.WriteLine(String.Join(" ", saved.cBTPCols.Where(Function(c) c.active = 1).Select(Function(c) c.Name & "=" & Mid(ln, c.start_col, c.end_col - c.start_col + 1).Trim)))
+                    Next
                 End If
-                Console.WriteLine(IO.File.ReadAllText(folder & "/run.out"))
-                ' Each .dat row cut at the saved batch columns.
-                For Each ln In IO.File.ReadAllLines(folder & "/run.dat")
-                    Console.WriteLine(String.Join(" ", saved.cBTPCols.Where(Function(c) c.active = 1).Select(Function(c) c.Name & "=" & Mid(ln, c.start_col, c.end_col - c.start_col + 1).Trim)))
-                Next
         End Select
+        ' Painted controls are let go while the display is there; Mono's finalizers fail without it.
+        started.Dispose()
     End Sub
 
     ''' <summary>
@@ -231,7 +233,7 @@ End Module
 Public Class JobTests
     <Fact>
     Public Sub NewProjectOfEachTypeAndABatchFileWithItsDat()
-        Dim lines() As String = Run("new")
+        Dim lines() As String = Run("newproject")
         Assert.Equal({"empty|empty|False|", "TIP|Interactive TIPSY project|False|",
                       "FIXED|Fixed Format Text Files(s)|True|Fixed Width",
                       "DELIMITED|Delimited Text File(s)|True|Tab Delimited,Comma Delimited,Space Delimited,Other Delimited",
@@ -242,7 +244,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub TipFilesAddedAndRemovedRemakeTheTable()
-        Dim lines() As String = Run("tip")
+        Dim lines() As String = Run("tipfiles")
         Assert.Equal({" filename, s1", " a.tip, FD", " b.tip, PL"}, lines(0).Split("|"c))
         Assert.Equal("1 a.tip P FD 100 25.00 0.00 I 0 0.00 0.00 RSI DCH AT 0.0", String.Join(" ", lines(1).Split("|"c)(0).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)))
         Assert.Equal("b.tip", lines(2))
@@ -276,7 +278,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub EditedSpeciesMappingReachesTheSavedBatchFile()
-        Dim lines() As String = Run("mapping")
+        Dim lines() As String = Run("specmap")
         Assert.StartsWith("interior lodgepole pine", lines(0))
         Assert.Contains("FD X PLI PLI", lines)
         Assert.Contains("ZZ C SW SW", lines)
