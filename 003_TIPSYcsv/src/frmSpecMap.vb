@@ -101,6 +101,7 @@ Public Class frmSpecMap
                 Else
                     .FIZ = "~"
                 End If
+                ' The chosen curves are kept, and their codes, which the batch file stores.
                 .cSiteSpecies = fSpecMap.cmbSiteCurve.SelectedItem
                 .SiteCurve = .cSiteSpecies.code
                 .cSpeciesTIPSY = fSpecMap.cmbVolumeCurve.SelectedItem

@@ -874,7 +874,7 @@ Public Class frmTIPSY
 
     End Sub
 
-''' <summary>
+    ''' <summary>
     ''' The File Settings set the 1-based header line (none when unchecked) and first data line,
     ''' and the delimiter, that Find Columns, Save BTP and the report read.
     ''' </summary>
@@ -897,9 +897,9 @@ Public Class frmTIPSY
 
     Dim ShowingColumn As Boolean = False
     ''' <summary>
-    ''' Shows the input column chosen in lstInput in grpColumnEdit: its name, whether it is imported, the batch
-    ''' field it fills and, for fixed-width input, where that field lies in the line. Changes there
-    ''' apply to the column as they are made.
+    ''' Shows the input column chosen in lstInput in grpColumnEdit: its name, whether it is
+    ''' imported, the batch field it fills and, for fixed-width input, where that field lies in the
+    ''' line. Changes there apply to the column as they are made.
     ''' </summary>
     Private Sub cmdColInEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdColInEdit.Click, lstInput.SelectedIndexChanged
         If lstInput.SelectedIndex = -1 Then Exit Sub
@@ -915,6 +915,7 @@ Public Class frmTIPSY
             txtName.Text = .sName
             chkProcess.Checked = .cField IsNot Nothing
             cmbType.SelectedIndex = -1
+            ' Pass-through columns have no batch column.
             If .cField IsNot Nothing AndAlso .cField.eBTP <= eBTPinput.CustFertType_8 Then
                 cmbType.SelectedItem = CType(.cField.eBTP, eBTP)
                 With tmpBTP.cBTPCols(.cField.eBTP)
