@@ -101,6 +101,11 @@ Public Class frmSpecMap
                 Else
                     .FIZ = "~"
                 End If
+                ' The chosen curves are kept, and their codes, which the batch file stores.
+                .cSiteSpecies = fSpecMap.cmbSiteCurve.SelectedItem
+                .SiteCurve = .cSiteSpecies.code
+                .cSpeciesTIPSY = fSpecMap.cmbVolumeCurve.SelectedItem
+                .VolCurve = .cSpeciesTIPSY.code
                 CreateItem(lsvMapping.SelectedItems(0), smBTP.cSpecMap(index))
                 lsvMapping.Refresh()
             End If

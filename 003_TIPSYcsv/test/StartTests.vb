@@ -34,6 +34,8 @@ Public Module StartedProgram
                     Dim sm = loaded.cSpecMap(m)
                     Console.WriteLine(String.Join(" ", sm.Code, sm.FIZ, sm.cSiteSpecies.code, sm.cSpeciesTIPSY.code, sm.cSiteSpecies Is saved.cSpecMap(m).cSiteSpecies))
                 Next
+            Case "newproject", "tipfiles", "columns", "fixed", "save", "specmap"
+                Jobs.Drive(started, args(0), args(1))
             Case Else
                 ReportJob.Drive(started, args(0), args(1))
         End Select
