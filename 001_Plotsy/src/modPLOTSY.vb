@@ -680,8 +680,8 @@ Module modPLOTSY
 #Region " Loads a datasource file to clsDataSource "
 
     Friend Function GetDataSource(fullpath As String, lstDS As ListBox, cMonitor As clsMonitor) As clsDataSource
-        ' The split happens at the last backslash, and Path keeps that trailing backslash.
-        Dim index As Integer = fullpath.LastIndexOf("\"c)
+        ' The split happens at the last backslash or slash, and Path keeps that trailing separator.
+        Dim index As Integer = fullpath.LastIndexOfAny({"\"c, "/"c})
         Dim File As String = fullpath.Substring(index + 1)
         Dim Path As String = fullpath.Substring(0, index + 1)
         Dim curDataSource As clsDataSource = Nothing
@@ -1051,34 +1051,34 @@ Module modPLOTSY
                 Return index
             End If
         Next
-        lf = ""
+        lf = Nothing
         fname = AppType & ".tcl"
 
         ' Search order is the data file's own folder, then pathTemp, pathUser and pathProg, and
         ' the first hit wins. Each folder is joined straight to the file name, so it must end with
-        ' a backslash.
-        If lf = "" Then
+        ' a separator. A data file with no folder part gives path "", which is the current folder.
+        If lf Is Nothing Then
             If System.IO.File.Exists(path & fname) Then
                 lf = path
             End If
         End If
-        If lf = "" Then
+        If lf Is Nothing Then
             If System.IO.File.Exists(pathTemp & fname) Then
                 lf = pathTemp
             End If
         End If
-        If lf = "" Then
+        If lf Is Nothing Then
             If System.IO.File.Exists(pathUser & fname) Then
                 lf = pathUser
             End If
         End If
-        If lf = "" Then
+        If lf Is Nothing Then
             If System.IO.File.Exists(pathProg & fname) Then
                 lf = pathProg
             End If
         End If
 
-        If lf = "" Then 'unable to find file
+        If lf Is Nothing Then 'unable to find file
             Return -1
         End If
 
@@ -2366,7 +2366,7 @@ Module modPLOTSY
             ' conversion reads it, so *Graph must come before *Series.
             .GraphType = eGraphType.RecordID
             ReDim .Axes(-1)
-            Dim index As Integer = fullPath.LastIndexOf("\"c)
+            Dim index As Integer = fullPath.LastIndexOfAny({"\"c, "/"c})
             Dim File As String = fullPath.Substring(index + 1)
             Dim Path As String = fullPath.Substring(0, index + 1)
             .FileName = File
