@@ -221,7 +221,7 @@ Partial Public Class frmPLOTSY
     Next i
 
     For Each R In lstDataSource.Items
-      R.cMonitor.tmpCount += 1
+      If R.cMonitor IsNot Nothing Then R.cMonitor.tmpCount += 1
     Next R
 
     tmpCount = 0
