@@ -2702,11 +2702,12 @@ Module modPLOTSY
                              errM, "Error Opening Graph", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
         LookupGraphIDs(Graph.GetUpperBound(0))
+        Return Graph.GetUpperBound(0)
     End Function
 
     Friend Function NewGraph(ByVal ViewColStr As String, ByVal curAppID As Integer) As Integer
         Dim ID As Integer
-        ' No graph is added when no AppType is given.
+        ' No graph is added when no AppType is given, and -1 is returned.
         If curAppID <> -1 Then
             ReDim Preserve Graph(Graph.GetUpperBound(0) + 1)
             ID = Graph.GetUpperBound(0)
@@ -2727,6 +2728,7 @@ Module modPLOTSY
             End With
             Return ID
         End If
+        Return -1
     End Function
 
 
