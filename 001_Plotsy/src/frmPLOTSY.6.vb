@@ -299,14 +299,15 @@ Partial Public Class frmPLOTSY
         extension = If(fullPath.LastIndexOf(".") >= 0, fullPath.Substring(fullPath.LastIndexOf(".")), "")
 
         ' A .gph file holds both the run data and a template. The template is read only when the
-        ' data source was created.
+        ' data source was created, and before the source is selected, so selecting it finds its
+        ' template instead of starting a new graph.
         If extension = ".gph" Then
             dataSource = GetDataSource(fullPath, lstDataSource, Nothing)
             LoadDataSource(dataSource)
-            lstDataSource.SelectedItem = dataSource
             If dataSource IsNot Nothing Then
                 graphtemplateID = LoadGraphTemplate(fullPath)
             End If
+            lstDataSource.SelectedItem = dataSource
 
         ElseIf extension = ".tdt" OrElse extension = ".rgm" Then
             dataSource = GetDataSource(fullPath, lstDataSource, Nothing)
