@@ -90,6 +90,7 @@ Partial Public Class frmPLOTSY
                     ' resizing them.
                     WrkPos.x += XOffset
                     WrkPos.y += YOffset
+                    WrkPos.ItemID = i
 
                     'get item type and copy to command line working variable.
                     Select Case .typ
