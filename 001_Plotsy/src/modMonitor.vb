@@ -21,7 +21,9 @@ Module modMonitor
             .BringToFront = True
             .LoadExisting = True
             .eAutoSelected = eSelectionMode.replaceSelection
-            .Folder = pathTemp
+            ' pathTemp is joined with backslashes, which a watcher on Linux takes as part of the
+            ' folder name, so they become the system's separator.
+            .Folder = pathTemp.Replace("\"c, IO.Path.DirectorySeparatorChar)
             .Filter = "*.tdt"
 
             .OnCreate = False
