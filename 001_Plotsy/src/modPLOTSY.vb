@@ -852,7 +852,14 @@ Module modPLOTSY
                         ' *AppType must come before *View, *ColID and *Data, because those use
                         ' AppTypeID, ColOrder and Data, which are sized here.
                         .AppTypeID = LoadColumns(.Path, s)
-                        ' -1 means no .tcl was found in any searched folder.
+                        ' -1 means no .tcl was found in any searched folder. A graph saved from
+                        ' imported data names its text template, which gives the AppType as in
+                        ' LoadGraphTemplate.
+                        If .AppTypeID < 0 Then
+                            For Each tTemplate As clsTextTemplate In cTextTemplates
+                                If String.Compare(tTemplate.TemplateName, s, True) = 0 Then .AppTypeID = GetAppType(tTemplate)
+                            Next
+                        End If
                         If .AppTypeID < 0 Then
                             MessageBox.Show("AppType file could not be found: " & s)
                         End If
