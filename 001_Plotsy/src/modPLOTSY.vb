@@ -1816,6 +1816,7 @@ Module modPLOTSY
                 If ThemeColID <> -1 Then 'used by BarSeries
                     .SeriesKind = eSeriesKind.Bar 'each theme is a different stacked bar
                     .NameWithFields = "[ThemeCol] = [ThemeStr]"
+                    .ThemeColName = AppInfo(AppTypeID).Col(.ThemeColID).name
                 Else
                     .SeriesKind = eSeriesKind.Cluster 'each series is a different cluster of bars
                     .NameWithFields = "[ColName]"
@@ -2018,9 +2019,9 @@ Module modPLOTSY
         End With
     End Sub
     Friend Function LookupColumnID(ByVal name As String, ByVal AppID As Integer) As Integer
-        ' First exact match ignoring case. A missing name returns 0, not -1, so entry 0 is the
-        ' fallback. The three lookups below follow the same rule.
-        Dim id As Integer = 0
+        ' First exact match ignoring case. A missing name returns -1, no column. The three style
+        ' lookups below return 0 instead, so style entry 0 is their fallback.
+        Dim id As Integer = -1
         For i As Integer = 0 To AppInfo(AppID).Col.GetUpperBound(0)
             If name = AppInfo(AppID).Col(i).name Then
                 id = i
