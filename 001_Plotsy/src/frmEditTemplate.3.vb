@@ -176,20 +176,15 @@ Partial Public Class frmEditTemplate
     End Sub
 
     ''' <summary>
-    ''' Series are listed grouped by SeriesKind 0, 1 and then 2, keeping their SerThm order within
-    ''' each group. A kind outside 0 to 2 is not listed. The theme group is hidden because the list
-    ''' selection is lost.
+    ''' Series are listed in SerThm order, since the drawing and the handlers index SerThm by list
+    ''' position. The theme group is hidden because the list selection is lost.
     ''' </summary>
     Private Sub RefreshSeries()
-        Dim i As Integer, j As Integer
+        Dim j As Integer
         lstSeries.Items.Clear()
-        For i = 0 To 2
-            For j = 0 To edtGraph.SerThm.GetUpperBound(0)
-                If edtGraph.SerThm(j).SeriesKind = i Then
-                    lstSeries.Items.Add(edtGraph.SerThm(j))
-                End If
-            Next j
-        Next i
+        For j = 0 To edtGraph.SerThm.GetUpperBound(0)
+            lstSeries.Items.Add(edtGraph.SerThm(j))
+        Next j
         grpSeriesTheme.Visible = False
     End Sub
 

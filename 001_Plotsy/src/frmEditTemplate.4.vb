@@ -254,6 +254,7 @@ Partial Public Class frmEditTemplate
         If grpSeriesTheme.Visible Then
             For i As Integer = 0 To lstSeries.SelectedIndices.Count - 1
                 edtGraph.SerThm(lstSeries.SelectedIndices(i)).YColID = cmbYPos.SelectedIndex
+                edtGraph.SerThm(lstSeries.SelectedIndices(i)).YColName = cmbYPos.Text
             Next
             RefreshPagesVisible(Editing:=True)
         End If
@@ -264,6 +265,7 @@ Partial Public Class frmEditTemplate
         If grpSeriesTheme.Visible Then
             For i As Integer = 0 To lstSeries.SelectedIndices.Count - 1
                 edtGraph.SerThm(lstSeries.SelectedIndices(i)).ThemeColID = cmbTheme.SelectedIndex
+                edtGraph.SerThm(lstSeries.SelectedIndices(i)).ThemeColName = cmbTheme.Text
             Next
             RefreshPagesVisible(Editing:=True)
         End If
