@@ -495,19 +495,19 @@ Partial Public Class frmPLOTSY
                         If clustSID(k) <> -1 Then
                             If curGraph.SerThm(clustSID(k)).YAxisID < 0 OrElse curGraph.SerThm(clustSID(k)).YAxisID + 1 > curGraph.Axes.GetUpperBound(0) Then
                                 Continue For
-                            ElseIf curGraph.Axes(curGraph.SerThm(clustSID(k)).YAxisID).calcScale = 0 Then
+                            ElseIf curGraph.Axes(curGraph.SerThm(clustSID(k)).YAxisID + 1).calcScale = 0 Then
                                 Continue For
-                            ElseIf curGraph.Axes(curGraph.SerThm(clustSID(k)).YAxisID).calcMax - curGraph.Axes(curGraph.SerThm(k).YAxisID).calcMin <= 0 Then
+                            ElseIf curGraph.Axes(curGraph.SerThm(clustSID(k)).YAxisID + 1).calcMax - curGraph.Axes(curGraph.SerThm(clustSID(k)).YAxisID + 1).calcMin <= 0 Then
                                 Continue For
                             End If
 
                         End If
 
-                        If curGraph.GraphType = eGraphType.BarSeries AndAlso barSID(j) <> -1 Then
+                        If curGraph.GraphType = eGraphType.BarSeries AndAlso barSID(j) <> -1 AndAlso clustSID(k) <> -1 Then
                             ' This is the screen y of value 0 on the series' Y axis, and bars grow
                             ' upward from it. Y axis index YAxisID + 1 is used, so series axis 0
                             ' maps to Axes(1).
-                            Dim maxy As Single = CL.drw.y + CL.drw.ht - CSng(curGraph.Axes(curGraph.SerThm(k).YAxisID + 1).calcScale * (0 - curGraph.Axes(curGraph.SerThm(k).YAxisID + 1).calcMin))
+                            Dim maxy As Single = CL.drw.y + CL.drw.ht - CSng(curGraph.Axes(curGraph.SerThm(clustSID(k)).YAxisID + 1).calcScale * (0 - curGraph.Axes(curGraph.SerThm(clustSID(k)).YAxisID + 1).calcMin))
                             Dim barColIdx As Integer = -1
                             ' This finds the first record whose theme column equals the numeric
                             ' ThemeString. A non-numeric ThemeString never matches, so no bar is
@@ -520,18 +520,18 @@ Partial Public Class frmPLOTSY
                                     End If
                                 End If
                             Next
-                            If barColIdx <> -1 And curGraph.SerThm(k).YColID <> -1 Then
+                            If barColIdx <> -1 And curGraph.SerThm(clustSID(k)).YColID <> -1 Then
                                 SetBrush(curGraph.SerThm(barSID(j)).ColorID, cmbOverlayMode.SelectedIndex, ds, brbar)
                                 SetPen(curGraph.SerThm(barSID(j)).ShapeOutColorID, -2, cmbOverlayMode.SelectedIndex, ds, penBarOutline)
 
                                 Dim x As Double = k
-                                Dim y As Double = CDbl(curDataSource(ds).Data(curGraph.SerThm(k).YColID, barColIdx))
+                                Dim y As Double = CDbl(curDataSource(ds).Data(curGraph.SerThm(clustSID(k)).YColID, barColIdx))
 
                                 Dim recBars As New RectangleF()
                                 ' The 0.1 slot offset leaves 10% of the slot empty on the left.
                                 ' Together with the 80% bar width, this centres the group.
                                 recBars.X = CL.drw.x + CSng(curGraph.Axes(0).calcScale * (x - curGraph.Axes(0).calcMin) + curGraph.Axes(0).calcScale * 0.1)
-                                recBars.Height = CSng(curGraph.Axes(curGraph.SerThm(k).YAxisID + 1).calcScale * y)
+                                recBars.Height = CSng(curGraph.Axes(curGraph.SerThm(clustSID(k)).YAxisID + 1).calcScale * y)
                                 recBars.Y = maxy - recBars.Height
                                 recBars.Width = cSeriesWd
                                 recBars.X = recBars.X + (k * curDataSource.GetLength(0) + j * recBars.Width)
