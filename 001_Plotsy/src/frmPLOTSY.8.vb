@@ -195,8 +195,11 @@ Partial Public Class frmPLOTSY
 
             strFilename = System.IO.Path.GetFileName(dlgSave.FileName)
             strFilepath = System.IO.Path.GetFullPath(dlgSave.FileName)
-            strFilepath = strFilepath.Substring(0, strFilepath.Length - strFilename.Length - 4)
+            strFilepath = strFilepath.Substring(0, strFilepath.Length - strFilename.Length)
 
+            ' The graph takes the chosen file's name without its extension, as SaveAsGraphTemplate
+            ' does, so the saved Name line matches the file.
+            Graph(glbGraphID).Name = strFilename.Substring(0, strFilename.Length - 4)
             Graph(glbGraphID).FileName = strFilename
             Graph(glbGraphID).Path = strFilepath
 
