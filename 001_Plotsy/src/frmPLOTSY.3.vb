@@ -55,9 +55,13 @@ Partial Public Class frmPLOTSY
                         ' Only the item loaded last is kept, so after a multi-file open only that
                         ' graph is redrawn.
                         iItmID = LoadGraphTemplate(PathName)
+                        ' Selected after its template is loaded, as LoadFile does, so the graph
+                        ' drawn is this file's.
+                        lstDataSource.SelectedItem = oDataSource
                     Case 2
                         oDataSource = GetDataSource(PathName, lstDataSource, Nothing)
                         LoadDataSource(oDataSource)
+                        lstDataSource.SelectedItem = oDataSource
                     Case 3
                         iItmID = LoadGraphTemplate(PathName)
                 End Select

@@ -522,7 +522,6 @@ Partial Public Class frmPLOTSY
 
   Private Sub RecentFile(ByVal sender As Object, ByVal e As System.EventArgs)
     Dim tmpFile As String
-    Dim tmpDS As clsDataSource
     If sender.ToString.EndsWith(".gph") = True Then
       ' Menu text is "n path" with a single digit n (1 to 9), so Substring(2) removes the digit
       ' and the space.
@@ -530,11 +529,8 @@ Partial Public Class frmPLOTSY
       If IO.File.Exists(tmpFile) = False Then
         MessageBox.Show("File not found: " & tmpFile)
       Else
-        tmpDS = GetDataSource(tmpFile, lstDataSource, Nothing)
-        LoadDataSource(tmpDS)
-        If tmpDS IsNot Nothing Then
-          tmpDS.curGraphTemplateID = LoadGraphTemplate(tmpFile)
-        End If
+        ' Opened as a dropped .gph is, so its source is selected and its graph drawn.
+        LoadFile(tmpFile)
       End If
     End If
   End Sub
