@@ -247,7 +247,7 @@ Public Class frmStyle
         dlg.txtname.Text = LineStyle(lstLineStyles.SelectedIndex).name
         If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
             LineStyle(lstLineStyles.SelectedIndex).LineTypeID = dlg.cmbLineStyle.SelectedIndex
-            LineStyle(lstLineStyles.SelectedIndex).LineTypename = dlg.cmbLineStyle.SelectedText
+            LineStyle(lstLineStyles.SelectedIndex).LineTypename = dlg.cmbLineStyle.Text
             ' This reverses the divide by 1000 above, so the stored value stays in thousandths.
             LineStyle(lstLineStyles.SelectedIndex).Thickness = dlg.numThickness.Value * 1000
             LineStyle(lstLineStyles.SelectedIndex).name = dlg.txtname.Text
