@@ -86,6 +86,7 @@ Public Class OpenAndDrawTests
 
             f.tsmViewDataSource.PerformClick()
             Dim view = Application.OpenForms.OfType(Of frmData).Single
+            Assert.True(view.MenuStrip1.Visible AndAlso view.MenuStrip1.Bottom <= view.ToolStripContainer1.Top)
             Assert.Equal({"Age (yr)", "Volume (m³/ha)", "Height (m)", "Species"}, view.grdData.Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.HeaderText))
             Assert.Equal(6, view.grdData.Rows.Count)
             Assert.Equal("--", view.grdData.Rows(4).Cells(1).Value)
