@@ -82,9 +82,8 @@ Public Class OpenAndDrawRuleTests
         File.WriteAllText(layout, String.Join(vbCrLf, "*Graph", "X" & vbTab & "near" & vbTab & "500" & vbTab & "7800", "Y" & vbTab & "near" & vbTab & "500" & vbTab & "7500",
                                               "*Legend", "X" & vbTab & "near" & vbTab & "8500" & vbTab & "2000", "Y" & vbTab & "near" & vbTab & "500" & vbTab & "7500",
                                               "*Border", "X" & vbTab & "mid" & vbTab & "250" & vbTab & "-250", "Y" & vbTab & "mid" & vbTab & "250" & vbTab & "-250", "Colour" & vbTab & "Line2", "LineStyle" & vbTab & "Line1"))
-        Dim f = StartPlotsy()
+        Dim f = ShowPlots(folder, "Stand-plot1.tdt")
         Try
-            DropFiles(f, Path.Combine(folder, "Stand.grt"), Path.Combine(folder, "Stand-plot1.tdt"))
             f.cmbLayout.SelectedIndex = f.cmbLayout.FindStringExact("BorderLast")
             Dim top = pc(0).bt.Clone(New Rectangle(0, CInt(250 / CL.scale) - 1, pc(0).Width, 3), pc(0).bt.PixelFormat)
             Assert.True(CountPixels(top, Color.Red) > pc(0).Width \ 2)
@@ -126,9 +125,8 @@ Public Class OpenAndDrawRuleTests
     <Fact>
     Public Sub BarGraphDrawsEachClusterFromItsOwnSeries()
         Dim folder = NewFolder("Stand.tcl", "Stand-plot1.tdt", "Stand.grt")
-        Dim f = StartPlotsy()
+        Dim f = ShowPlots(folder, "Stand-plot1.tdt")
         Try
-            DropFiles(f, Path.Combine(folder, "Stand.grt"), Path.Combine(folder, "Stand-plot1.tdt"))
             Dim g = Graph(glbGraphID)
             g.GraphType = eGraphType.BarSeries
             g.defThemeColID = 0

@@ -19,9 +19,8 @@ Public Class OpenAndDrawTests
     <Fact>
     Public Sub DroppedTemplateAndDataSourceDrawTheGraph()
         Dim folder = NewFolder("Stand.tcl", "Stand-plot1.tdt", "Stand-plot2.tdt", "Stand.grt")
-        Dim f = StartPlotsy()
+        Dim f = ShowPlots(folder, "Stand-plot1.tdt")
         Try
-            DropFiles(f, Path.Combine(folder, "Stand.grt"), Path.Combine(folder, "Stand-plot1.tdt"))
 
             Dim g = Graph(glbGraphID)
             Assert.Equal("Volume and height", g.Name)
@@ -50,9 +49,8 @@ Public Class OpenAndDrawTests
     <Fact>
     Public Sub GraphWrittenIntoTheWatchedTempFolderIsDrawn()
         Dim folder = NewFolder("Stand.tcl", "Stand-plot1.tdt", "Stand.grt", "Stand-handover.tdt")
-        Dim f = StartPlotsy()
+        Dim f = ShowPlots(folder, "Stand-plot1.tdt")
         Try
-            DropFiles(f, Path.Combine(folder, "Stand.grt"), Path.Combine(folder, "Stand-plot1.tdt"))
             AddTempMonitor()
             Call_(f, "UpdateMonitoring")
 
@@ -80,9 +78,8 @@ Public Class OpenAndDrawTests
     <Fact>
     Public Sub DataSourceIsViewedRenamedAndDeleted()
         Dim folder = NewFolder("Stand.tcl", "Stand-plot1.tdt", "Stand.grt")
-        Dim f = StartPlotsy()
+        Dim f = ShowPlots(folder, "Stand-plot1.tdt")
         Try
-            DropFiles(f, Path.Combine(folder, "Stand.grt"), Path.Combine(folder, "Stand-plot1.tdt"))
 
             f.tsmViewDataSource.PerformClick()
             Dim view = Application.OpenForms.OfType(Of frmData).Single
@@ -175,10 +172,9 @@ Public Class OpenAndDrawTests
     Public Sub SavedGraphOpensFromRecentFilesAndDrawsTheSame()
         Dim folder = NewFolder("Stand.tcl", "Stand-plot1.tdt", "Stand.grt")
         Dim saved = Path.Combine(folder, "saved.gph")
-        Dim f = StartPlotsy()
+        Dim f = ShowPlots(folder, "Stand-plot1.tdt")
         Dim before As Bitmap
         Try
-            DropFiles(f, Path.Combine(folder, "Stand.grt"), Path.Combine(folder, "Stand-plot1.tdt"))
             before = PlotArea()
             Answer(FileDialogAnswer(saved))
             f.tsmSaveGraph.PerformClick()
@@ -216,11 +212,8 @@ Public Class OpenAndDrawTests
     <Fact>
     Public Sub DisplayModesPagesAndSavedScreenLayout()
         Dim folder = NewFolder("Stand.tcl", "Stand-plot1.tdt", "Stand-plot2.tdt", "Stand.grt")
-        Dim f = StartPlotsy()
+        Dim f = ShowPlots(folder, "Stand-plot1.tdt", "Stand-plot2.tdt")
         Try
-            DropFiles(f, Path.Combine(folder, "Stand.grt"), Path.Combine(folder, "Stand-plot1.tdt"), Path.Combine(folder, "Stand-plot2.tdt"))
-            f.lstDataSource.SetSelected(0, True)
-            f.lstDataSource.SetSelected(1, True)
             Assert.Equal("{Multiple Data Sources} - Plotsy", f.Text)
             Assert.True(f.sclPage.Enabled)
             Dim page1 = PlotArea()
@@ -272,11 +265,8 @@ Public Class OpenAndDrawTests
     <Fact>
     Public Sub PrintGivesAPagePerSourceAndGraphIsCopiedAndExported()
         Dim folder = NewFolder("Stand.tcl", "Stand-plot1.tdt", "Stand-plot2.tdt", "Stand.grt")
-        Dim f = StartPlotsy()
+        Dim f = ShowPlots(folder, "Stand-plot1.tdt", "Stand-plot2.tdt")
         Try
-            DropFiles(f, Path.Combine(folder, "Stand.grt"), Path.Combine(folder, "Stand-plot1.tdt"), Path.Combine(folder, "Stand-plot2.tdt"))
-            f.lstDataSource.SetSelected(0, True)
-            f.lstDataSource.SetSelected(1, True)
 
             Clipboard.Clear()
             f.tsmCopy.PerformClick()

@@ -51,6 +51,16 @@ Friend Module PlotsyTestKit
         Return f
     End Function
 
+    ''' <summary>Starts the main form and drops the folder's Stand.grt and these plots on it, all selected.</summary>
+    Friend Function ShowPlots(folder As String, ParamArray plots() As String) As frmPLOTSY
+        Dim f = StartPlotsy()
+        DropFiles(f, {"Stand.grt"}.Concat(plots).Select(Function(p) Path.Combine(folder, p)).ToArray)
+        For i = 0 To f.lstDataSource.Items.Count - 1
+            f.lstDataSource.SetSelected(i, True)
+        Next
+        Return f
+    End Function
+
     Friend Sub ClosePlotsy(f As frmPLOTSY)
         For Each m In cMonitor
             If m.fsw IsNot Nothing Then m.fsw.EnableRaisingEvents = False
