@@ -680,8 +680,8 @@ Module modPLOTSY
 #Region " Loads a datasource file to clsDataSource "
 
     Friend Function GetDataSource(fullpath As String, lstDS As ListBox, cMonitor As clsMonitor) As clsDataSource
-        ' The split happens at the last backslash, and Path keeps that trailing backslash.
-        Dim index As Integer = fullpath.LastIndexOf("\"c)
+        ' The split happens at the last backslash or slash, and Path keeps that trailing separator.
+        Dim index As Integer = fullpath.LastIndexOfAny({"\"c, "/"c})
         Dim File As String = fullpath.Substring(index + 1)
         Dim Path As String = fullpath.Substring(0, index + 1)
         Dim curDataSource As clsDataSource = Nothing
@@ -852,7 +852,14 @@ Module modPLOTSY
                         ' *AppType must come before *View, *ColID and *Data, because those use
                         ' AppTypeID, ColOrder and Data, which are sized here.
                         .AppTypeID = LoadColumns(.Path, s)
-                        ' -1 means no .tcl was found in any searched folder.
+                        ' -1 means no .tcl was found in any searched folder. A graph saved from
+                        ' imported data names its text template, which gives the AppType as in
+                        ' LoadGraphTemplate.
+                        If .AppTypeID < 0 Then
+                            For Each tTemplate As clsTextTemplate In cTextTemplates
+                                If String.Compare(tTemplate.TemplateName, s, True) = 0 Then .AppTypeID = GetAppType(tTemplate)
+                            Next
+                        End If
                         If .AppTypeID < 0 Then
                             MessageBox.Show("AppType file could not be found: " & s)
                         End If
@@ -1051,34 +1058,34 @@ Module modPLOTSY
                 Return index
             End If
         Next
-        lf = ""
+        lf = Nothing
         fname = AppType & ".tcl"
 
         ' Search order is the data file's own folder, then pathTemp, pathUser and pathProg, and
         ' the first hit wins. Each folder is joined straight to the file name, so it must end with
-        ' a backslash.
-        If lf = "" Then
+        ' a separator. A data file with no folder part gives path "", which is the current folder.
+        If lf Is Nothing Then
             If System.IO.File.Exists(path & fname) Then
                 lf = path
             End If
         End If
-        If lf = "" Then
+        If lf Is Nothing Then
             If System.IO.File.Exists(pathTemp & fname) Then
                 lf = pathTemp
             End If
         End If
-        If lf = "" Then
+        If lf Is Nothing Then
             If System.IO.File.Exists(pathUser & fname) Then
                 lf = pathUser
             End If
         End If
-        If lf = "" Then
+        If lf Is Nothing Then
             If System.IO.File.Exists(pathProg & fname) Then
                 lf = pathProg
             End If
         End If
 
-        If lf = "" Then 'unable to find file
+        If lf Is Nothing Then 'unable to find file
             Return -1
         End If
 
@@ -1809,6 +1816,7 @@ Module modPLOTSY
                 If ThemeColID <> -1 Then 'used by BarSeries
                     .SeriesKind = eSeriesKind.Bar 'each theme is a different stacked bar
                     .NameWithFields = "[ThemeCol] = [ThemeStr]"
+                    .ThemeColName = AppInfo(AppTypeID).Col(.ThemeColID).name
                 Else
                     .SeriesKind = eSeriesKind.Cluster 'each series is a different cluster of bars
                     .NameWithFields = "[ColName]"
@@ -2011,9 +2019,9 @@ Module modPLOTSY
         End With
     End Sub
     Friend Function LookupColumnID(ByVal name As String, ByVal AppID As Integer) As Integer
-        ' First exact match ignoring case. A missing name returns 0, not -1, so entry 0 is the
-        ' fallback. The three lookups below follow the same rule.
-        Dim id As Integer = 0
+        ' First exact match ignoring case. A missing name returns -1, no column. The three style
+        ' lookups below return 0 instead, so style entry 0 is their fallback.
+        Dim id As Integer = -1
         For i As Integer = 0 To AppInfo(AppID).Col.GetUpperBound(0)
             If name = AppInfo(AppID).Col(i).name Then
                 id = i
@@ -2366,7 +2374,7 @@ Module modPLOTSY
             ' conversion reads it, so *Graph must come before *Series.
             .GraphType = eGraphType.RecordID
             ReDim .Axes(-1)
-            Dim index As Integer = fullPath.LastIndexOf("\"c)
+            Dim index As Integer = fullPath.LastIndexOfAny({"\"c, "/"c})
             Dim File As String = fullPath.Substring(index + 1)
             Dim Path As String = fullPath.Substring(0, index + 1)
             .FileName = File
@@ -2702,11 +2710,12 @@ Module modPLOTSY
                              errM, "Error Opening Graph", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
         LookupGraphIDs(Graph.GetUpperBound(0))
+        Return Graph.GetUpperBound(0)
     End Function
 
     Friend Function NewGraph(ByVal ViewColStr As String, ByVal curAppID As Integer) As Integer
         Dim ID As Integer
-        ' No graph is added when no AppType is given.
+        ' No graph is added when no AppType is given, and -1 is returned.
         If curAppID <> -1 Then
             ReDim Preserve Graph(Graph.GetUpperBound(0) + 1)
             ID = Graph.GetUpperBound(0)
@@ -2727,6 +2736,7 @@ Module modPLOTSY
             End With
             Return ID
         End If
+        Return -1
     End Function
 
 
