@@ -256,9 +256,14 @@ Public Class frmBySpecies
         SaveBySpeciesSettings()
         '---determine max rows per process
         Dim maxRowsInProc As Int32 = cBySpecies.iRowsPerProcess
-        'the project's batch set-up, with the species mapping the user edited
-        Dim tmpBTP As clsBTP = frmTIPSY.tmpBTP
-        If tmpBTP Is Nothing Then CreateBTP(tmpBTP) 'creates BTP Utility Object
+        'a batch set-up for the part files, with the species mapping the user edited; the
+        'project's own set-up keeps its input columns, by which MakePart cuts the input lines
+        Dim tmpBTP As clsBTP = Nothing
+        CreateBTP(tmpBTP) 'creates BTP Utility Object
+        If frmTIPSY.tmpBTP IsNot Nothing Then
+            tmpBTP.cSpecMap = frmTIPSY.tmpBTP.cSpecMap
+            tmpBTP.num_conversions = frmTIPSY.tmpBTP.num_conversions
+        End If
         If BuildAgeList(tmpBTP) = False Then
             Exit Sub
         End If
@@ -381,7 +386,7 @@ Public Class frmBySpecies
         '----Create rows from data
         ResetWords(lns.GetUpperBound(0))
         ' CheckRules needs the rows built here because it reads each row's WordIdx.
-        Dim cR() As clsRow = ConvertToRows(lns, lns.GetUpperBound(0), tmpBTP, 0, sDL, cPart(idx))
+        Dim cR() As clsRow = ConvertToRows(lns, lns.GetUpperBound(0), If(frmTIPSY.tmpBTP, tmpBTP), 0, sDL, cPart(idx))
         'process rules
         CheckRules(cR, cPart(idx))
 

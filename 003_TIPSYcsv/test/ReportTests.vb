@@ -11,6 +11,7 @@ Imports Xunit
 Public Module ReportJob
     Private WithEvents driver As New Timer With {.Interval = 100}
     Private boxes As Integer = 0
+    Private rowsPerPart As String = ""
     Private ReadOnly standIn As String = AppDomain.CurrentDomain.BaseDirectory & "btipsy/"
     Private rows() As String = {"feature_id,fiz,s1,p1,s2,p2,lead_sp_si,density,regeneration_method", "101,C,FD,70,HW,30,28,1200,P", "102,I,PL,100,,,18,1600,N"}
 
@@ -34,11 +35,21 @@ Public Module ReportJob
                     .Code = "XX" : .FIZ = "X" : .VolCurve = "PLI"
                 End With
                 main.tmpBTP.num_conversions += 1
+            Case "batch" 'a batch project's fixed-width rows, one part each, cut at its own columns
+                input = folder & "/stands.dat"
+                IO.File.WriteAllLines(input, {"101   FD    28.0  C  P  1200  100", "102   PLI   18.0  I  N  1600  100"})
+                modBTP.CreateBTP(main.tmpBTP)
+                For Each col As Integer() In {({modBTP.eBTP.TableNum, 1, 3}), ({modBTP.eBTP.Species_1, 7, 9}), ({modBTP.eBTP.SIndex_1, 13, 16}), ({modBTP.eBTP.FIZ, 19, 19}), ({modBTP.eBTP.PN, 22, 22}), ({modBTP.eBTP.InitDensity, 25, 28}), ({modBTP.eBTP.SComp_1, 31, 33})}
+                    With main.tmpBTP.cBTPCols(col(0))
+                        .active = 1 : .start_col = col(1) : .end_col = col(2)
+                    End With
+                Next
+                HeaderRow = -1 : DataFirstRow = 0 : rowsPerPart = "1"
             Case "missing" 'the batch program is not in the chosen folder
                 pathTIPSY = folder & "/"
         End Select
         IO.File.WriteAllLines(folder & "/stands.csv", rows)
-        eMode = If(job = "tip", enumMode.TIP, enumMode.DELIMITED)
+        eMode = If(job = "tip", enumMode.TIP, If(job = "batch", enumMode.BTP, enumMode.DELIMITED))
         cFiles = {New clsFile(input)}
         If job = "tip" Then cFiles(0).sLines = rows : cFiles(0).bPreview = True Else main.LoadPreview()
         Click(main, "cmdAuto_Click")
@@ -82,6 +93,7 @@ Public Module ReportJob
             If TypeOf f Is frmBySpecies Then
                 Dim dlg As frmBySpecies = f
                 dlg.txtTo.Text = "100"
+                If rowsPerPart <> "" Then dlg.txtRows.Text = rowsPerPart
                 dlg.optDelimComma.Checked = True
                 dlg.chkVol175.Checked = True
                 dlg.cmbUtiliz.SelectedIndex = 1
@@ -138,6 +150,13 @@ Public Class ReportTests
         Dim out()() As String = Lines("mapping")
         Assert.Equal("1 boxes, 0 errors", String.Join(",", out(0)))
         Assert.Equal("102", out(3)(0))
+    End Sub
+
+    <Fact>
+    Public Sub EachPartOfABatchProjectIsCutAtTheProjectsColumns()
+        Dim out()() As String = Lines("batch")
+        Assert.Equal("1 boxes, 0 errors", String.Join(",", out(0)))
+        Assert.Equal({"101", "102"}, out.Skip(2).Select(Function(l) l(0)))
     End Sub
 
     <Fact>
