@@ -119,7 +119,7 @@ Partial Public Class frmWoodlot
         VersionWoodlot = VersionType & My.Application.Info.Version.ToString & _
             " (" & VersionDate.ToString("MMMM d, yyyy", System.Globalization.DateTimeFormatInfo.InvariantInfo) & ")"
         VersionVDYP = GetVersionNumber(pathVDYP, "vdyp7console.exe")
-        VersionTIPSY = GetVersionNumber(pathTIPSY, "bTIPSY.exe")
+        VersionTIPSY = GetVersionNumber(pathTIPSY, "btipsy.exe")
         VersionPLOTSY = GetVersionNumber(pathPlotsy, "Plotsy.exe")
 
         ' The version is an integer in hundredths. VB's "/" divides as Double, so 123 shows as

@@ -542,7 +542,7 @@ Partial Public Class frmWoodlot
 
     Private Sub LoadWLTfile(ByVal filename As String)
         'load it here
-        Dim idx As Integer = filename.LastIndexOf("\"c)
+        Dim idx As Integer = filename.LastIndexOf(Path.DirectorySeparatorChar)
         Dim fn As String = filename.Substring(idx + 1)
         Dim initpath As String = filename.Substring(0, idx + 1)
         If File.Exists(initpath & fn) = False Then

@@ -2186,7 +2186,7 @@ Module modCalculate
         sT.AppendLine("1" & vbTab & "Calendar Year" & vbTab & "yr")
         PlotGroups = ""
         For i As Integer = 0 To AgeDistAgeMin.GetUpperBound(0)
-            PlotGroups = PlotGroups & (i + 1).ToString & ","
+            PlotGroups = PlotGroups & (i + 2).ToString & ","
             ' Column ids start at 2, since 0 is the year offset and 1 is the calendar year.
             sT.Append(i + 2)
             sT.Append(vbTab)
