@@ -11,7 +11,7 @@ Imports Woodlot4.modCalculate
 ''' established 1940, 1960, 1980, 2000 and 1950) with VDYP yields, three reforested to a TIPSY
 ''' "FD plant", one clearcut to the same stand and the last (60% red alder) partly cut, in the
 ''' Block classifier's North (stands 1 and 3) and South. The program saved it after Calculate
-''' Yields through the stand-ins, under the model versions of a start without them, as here.
+''' Yields through the stand-ins.
 ''' </summary>
 Public Module HarvestProbe
     ''' <summary>
@@ -34,7 +34,9 @@ Public Module HarvestProbe
     ''' </summary>
     Private Sub Open(ByVal f As frmWoodlot, ByVal tmp As String)
         Driver.Start()
-        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "small.wlt"), tmp & "small.wlt")
+        ' Its yields count as made by the models this start finds, so none is outdated.
+        Dim wlt As String = IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "small.wlt"))
+        IO.File.WriteAllText(tmp & "small.wlt", wlt.Replace("vdyp7console.exe: Program not found!", VersionVDYP).Replace("btipsy.exe: Program not found!", VersionTIPSY))
         GetType(frmWoodlot).GetMethod("LoadWLTfile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {tmp & "small.wlt"})
         pathPlotsy = tmp
         f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Calculation
@@ -351,6 +353,8 @@ Public Module HarvestProbe
     End Sub
 End Module
 
+' Takes turns with the other tests that start the program.
+<Collection("Started program")>
 Public Class HarvestTests
     Private Shared Function Value(ByVal out As String, ByVal key As String) As String
         Return out.Split({vbLf}, StringSplitOptions.None).First(Function(l) l.StartsWith(key & "=")).Substring(key.Length + 1).Trim

@@ -1,11 +1,11 @@
 [PROJECT]
 DateFormat=M/d/yyyy h:mm:ss tt
-LastModified=12/15/2026 1:24:59 PM
-LastChanged=12/15/2026 1:24:59 PM
-CreatedOn=12/15/2026 1:24:59 PM
+LastModified=12/15/2026 1:37:00 PM
+LastChanged=12/15/2026 1:36:59 PM
+CreatedOn=12/15/2026 1:36:59 PM
 ProgramVersion=Version 1.0.0.0 (December 15, 2026)
 VDYPversion=vdyp7console.exe: Program not found!
-TIPSYversion=bTIPSY.exe: Program not found!
+TIPSYversion=btipsy.exe: Program not found!
 SINDEXversion=Sindex: 1.00
 BaseYear=2024
 Tenure=W0015
@@ -56,35 +56,35 @@ ReportAreaInc=
 
 *Stand	1	CWH	1940	-1	28		-0.1	-0.1	-0.1		
 *Resultant		active	0	125000		0	0	FMLB	92J001	- none -	North	0	0	
-*Forest		VDYP	FD:80:True:0	HW:20:True:0					-1	-1	-1	1	0	0	50	-1	12/15/2026 1:24:59 PM		False	60		-1	-1	1	1600	False	False	1200	False	0	0	False	0			0	0		0	0	0	False
+*Forest		VDYP	FD:80:True:0	HW:20:True:0					-1	-1	-1	1	0	0	50	-1	12/15/2026 1:36:59 PM		False	60		-1	-1	1	1600	False	False	1200	False	0	0	False	0			0	0		0	0	0	False
 *ReForest	CC-Reforest	-1	-1	Average Age		-1	-1	-1	FD plant
 
 *Stand	2	CWH	1960	-1	24		-0.1	-0.1	-0.1		
 *Resultant		active	0	80000		0	0	FMLB	92J001	- none -	South	0	0	
-*Forest		VDYP	HW:70:True:0	CW:30:True:0					-1	-1	-1	1	0	0	50	-1	12/15/2026 1:24:59 PM		False	70		-1	-1	1	1600	False	False	1200	False	0	0	False	0			0	0		0	0	0	False
+*Forest		VDYP	HW:70:True:0	CW:30:True:0					-1	-1	-1	1	0	0	50	-1	12/15/2026 1:36:59 PM		False	70		-1	-1	1	1600	False	False	1200	False	0	0	False	0			0	0		0	0	0	False
 *ReForest	CC-Reforest	-1	-1	Average Age		-1	-1	-1	FD plant
 
 *Stand	3	CWH	1980	-1	26		-0.1	-0.1	-0.1		
 *Resultant		active	0	50000		0	0	FMLB	92J001	- none -	North	0	0	
-*Forest		VDYP	CW:100:True:0						-1	-1	-1	1	0	0	30	-1	12/15/2026 1:24:59 PM		False	50		-1	-1	1	1600	False	False	1200	False	0	0	False	0			0	0		0	0	0	False
+*Forest		VDYP	CW:100:True:0						-1	-1	-1	1	0	0	30	-1	12/15/2026 1:36:59 PM		False	50		-1	-1	1	1600	False	False	1200	False	0	0	False	0			0	0		0	0	0	False
 *ReForest	CC-NoChange	-1	-1	Average Age		-1	-1	-1	
 
 *Stand	4	CWH	2000	-1	28		-0.1	-0.1	-0.1		
 *Resultant		active	0	60000		0	0	FMLB	92J001	- none -	South	0	0	
-*Forest		VDYP	FD:100:True:0						-1	-1	-1	1	0	0	20	-1	12/15/2026 1:24:59 PM		False	60		-1	-1	1	1600	False	False	1200	False	0	0	False	0			0	0		0	0	0	False
+*Forest		VDYP	FD:100:True:0						-1	-1	-1	1	0	0	20	-1	12/15/2026 1:36:59 PM		False	60		-1	-1	1	1600	False	False	1200	False	0	0	False	0			0	0		0	0	0	False
 *ReForest	CC-Reforest	-1	-1	Average Age		-1	-1	-1	FD plant
 
 *Stand	5	CWH	1950	-1	22		-0.1	-0.1	-0.1		
 *Resultant		active	0	40000		0	0	FMLB	92J001	- none -	South	0	0	
-*Forest		VDYP	DR:60:True:0	FD:40:True:0					-1	-1	-1	1	0	0	50	-1	12/15/2026 1:24:59 PM		False	60		-1	-1	1	1600	False	False	1200	False	0	0	False	0			0	0		0	0	0	False
+*Forest		VDYP	DR:60:True:0	FD:40:True:0					-1	-1	-1	1	0	0	50	-1	12/15/2026 1:36:59 PM		False	60		-1	-1	1	1600	False	False	1200	False	0	0	False	0			0	0		0	0	0	False
 *ReForest	PC	-1	-1	Average Age		-1	-1	-1	
 
 
 
-*Forest	FD plant	TIPSY	FD:100:True:0						-1	-1	-1	1	0	0	0	-1	12/15/2026 1:24:59 PM		False	-1		-1	-1	1	1600	False	False	1200	False	0	0	False	0			0	0		0	0	0	False
+*Forest	FD plant	TIPSY	FD:100:True:0						-1	-1	-1	1	0	0	0	-1	12/15/2026 1:36:59 PM		False	-1		-1	-1	1	1600	False	False	1200	False	0	0	False	0			0	0		0	0	0	False
 
 *YieldGroup	VDYP	1	{FID},{MAPID},,,V,,WLT,,,,,,,,,,,,,,,1,,{BEC},,,,,,,,,15/12/2026,,,,,,,,,,,,,,,,,,1,1,,,{SI},,60,0,0,,,2,FD,80,{SIAGE},0,{SIHT},0,HW,20,,,,,,,,,,,,,,,,,,,0,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,{FID}	2G
-*Yield		4	CWH  28.0050	vdyp7console.exe: Program not found!	20261215132459713
+*Yield		4	CWH  28.0050	vdyp7console.exe: Program not found!	20261215133659929
 *YieldHeader
 
 *YieldInformation
@@ -394,7 +394,7 @@ ReportAreaInc=
 299	3790	493	4800	2516	7277	0	5822	1455
 300	3790	493	4800	2515	7277	0	5822	1455
 *YieldGroup	TIPSY	2	CP12.50.850.95     1600       0FD 100	2G
-*Yield		4	CWH  28.0050	bTIPSY.exe: Program not found!	20261215132459673
+*Yield		4	CWH  28.0050	btipsy.exe: Program not found!	20261215133659888
 *YieldHeader
 Table Num 0001000
 
@@ -704,7 +704,7 @@ Table Num 0001000
 298	3840	417	6510	4760	10208	0	10208
 299	3840	417	6510	4760	10208	0	10208
 300	3840	417	6510	4760	10208	0	10208
-*Yield		4	CWH  24.0050	bTIPSY.exe: Program not found!	20261215132459675
+*Yield		4	CWH  24.0050	btipsy.exe: Program not found!	20261215133659890
 *YieldHeader
 Table Num 0001001
 
@@ -1015,7 +1015,7 @@ Table Num 0001001
 299	3290	334	5130	5860	6719	0	6719
 300	3290	334	5130	5860	6719	0	6719
 *YieldGroup	VDYP	1	{FID},{MAPID},,,V,,WLT,,,,,,,,,,,,,,,1,,{BEC},,,,,,,,,15/12/2026,,,,,,,,,,,,,,,,,,1,1,,,{SI},,70,0,0,,,2,HW,70,{SIAGE},0,{SIHT},0,CW,30,,,,,,,,,,,,,,,,,,,0,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,{FID}	2G
-*Yield		4	CWH  24.0050	vdyp7console.exe: Program not found!	20261215132459714
+*Yield		4	CWH  24.0050	vdyp7console.exe: Program not found!	20261215133659930
 *YieldHeader
 
 *YieldInformation
@@ -1325,7 +1325,7 @@ Table Num 0001001
 299	3249	472	4400	2516	5718	0	4003	1715
 300	3249	472	4400	2515	5718	0	4003	1715
 *YieldGroup	VDYP	1	{FID},{MAPID},,,V,,WLT,,,,,,,,,,,,,,,1,,{BEC},,,,,,,,,15/12/2026,,,,,,,,,,,,,,,,,,1,1,,,{SI},,50,0,0,,,1,CW,100,{SIAGE},0,{SIHT},0,,,,,,,,,,,,,,,,,,,,,0,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,{FID}	2G
-*Yield		4	CWH  26.0030	vdyp7console.exe: Program not found!	20261215132459715
+*Yield		4	CWH  26.0030	vdyp7console.exe: Program not found!	20261215133659931
 *YieldHeader
 
 *YieldInformation
@@ -1635,7 +1635,7 @@ Table Num 0001001
 299	3520	483	4600	2516	6476	0	6476
 300	3520	483	4600	2515	6476	0	6476
 *YieldGroup	VDYP	1	{FID},{MAPID},,,V,,WLT,,,,,,,,,,,,,,,1,,{BEC},,,,,,,,,15/12/2026,,,,,,,,,,,,,,,,,,1,1,,,{SI},,60,0,0,,,1,FD,100,{SIAGE},0,{SIHT},0,,,,,,,,,,,,,,,,,,,,,0,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,{FID}	2G
-*Yield		4	CWH  28.0020	vdyp7console.exe: Program not found!	20261215132459716
+*Yield		4	CWH  28.0020	vdyp7console.exe: Program not found!	20261215133659932
 *YieldHeader
 
 *YieldInformation
@@ -1945,7 +1945,7 @@ Table Num 0001001
 299	3790	493	4800	2516	7277	0	7277
 300	3790	493	4800	2515	7277	0	7277
 *YieldGroup	VDYP	1	{FID},{MAPID},,,V,,WLT,,,,,,,,,,,,,,,1,,{BEC},,,,,,,,,15/12/2026,,,,,,,,,,,,,,,,,,1,1,,,{SI},,60,0,0,,,2,DR,60,{SIAGE},0,{SIHT},0,FD,40,,,,,,,,,,,,,,,,,,,0,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,,{FID}	2G
-*Yield		4	CWH  22.0050	vdyp7console.exe: Program not found!	20261215132459716
+*Yield		4	CWH  22.0050	vdyp7console.exe: Program not found!	20261215133659932
 *YieldHeader
 
 *YieldInformation
