@@ -533,7 +533,19 @@ Module modTIPSY
                 iR += 1
                 cRows(iR) = New clsRow
                 Dim cWord(cCols.GetUpperBound(0)) As String
-                SplitCSV(lns(iL), cWord)
+                If eMode = enumMode.BTP Or eMode = enumMode.FIXED Then
+                    ' Fixed-width lines: each mapped column is cut at its batch column's 1-based
+                    ' start and end in cBTP.
+                    For iC As Integer = 0 To cCols.GetUpperBound(0)
+                        If cCols(iC).cField IsNot Nothing Then
+                            With cBTP.cBTPCols(cCols(iC).cField.eBTP)
+                                cWord(iC) = Mid(lns(iL), .start_col, .end_col - .start_col + 1).Trim
+                            End With
+                        End If
+                    Next iC
+                Else
+                    SplitCSV(lns(iL), cWord)
+                End If
                 If InputDelim <> "" AndAlso cPart IsNot Nothing Then
                     ' xInputColums is indexed by the source line number, not the row number. The
                     ' fields are rejoined without their CSV quoting.
@@ -579,9 +591,9 @@ Module modTIPSY
     End Function
 
     ''' <summary>
-    ''' Splits one CSV line into wrd, which must already be sized to the most fields wanted. A
-    ''' doubled quote inside a quoted field yields one quote. Spaces right after a comma are
-    ''' skipped, but spaces before a comma are kept.
+    ''' Splits one line at the chosen Delimiter into wrd, which must already be sized to the most
+    ''' fields wanted. A doubled quote inside a quoted field yields one quote. Spaces right after
+    ''' a delimiter are skipped, but spaces before one are kept.
     ''' </summary>
     Friend Sub SplitCSV(lin As String, ByRef wrd() As String)
         '"Zone","Slope","Aspect","VRIKey",
@@ -602,12 +614,14 @@ Module modTIPSY
                         Else
                             Quoted = False
                         End If
+                    ElseIf iC = 0 Then
+                        Quoted = True
                     Else
                         wrd(w) &= """"
                     End If
-                Case ","c
+                Case CChar(Delimiter)
                     If Quoted Then
-                        wrd(w) &= ","
+                        wrd(w) &= i(iC)
                     Else
                         w += 1
                         ' Fields beyond the capacity of wrd are dropped, and wrd then keeps its
@@ -617,10 +631,9 @@ Module modTIPSY
                         While iC < i.GetUpperBound(0)
                             Select Case i(iC + 1)
                                 Case " "c : iC += 1
-                                ' A quote opens a quoted field only when it follows a comma, after
-                                ' any skipped spaces. Elsewhere outside quotes it is kept as a
-                                ' literal character (see below), including a quote at the very
-                                ' start of the line.
+                                ' A quote opens a quoted field when it follows a delimiter, after
+                                ' any skipped spaces, or starts the line. Elsewhere outside quotes
+                                ' it is kept as a literal character (see above).
                                 Case """"c : iC += 1 : Quoted = True : Exit While
                                 Case Else : Exit While
                             End Select
