@@ -852,14 +852,8 @@ Module modPLOTSY
                         ' *AppType must come before *View, *ColID and *Data, because those use
                         ' AppTypeID, ColOrder and Data, which are sized here.
                         .AppTypeID = LoadColumns(.Path, s)
-                        ' -1 means no .tcl was found in any searched folder. A graph saved from
-                        ' imported data names its text template, which gives the AppType as in
-                        ' LoadGraphTemplate.
-                        If .AppTypeID < 0 Then
-                            For Each tTemplate As clsTextTemplate In cTextTemplates
-                                If String.Compare(tTemplate.TemplateName, s, True) = 0 Then .AppTypeID = GetAppType(tTemplate)
-                            Next
-                        End If
+                        ' -1 means no .tcl was found in any searched folder, nor a text template
+                        ' of that name.
                         If .AppTypeID < 0 Then
                             MessageBox.Show("AppType file could not be found: " & s)
                         End If
@@ -1086,7 +1080,15 @@ Module modPLOTSY
         End If
 
         If lf Is Nothing Then 'unable to find file
-            Return -1
+            ' A graph saved from imported data names its text template instead, matched ignoring
+            ' case, which is converted into an AppInfo entry; with neither, -1.
+            index = -1
+            For Each tTemplate As clsTextTemplate In cTextTemplates
+                If String.Compare(tTemplate.TemplateName, AppType, True) = 0 Then
+                    index = GetAppType(tTemplate)
+                End If
+            Next
+            Return index
         End If
 
 
@@ -2479,13 +2481,6 @@ Module modPLOTSY
                                     ' If that fails, a text template with the same name (ignoring
                                     ' case) is converted into an AppInfo entry.
                                     .AppTypeID = LoadColumns(Path, tokens(1))
-                                    If .AppTypeID < 0 Then
-                                        For Each tTemplate As clsTextTemplate In cTextTemplates
-                                            If String.Compare(tTemplate.TemplateName, tokens(1), True) = 0 Then
-                                                .AppTypeID = GetAppType(tTemplate)
-                                            End If
-                                        Next
-                                    End If
                                     If .AppTypeID < 0 Then
                                         MessageBox.Show("AppType file could not be found: " & s)
                                         ' Returns -2 (colFileNotAvailable) when the AppType cannot
