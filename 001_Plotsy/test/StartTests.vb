@@ -1,4 +1,3 @@
-Imports System.IO
 Imports Plotsy
 Imports Xunit
 
@@ -9,20 +8,13 @@ Public Class StartTests
 
     ''' <summary>
     ''' Load reads style.txt and *.lay from the program folder, which in a test run is the test
-    ''' host's. The build copies the shipped files beside this test, so the styles are read from
-    ''' here as Load reads them, and the layout goes to the user folder that Load also searches
-    ''' ($HOME/Plotsy, under this run's own HOME).
+    ''' host's. The build copies the shipped files beside this test, so StartPlotsy reads the
+    ''' styles from here as Load reads them, and puts the layout in the user folder that Load also
+    ''' searches ($HOME/Plotsy, under this run's own HOME).
     ''' </summary>
     <Fact>
     Public Sub MainFormStartsWithShippedStylesAndLayout()
-        Dim shipped = AppDomain.CurrentDomain.BaseDirectory & Path.DirectorySeparatorChar
-        LoadStyles(shipped, "style.txt")
-        Dim userFolder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Plotsy")
-        Directory.CreateDirectory(userFolder)
-        File.Copy(Path.Combine(shipped, "Landscape.lay"), Path.Combine(userFolder, "Landscape.lay"), True)
-
-        Dim f = Global.Plotsy.My.MyProject.Forms.frmPLOTSY
-        f.Show()
+        Dim f = StartPlotsy()
         Try
             Assert.Equal("Landscape", f.cmbLayout.Text)
             ' The layout's border takes its colour from the shipped styles.
@@ -30,7 +22,7 @@ Public Class StartTests
             Assert.True(f.mnuMain.Visible AndAlso f.mnuMain.Bottom <= f.ToolStripContainer1.Top)
             Assert.True(f.mnuToolStrip.Bottom <= f.ToolStripContainer1.ContentPanel.Top)
         Finally
-            f.Close()
+            ClosePlotsy(f)
         End Try
     End Sub
 
