@@ -448,8 +448,8 @@ Partial Public Class frmWoodlot
                     ' mapsheet, and only for item IDs above zero.
                     If grpMapsheet.ResultantItemID(rid) > 0 Then pfx = grpMapsheet.cItems(grpMapsheet.ResultantItemID(rid)).Name & " "
                 End If
-                ' A stand with a single active resultant gets an "R" key and is labelled with its
-                ' resultant ID instead of the stand label.
+                ' A stand with a single active resultant gets an "R" key and no stand node; its
+                ' one node carries the stand label.
                 If totResultant > 1 Then
                     Dim strNode As String = "S" & s.ToString("00000")
                     Dim strStd As String = pfx & cStand(s).Poly_ID
