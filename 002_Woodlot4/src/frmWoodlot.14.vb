@@ -38,13 +38,20 @@ Partial Public Class frmWoodlot
         End If
         If r.node Is Nothing Then
             ' The stand's other pieces are placed again with it, so their old nodes go first.
-            For Each x As clsResultant In r.cStand.cResultants
-                If x.node IsNot Nothing Then If x.node.Parent IsNot Nothing AndAlso x.node.Parent.Name.StartsWith("S") Then x.node.Parent.Remove() Else x.node.Remove()
-                x.node = Nothing
-            Next
+            RemoveStandNodes(r.cStand)
             UpdateNodeStand(r.cStand.tmpGlobalStandID)
         End If
         SetNodeIcon(ResID)
+    End Sub
+
+    ''' <summary>
+    ''' Takes a stand's nodes out of the tree, with the stand node that holds its pieces.
+    ''' </summary>
+    Private Sub RemoveStandNodes(ByVal s As clsStand)
+        For Each x As clsResultant In s.cResultants
+            If x.node IsNot Nothing Then If x.node.Parent IsNot Nothing AndAlso x.node.Parent.Name.StartsWith("S") Then x.node.Parent.Remove() Else x.node.Remove()
+            x.node = Nothing
+        Next
     End Sub
 
     ''' <summary>
@@ -140,7 +147,7 @@ Partial Public Class frmWoodlot
         End If
         HideResultant()
         ' The stand's node goes with all its pieces; UpdateNode places them again below.
-        If r.node IsNot Nothing AndAlso r.node.Parent IsNot Nothing AndAlso r.node.Parent.Name.StartsWith("S") Then r.node.Parent.Remove()
+        RemoveStandNodes(Old)
         Dim sid As Integer = cStand.GetUpperBound(0) + 1
         ReDim Preserve cStand(sid)
         Dim S As New clsStand(sid)
@@ -175,10 +182,6 @@ Partial Public Class frmWoodlot
         r.cStand = S
         r.tmpPieceID = 0
         PrepYield(S)
-        For Each x As clsResultant In Old.cResultants
-            If x.node IsNot Nothing Then x.node.Remove() : x.node = Nothing
-        Next
-        If r.node IsNot Nothing Then r.node.Remove() : r.node = Nothing
         cProject.tmpNumChanges += 1
         UpdateNode(ResID)
         If Old.cResultants.GetUpperBound(0) > -1 Then UpdateNode(Old.cResultants(0).tmpGlobalResID)
