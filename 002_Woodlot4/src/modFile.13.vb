@@ -377,8 +377,8 @@ Partial Module modFile
 
         SECTIONvri = 1000
         VRI = 1000
-        ' The VRI dead percent column, VRI section plus modVRI.eVRI.DEAD_PCT.
-        DeadPrct = SECTIONvri + 48
+        ' The VRI dead percent column.
+        DeadPrct = SECTIONvri + modVRI.eVRI.DEAD_PCT
         DeadPercent = DeadPrct
         SECTIONvriCstApp = 1400
         SECTIONvriIntApp = 1500
