@@ -259,11 +259,7 @@ Public Class frmBySpecies
         'a batch set-up for the part files, with the species mapping the user edited; the
         'project's own set-up keeps its input columns, by which MakePart cuts the input lines
         Dim tmpBTP As clsBTP = Nothing
-        CreateBTP(tmpBTP) 'creates BTP Utility Object
-        If frmTIPSY.tmpBTP IsNot Nothing Then
-            tmpBTP.cSpecMap = frmTIPSY.tmpBTP.cSpecMap
-            tmpBTP.num_conversions = frmTIPSY.tmpBTP.num_conversions
-        End If
+        CreateBTP(tmpBTP, frmTIPSY.tmpBTP) 'creates BTP Utility Object
         If BuildAgeList(tmpBTP) = False Then
             Exit Sub
         End If

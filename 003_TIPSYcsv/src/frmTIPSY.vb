@@ -368,12 +368,8 @@ Public Class frmTIPSY
             idx = filename.LastIndexOf(".")
             filename = filename.Substring(0, idx)
 
-            Call CreateBTP(tBTP)
             ' The species mapping is the project's, as edited in Species Mapping.
-            If tmpBTP IsNot Nothing Then
-                tBTP.cSpecMap = tmpBTP.cSpecMap
-                tBTP.num_conversions = tmpBTP.num_conversions
-            End If
+            Call CreateBTP(tBTP, tmpBTP)
             tBTP.batchFileName = filename & ".btp"
             tBTP.inputFileName = filename & ".dat"
             tBTP.outputFileName = filename & ".out"

@@ -2,9 +2,10 @@ Option Compare Text
 Partial Module modBTP
     ''' <summary>
     ''' Makes a new batch set-up with every part sized as SaveBTP writes it: all columns inactive,
-    ''' and the species map filled from the VRI species linked to their curves at start.
+    ''' and the species map filled from the VRI species linked to their curves at start, or that of
+    ''' cMapFrom, the project's set-up as edited in Species Mapping, where one is given.
     ''' </summary>
-    Friend Sub CreateBTP(ByRef cBTP As clsBTP)
+    Friend Sub CreateBTP(ByRef cBTP As clsBTP, Optional ByVal cMapFrom As clsBTP = Nothing)
         cBTP = New clsBTP
         ReDim cBTP.cBTPCols(eBTP.Last)
         For col As Integer = 0 To eBTP.Last
@@ -39,6 +40,10 @@ Partial Module modBTP
         Next
         cBTP.num_conversions = m
         FindCurves(cBTP)
+        If cMapFrom IsNot Nothing Then
+            cBTP.cSpecMap = cMapFrom.cSpecMap
+            cBTP.num_conversions = cMapFrom.num_conversions
+        End If
         ReDim cBTP.cSnagCoef(18)
         ReDim cBTP.cCwdCoef(18)
         For x As Integer = 0 To 18
