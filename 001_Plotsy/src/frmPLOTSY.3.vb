@@ -61,7 +61,7 @@ Partial Public Class frmPLOTSY
                     Case 2
                         oDataSource = GetDataSource(PathName, lstDataSource, Nothing)
                         LoadDataSource(oDataSource)
-                        lstDataSource.SelectedItem = oDataSource
+                        If oDataSource IsNot Nothing Then lstDataSource.SelectedItem = oDataSource
                     Case 3
                         iItmID = LoadGraphTemplate(PathName)
                 End Select

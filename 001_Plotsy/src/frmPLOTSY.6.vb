@@ -306,13 +306,13 @@ Partial Public Class frmPLOTSY
             LoadDataSource(dataSource)
             If dataSource IsNot Nothing Then
                 graphtemplateID = LoadGraphTemplate(fullPath)
+                lstDataSource.SelectedItem = dataSource
             End If
-            lstDataSource.SelectedItem = dataSource
 
         ElseIf extension = ".tdt" OrElse extension = ".rgm" Then
             dataSource = GetDataSource(fullPath, lstDataSource, Nothing)
             LoadDataSource(dataSource)
-            lstDataSource.SelectedItem = dataSource
+            If dataSource IsNot Nothing Then lstDataSource.SelectedItem = dataSource
 
         ElseIf extension = ".grt" Then
             graphtemplateID = LoadGraphTemplate(fullPath)

@@ -706,7 +706,7 @@ Module modPLOTSY
         End If
         Return curDataSource
     End Function
-    Friend Sub LoadDataSource(curDataSource As clsDataSource)
+    Friend Sub LoadDataSource(ByRef curDataSource As clsDataSource)
         Dim tries As Integer = 0
         Dim errM As String = ""
         Dim fileLines() As String 'returns an array of items per line for each table
@@ -853,9 +853,13 @@ Module modPLOTSY
                         ' AppTypeID, ColOrder and Data, which are sized here.
                         .AppTypeID = LoadColumns(.Path, s)
                         ' -1 means no .tcl was found in any searched folder, nor a text template
-                        ' of that name.
+                        ' of that name. The file is then not loaded: its entry leaves the list and
+                        ' the caller gets Nothing.
                         If .AppTypeID < 0 Then
                             MessageBox.Show("AppType file could not be found: " & s)
+                            frmPLOTSY.lstDataSource.Items.Remove(curDataSource)
+                            curDataSource = Nothing
+                            Exit Sub
                         End If
                         .AppType = AppInfo(.AppTypeID).AppType
                         .ColAmt = AppInfo(.AppTypeID).Col.GetUpperBound(0)

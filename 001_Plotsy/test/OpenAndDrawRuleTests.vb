@@ -5,9 +5,9 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' The rules issue 9's jobs rest on: template and column lookups, the .tcl search, the AppType of
-''' a graph saved from imported data, layout borders, the template editor's series list and the
-''' bar graph drawing.
+''' The rules issue 9's jobs rest on: template and column lookups, the .tcl search and a file whose
+''' AppType it does not find, the AppType of a graph saved from imported data, layout borders (of a
+''' layout in the user folder), the template editor's series list and the bar graph drawing.
 ''' </summary>
 Public Class OpenAndDrawRuleTests
 
@@ -27,6 +27,27 @@ Public Class OpenAndDrawRuleTests
             Assert.Equal(2, LookupColumnID("Height", Graph(1).AppTypeID))
         Finally
             Graph = {} : AppInfo = {}
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A data file whose AppType has no .tcl in any searched folder is not loaded: after the
+    ''' message the program goes on with the sources it had, the one shown still selected.
+    ''' </summary>
+    <Fact>
+    Public Sub DataFileWithAnAppTypeFoundNowhereLeavesTheSourcesItHad()
+        Dim folder = NewFolder("Stand.tcl", "Stand-plot1.tdt", "Stand.grt")
+        Dim lone = NewFolder()
+        File.WriteAllText(Path.Combine(lone, "Lone-plot.tdt"), "*AppType" & vbCrLf & "Nowhere" & vbCrLf & "*Data" & vbCrLf & "10" & vbTab & "850" & vbCrLf)
+        Dim f = ShowPlots(folder, "Stand-plot1.tdt")
+        Try
+            Answer(Press("OK"))
+            DropFiles(f, Path.Combine(lone, "Lone-plot.tdt"))
+            Assert.Equal({"plot1.tdt"}, f.lstDataSource.Items.Cast(Of Object).Select(Function(d) d.ToString))
+            Assert.Equal(1, f.lstDataSource.SelectedItems.Count)
+            Assert.Equal(1, Answered.Count)
+        Finally
+            ClosePlotsy(f)
         End Try
     End Sub
 
