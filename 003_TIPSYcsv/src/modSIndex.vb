@@ -8,7 +8,7 @@ Module modSIndex
     Friend Const tab As Char = vbTab
     Friend Const nl As String = vbCrLf
 
-    Friend SIndexVersionNumber As String = ""
+    Friend VersionSINDEX As String = ""
 
     Enum eRegen As Short
         Natural
@@ -440,7 +440,7 @@ Module modSIndex
         cGICurves = {New clsGICurve(Nothing, Nothing)}
 
         ' The library version is an integer scaled by 100, so 512 becomes "5.12".
-        SIndexVersionNumber = (Convert.ToDouble(Sindex_VersionNumber()) / 100).ToString("0.00")
+        VersionSINDEX = (Convert.ToDouble(Sindex_VersionNumber()) / 100).ToString("0.00")
         Dim i As Short, x As Integer
         i = Sindex_FirstSpecies()
         x = -1

@@ -1,12 +1,14 @@
 Option Compare Text
 Partial Module modTIPSY
-    'Version texts shown in the About box
-    Friend VersionWoodlot As String = ""
+    'Version texts shown in the About box: its main line shows TIPSYcsv's own version and the date
+    'its exe was written, as Woodlot does when no build date is set; the site-index line is
+    'modSIndex.VersionSINDEX. TIPSYcsv reads no other program's version, so their lines stay empty.
+    Friend VersionWoodlot As String = My.Application.Info.Version.ToString & " (" &
+        IO.File.GetLastWriteTime(Reflection.Assembly.GetExecutingAssembly.Location).ToString("MMMM d, yyyy", Globalization.DateTimeFormatInfo.InvariantInfo) & ")"
     Friend VersionExpires As String = ""
     Friend VersionPLOTSY As String = ""
     Friend VersionTIPSY As String = ""
     Friend VersionVDYP As String = ""
-    Friend VersionSINDEX As String = ""
 
     'The input columns, one per field of the header row
     Friend cCols() As clsColumn = {}

@@ -11,13 +11,14 @@ Public Class SiteIndexTests
     ''' GetSpecies lists the library's species with their curves and CheckCurve's line for each
     ''' (25 m at site index 25 is breast-height age 50, and total age less breast-height age is the
     ''' years to breast height); LoadAllSpeciesSIndex lists every species; a height from an age and
-    ''' site index gives that site index back.
+    ''' site index gives that site index back. The library's version is the About box's Sindex line.
     ''' </summary>
     <Fact>
     Public Sub SpeciesAndCurvesComeFromTheLibraryAndHeightGivesTheSiteIndexBack()
         GetSpecies()
         LoadAllSpeciesSIndex()
         Assert.True(SpeciesAreSINDEX)
+        Assert.Equal("1.00", VersionSINDEX)
         Assert.Contains(cAllSpecies, Function(s) s.code = "FDC")
         Dim fdc As clsSiteSpecies = cSiteSpecies.First(Function(s) s.code = "FDC")
         Dim inf() As String = cCurves(fdc.NatCurveID).information.Split(vbTab(0))
