@@ -150,9 +150,9 @@ Partial Public Class frmWoodlot
 
         ' An empty ScreenMode means no placement has been saved yet, so the designer bounds are
         ' kept. The bounds are applied before WindowState so that restoring a maximized window
-        ' returns to them.
+        ' returns to them, with a manual start position, as Mono centres the form after Load.
         If rgkWoodlot.GetValue("ScreenMode", "").ToString <> "" Then
-
+            Me.StartPosition = FormStartPosition.Manual
             Me.Left = Convert.ToInt32(rgkWoodlot.GetValue("ScreenLeft", Me.Left))
             Me.Top = Convert.ToInt32(rgkWoodlot.GetValue("ScreenTop", Me.Top))
             Me.Width = Convert.ToInt32(rgkWoodlot.GetValue("ScreenWidth", Me.Width))

@@ -178,8 +178,10 @@ Partial Public Class frmWoodlot
         If OuterMsg Then proPercent1.Visible = False
         AddMsgComplete(msg, "", OuterMsg)
 
-        ' The count is iToDo minus iDone as left by CheckYields; both start at zero.
+        ' The count is iToDo minus iDone as left by CheckYields; both start at zero. The toolbar is
+        ' widened to the longer text, which Mono does not do by itself.
         tsbYields.Text = "Calculate Yields" & " (" & (iToDo - iDone).ToString("0") & " to do)"
+        tooMain.Width = tooMain.PreferredSize.Width
     End Sub
     Private Sub cmdConstraintAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdConstraintAdd.Click
         Dim frmCon As New frmConstraints
