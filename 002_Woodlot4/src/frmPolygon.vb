@@ -41,6 +41,10 @@ Public Class frmPolygon
 			cStandFound = New clsStand(nStand)
 			cStandFound.Poly_ID = Polygon
 			cStand(nStand) = cStandFound
+			AddForest(cStandFound.cExForest, cStandFound, 0)
+			ReDim cStandFound.cReForest(0)
+			cStandFound.cReForest(0) = New clsReForest()
+			cStandFound.YearEstablished = cProject.ProjectBaseYear
 		End If
 
 		'clsStand
@@ -50,10 +54,6 @@ Public Class frmPolygon
 		cStandFound.cResultants(nRes).SubPolygon = SubPoly
 		cStandFound.cResultants(nRes).UniqueID = UniqueID
 		cStandFound.cResultants(nRes).encMapLabelOverride = encLabel
-		AddForest(cStandFound.cExForest, cStandFound, 0)
-		ReDim cStandFound.cReForest(0)
-		cStandFound.cReForest(0) = New clsReForest()
-		cStandFound.YearEstablished = cProject.ProjectBaseYear
 
 		'clsResultant
 		newResID = cResultant.GetUpperBound(0) + 1

@@ -127,8 +127,8 @@ Partial Public Class frmWoodlot
 
         If d.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-            ' The path keeps its trailing backslash, and the file name is everything after it.
-            Dim sep As Integer = d.FileName.LastIndexOf("\"c)
+            ' The path keeps its trailing separator, and the file name is everything after it.
+            Dim sep As Integer = d.FileName.LastIndexOfAny("\/".ToCharArray)
             Dim ImportFilename As String = d.FileName.Substring(sep + 1)
             Dim Path As String = d.FileName.Substring(0, sep + 1)
             SaveImportPath(Path)

@@ -477,9 +477,9 @@ Partial Public Class frmWoodlot
         ofd_LOT.InitialDirectory = pathSave
         If ofd_LOT.ShowDialog = DialogResult.OK AndAlso CloseProject() Then
 
-            ' Splits at the last backslash into file name and folder; the folder keeps its
-            ' trailing backslash.
-            iPos = ofd_LOT.FileName.LastIndexOf("\")
+            ' Splits at the last backslash or slash into file name and folder; the folder keeps
+            ' its trailing separator.
+            iPos = ofd_LOT.FileName.LastIndexOfAny("\/".ToCharArray)
             sFile = ofd_LOT.FileName.Substring(iPos + 1)
             sLOTPath = ofd_LOT.FileName.Substring(0, iPos + 1)
             SaveImportPath(sLOTPath)

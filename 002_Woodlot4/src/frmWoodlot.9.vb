@@ -648,7 +648,7 @@ Partial Public Class frmWoodlot
         dlg.Multiselect = False
         dlg.InitialDirectory = pathImport
         If dlg.ShowDialog() = DialogResult.OK Then
-            Dim i As Integer = dlg.FileName.LastIndexOf("\"c)
+            Dim i As Integer = dlg.FileName.LastIndexOfAny("\/".ToCharArray)
             Dim fn As String = dlg.FileName.Substring(i + 1)
             Dim initpath As String = dlg.FileName.Substring(0, i + 1)
             SaveImportPath(initpath)

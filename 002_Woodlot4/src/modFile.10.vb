@@ -155,7 +155,7 @@ Partial Module modFile
                 Case itm = "ScenarioNumber" : .ScenarioNumber = dta(0)
                 ' All fields are joined with line breaks, so a description with several lines
                 ' arrives split across fields.
-                Case itm = "Description" : .Description = Join(dta, nl)
+                Case itm = "Description" : .Description = Join(dta, Environment.NewLine)
                 Case itm = "ForestDist" : .ForestDist = dta(0)
                 Case itm = "CoastInterior"
                     Select Case dta(0)

@@ -66,10 +66,6 @@ Partial Module modFile
         ReDim IsSelected(-1)
         frmWoodlot.CheckAllYields()
 
-        grpFMLB = Nothing
-        grpMapsheet = Nothing
-        grpOwnership = Nothing
-
         frmWoodlot.SetMainTitle()
 
         ' clear program data
@@ -267,9 +263,8 @@ Partial Module modFile
                         cResultant(j).cStand.cShape = Nothing
                     End If
 
-                    ' grpFMLB and grpMapsheet must be set before this runs, as NewProject leaves
-                    ' them Nothing. Pairs match on FMLB, mapsheet, and the case-insensitive stand
-                    ' Poly_ID.
+                    ' grpFMLB and grpMapsheet must hold the resultants' items before this runs.
+                    ' Pairs match on FMLB, mapsheet, and the case-insensitive stand Poly_ID.
                     If cResultant(j).Deleted = eDelete.active AndAlso grpFMLB.LookupID(i) = grpFMLB.LookupID(j) AndAlso grpMapsheet.ResultantItemID(i) = grpMapsheet.ResultantItemID(j) _
                             AndAlso String.Compare(cResultant(i).cStand.Poly_ID, cResultant(j).cStand.Poly_ID, True) = 0 Then
 

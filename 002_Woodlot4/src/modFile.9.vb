@@ -194,8 +194,8 @@ Partial Module modFile
             sb.AppendLine("UserName=" & .UserName)
             sb.AppendLine("ScenarioNumber=" & .ScenarioNumber)
             ' Line breaks become "|" so the description stays on one line. ConvertInput splits the
-            ' value back on "|", one entry per line. Only CR LF pairs are replaced.
-            sb.AppendLine("Description=" & .Description.Replace(nl, "|"))
+            ' value back on "|", one entry per line. CR LF and a lone LF are both replaced.
+            sb.AppendLine("Description=" & .Description.Replace(nl, "|").Replace(vbLf, "|"))
             sb.AppendLine("ForestDist=" & .ForestDist)
             ' Any value other than Coast is written as I.
             sb.AppendLine("CoastInterior=" & IIf(.CoastInterior = eCstInt.Coast, "C", "I").ToString)

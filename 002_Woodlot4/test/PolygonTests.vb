@@ -341,6 +341,21 @@ Public Module PolygonProbe
         Console.WriteLine("rows=" & f.grd.Rows.Count)
     End Sub
 
+    Public Sub AddPiece(ByVal f As frmWoodlot, ByVal tmp As String)
+        Import(f, tmp)
+        f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Resultant
+        Dim s As clsStand = cResultant(0).cStand, re As clsReForest = s.cReForest(0)
+        ' Piece B of polygon 11 joins its stand, established 1960, which keeps its year and future forest.
+        Answer(Sub(d)
+                   Dim p As frmPolygon = DirectCast(d, frmPolygon)
+                   grpMapsheet.cmb.SelectedIndex = grpMapsheet.FindID("093A001")
+                   p.txtPolygon.Text = "11" : p.txtSubPoly.Text = "B" : p.txtUniqueID.Text = "11B"
+                   p.cmdOK.PerformClick()
+               End Sub)
+        Fire(f, "tsbPolygonAdd_Click")
+        Console.WriteLine("piece=" & s.cResultants.Length & ":" & s.YearEstablished & ":" & (s.cReForest(0) Is re))
+    End Sub
+
     Public Sub Selection(ByVal f As frmWoodlot, ByVal tmp As String)
         Import(f, tmp)
         f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Resultant
@@ -619,6 +634,12 @@ Public Class PolygonTests
         Assert.Contains("hidden=FMLB:True[R00000:093A001 11:issue.ico,R00003:093A001 14:selected.ico] Non FMLB (road):False[R00001:093A001 12:selected.ico]", out)
         Assert.Contains("hiddenowner=- none -:True[R00003:093A001 14:selected.ico] Smith:True[R00000:093A001 11:issue.ico] - Not FMLB -:False[R00001:093A001 12:selected.ico]", out)
         Assert.Contains("rows=2", out)
+    End Sub
+
+    <Fact>
+    Public Sub APieceAddedToAPolygonKeepsItsStand()
+        Dim out As String = RunProbe("PolygonProbe.AddPiece")
+        Assert.Contains("piece=2:1960:True", out)
     End Sub
 
     <Fact>

@@ -143,6 +143,23 @@ Public Module ProjectProbe
         Console.WriteLine("recent=" & cProject.SavedFilename & ":" & cResultant.Length)
     End Sub
 
+    Public Sub MultiLineDescription(ByVal f As frmWoodlot, ByVal tmp As String)
+        WriteStands(tmp & "stands.txt")
+        Answer(tmp & "stands.txt", tmp & "plan.wlt", tmp & "plan.wlt")
+        f.cmbCoastInterior.SelectedIndex = 1
+        ' Typed in Mono's TextBox, the lines are separated by LF alone.
+        f.txtDescription.Text = "North block" & vbLf & "2026 plan" & vbLf & "roads"
+        f.SaveScreen()
+        f.tsmImportData.PerformClick()
+        CompleteYields()
+        Dim typed As String = cProject.Description
+        f.tsmSaveAs.PerformClick()
+        f.tsmNew.PerformClick()
+        f.tsmOpen.PerformClick()
+        f.SaveScreen()
+        Console.WriteLine("description=" & (cProject.Description = typed) & ":" & cProject.tmpNumChanges & ":" & cProject.Description.Replace(vbLf, "/"))
+    End Sub
+
     Public Sub OpenRecalculates(ByVal f As frmWoodlot, ByVal tmp As String)
         WriteStands(tmp & "stands.txt")
         Answer(tmp & "stands.txt", tmp & "plan.wlt", tmp & "plan.wlt")
@@ -192,6 +209,23 @@ Public Module ProjectProbe
         f.Left = 37
         f.tsmExit.PerformClick()
         Console.WriteLine("closed=" & f.IsDisposed & ":" & rgkWoodlot.GetValue("ScreenLeft") & ":" & IO.File.Exists(tmp & "first.wlt"))
+    End Sub
+
+    Public Sub SecondProjectClassifier(ByVal f As frmWoodlot, ByVal tmp As String)
+        WriteStands(tmp & "stands.txt")
+        Answer(tmp & "stands.txt", tmp & "first.wlt", tmp & "stands.txt", tmp & "plan.wlt")
+        f.cmbCoastInterior.SelectedIndex = 1
+        f.tsmImportData.PerformClick()
+        f.tsmNew.PerformClick()
+        f.cmbCoastInterior.SelectedIndex = 1
+        f.tsmImportData.PerformClick()
+        ' The Ownership combo the user sees, the front one on the classifier panel, picks Private.
+        f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Resultant
+        f.tvwResultants.SelectedNode = cResultant(0).node
+        f.pnlClass.Controls.OfType(Of ComboBox).First.SelectedItem = "Private"
+        f.tvwResultants.SelectedNode = cResultant(1).node
+        f.tsmSaveAs.PerformClick()
+        Console.WriteLine("owner=" & grpOwnership.LookupStr(0) & ":" & IO.File.ReadAllLines(tmp & "plan.wlt").Count(Function(l) l.StartsWith("*Resultant") AndAlso l.Contains(vbTab & "Private" & vbTab)))
     End Sub
 
     ''' <summary>
@@ -294,6 +328,29 @@ Public Module ProjectProbe
         PrintStands()
         Console.WriteLine("project=" & cProject.ProjectBaseYear & ":" & cProject.CoastInterior.ToString & ":" & cStand(0).HarvestAge)
     End Sub
+
+    ''' <summary>
+    ''' Whether the folder kept for the next import dialog and the project's path are tmp, and the
+    ''' project's import name.
+    ''' </summary>
+    Private Sub PrintFolder(ByVal tmp As String)
+        Console.WriteLine("folder=" & (pathImport = tmp) & ":" & (cProject.Path = tmp) & ":" & cProject.ImportFilename)
+    End Sub
+
+    Public Sub ImportFolders(ByVal f As frmWoodlot, ByVal tmp As String)
+        IO.File.WriteAllLines(tmp & "w3.csv", {"NAME,AREA,AGE,FIZ", "092B002 5,2,30,B"})
+        WriteLOT(tmp & "old.lot")
+        WriteStands(tmp & "stands.txt")
+        Answer(tmp & "w3.csv", tmp & "old.lot", tmp & "a.wlt", tmp & "b.wlt", tmp & "stands.txt")
+        f.tsmImportOldCSV.PerformClick()
+        PrintFolder(tmp)
+        f.tsmImportLOT.PerformClick()
+        PrintFolder(tmp)
+        f.tsmNew.PerformClick()
+        f.cmbCoastInterior.SelectedIndex = 1
+        f.tsmImportData.PerformClick()
+        PrintFolder(tmp)
+    End Sub
 End Module
 
 Public Class ProjectTests
@@ -325,6 +382,12 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
+    Public Sub ClassifierPickOnASecondProjectReachesTheStandAndIsSaved()
+        Dim out As String = RunProbe("ProjectProbe.SecondProjectClassifier")
+        Assert.Contains("owner=Private:1", out)
+    End Sub
+
+    <Fact>
     Public Sub SavedProjectOpensAgainTheSame()
         Dim out As String = RunProbe("ProjectProbe.SaveOpen")
         Assert.Contains("stand=092B001 1 A:125000:1960:280:VDYP FD80 HW20:ClearcutNew:TIPSY FD100:", out)
@@ -332,6 +395,12 @@ Public Class ProjectTests
         Assert.Contains("yield=Error: site index out of range:Warning: age capped:3", out)
         Assert.DoesNotContain("diff=", out)
         Assert.Contains("recent=plan.wlt:3", out)
+    End Sub
+
+    <Fact>
+    Public Sub MultiLineDescriptionTypedUnderMonoOpensAgainTheSame()
+        Dim out As String = RunProbe("ProjectProbe.MultiLineDescription")
+        Assert.Contains("description=True:0:North block/2026 plan/roads", out)
     End Sub
 
     <Fact>
@@ -369,5 +438,14 @@ Public Class ProjectTests
         Assert.Contains("stand=092B001 2 A:12000:1985:200:VDYP PL100:PartialCut:-:", out)
         Assert.Contains("stand=092B002 5:20000:" & (y - 30) & ":", out)
         Assert.Contains("project=" & y & ":Coast:70", out)
+    End Sub
+
+    <Fact>
+    Public Sub ImportsKeepTheFolderAndNameOfTheChosenFile()
+        Dim out As String = RunProbe("ProjectProbe.ImportFolders")
+        ' Old csv, Woodlot 3 .lot, then csv into a new project.
+        Assert.Contains("folder=True:True:w3.csv", out)
+        Assert.Contains("folder=True:True:old.lot", out)
+        Assert.Contains("folder=True:True:stands.txt", out)
     End Sub
 End Class
