@@ -37,8 +37,8 @@ Module modWEB
             WC = New System.Net.WebClient()
             AddHandler WC.DownloadProgressChanged, AddressOf DownloadProgressCallback
             AddHandler WC.DownloadFileCompleted, AddressOf DownloadFileComplete
-            WC.DownloadFileAsync(New Uri(sURL), sPath & sFile)
             cMsg = modFile.AddMsg("Downloading " & sFile, modFile.eMsgTyp.PendingTask, True)
+            WC.DownloadFileAsync(New Uri(sURL), sPath & sFile)
         Catch ex As Exception
             modFile.AddMsg("Error downloading file: " & ex.Message, modFile.eMsgTyp.warn, True)
         End Try

@@ -404,7 +404,8 @@ Module modWoodlot
         If cForest Is Nothing Then Return 0
         Select Case cForest.YieldType
             Case eYieldType.VDYP, eYieldType.TIPSY
-                If Not cForest.Imported Then SetYieldGroup(cForest)
+                ' An imported forest keeps its group; one just opened finds its saved group.
+                If Not cForest.Imported OrElse cForest.cYldGrp Is Nothing Then SetYieldGroup(cForest)
             Case eYieldType.NC, eYieldType.NSR
                 Return 0
         End Select

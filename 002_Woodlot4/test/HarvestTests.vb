@@ -249,9 +249,11 @@ Public Module HarvestProbe
             Console.WriteLine("file=" & IO.Path.GetFileName(p) & ":" & IO.File.ReadAllText(p).StartsWith(If(p.EndsWith(".pdf"), "%PDF", "ITSF")))
         Next
         ' The user guide is not there yet: OK to the offer downloads it from its address (here a
-        ' file of the test's) to be opened; the next time it opens at once.
+        ' file of the test's) to be opened; the next time it opens at once. The status bar is slow
+        ' to show "Downloading", as on a busy machine: the download may end first.
         IO.File.WriteAllText(tmp & "guide.pdf", "%PDF-1.4 guide")
         URLUserGuide = "file://" & tmp & "guide.pdf"
+        AddHandler f.lblStatus.TextChanged, Sub() If f.lblStatus.Text.StartsWith("Downloading") Then Threading.Thread.Sleep(1000)
         f.mnuUserGuide.PerformClick()
         Dim t0 As Date = Now
         Do Until (Now - t0).TotalSeconds > 20 OrElse (modWEB.cMsg IsNot Nothing AndAlso modWEB.cMsg.typ <> eMsgTyp.PendingTask)

@@ -518,6 +518,8 @@ End Module
 ''' <summary>
 ''' The polygon jobs, each from the main window on a shapefile pair the probe writes.
 ''' </summary>
+' Takes turns with the other tests that copy a table: the display has one clipboard for all.
+<Collection("Started program")>
 Public Class PolygonTests
     <Fact>
     Public Sub ShapefilePairImportsTwoPolygonsWithTheirVRIValuesAndAreas()

@@ -283,6 +283,23 @@ Public Module ProjectProbe
         Console.WriteLine("tipsy=" & Table(cStand(0).cReForest(0).cYield))
     End Sub
 
+    ''' <summary>
+    ''' The .lot's stands saved and opened again: each graph of the first polygon shows its yield,
+    ''' the table the .lot gave.
+    ''' </summary>
+    Public Sub LotSavedAndOpened(ByVal f As frmWoodlot, ByVal tmp As String)
+        WriteLOT(tmp & "old.lot")
+        Answer(tmp & "old.lot", tmp & "lot.wlt", tmp & "lot.wlt")
+        f.tsmImportLOT.PerformClick()
+        f.tsmSaveAs.PerformClick()
+        f.tsmNew.PerformClick()
+        f.tsmOpen.PerformClick()
+        f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Resultant
+        f.tvwResultants.SelectedNode = cResultant(0).node
+        Console.WriteLine("graphs=[" & cStand(0).cExForest.sErrMsg & "][" & cStand(0).cReForest(0).cForest.sErrMsg & "]")
+        Console.WriteLine("vdyp=" & Table(cStand(0).cExYield))
+    End Sub
+
     Public Sub ImportWoodlot3Csv(ByVal f As frmWoodlot, ByVal tmp As String)
         IO.File.WriteAllLines(tmp & "w3.csv", {"Woodlot 3 export", "NAME,AREA,AGE,SILVI,FIZ,EXISTINGMGNT,FUTUREMGNT,VSITEINDEX,VS1,VP1,VS2,VP2,TS1,TP1,HAR1",
             """092B001 1"",3.5,45,C,B,VDYP,TIPSY,24,FD,60,HW,40,FD,100,70", """092B001 2 A"",1.2,1985,P,B,VDYP,VDYP,20,PL,100,,,,,90"})
@@ -359,6 +376,13 @@ Public Class ProjectTests
         Assert.Contains("project=W1234:2004:85:95:1200:Coast:True", out)
         Assert.Contains("vdyp=DoNotUpdate 10/500/600/350,150,0,0,0,0 20/1000/1200/700,300,0,0,0,0 30/1500/1800/1050,450,0,0,0,0", out)
         Assert.Contains("tipsy=DoNotUpdate 10/300/500/300,0,0,0,0,0 20/600/1000/600,0,0,0,0,0", out)
+    End Sub
+
+    <Fact>
+    Public Sub Woodlot3LotSavedAndOpenedKeepsItsYields()
+        Dim out As String = RunProbe("ProjectProbe.LotSavedAndOpened")
+        Assert.Contains("graphs=[][]", out)
+        Assert.Contains("vdyp=DoNotUpdate 10/500/600/350,150", out)
     End Sub
 
     <Fact>

@@ -29,12 +29,17 @@ Public Module StartProbe
         Console.WriteLine("coastutil=" & f.cmbUtilization.Items.Count & ":" & modFile.cProject.DefaultUtilizationFile.Code)
     End Sub
 
+    Private Declare Function XOpenDisplay Lib "libX11" (ByVal name As IntPtr) As IntPtr
+
     ''' <summary>
     ''' Starts this assembly as the program with the job "Module.Sub" in a temp folder of its own
     ''' (HOME and TMPDIR), which <paramref name="prepare"/> may fill first, and returns what it
     ''' printed. A run that waits on a dialog is ended instead of holding the test run.
     ''' </summary>
     Friend Function RunProbe(ByVal job As String, Optional ByVal prepare As Action(Of String) = Nothing) As String
+        ' Xvfb resets when its last client leaves, and a program started meanwhile cannot open the
+        ' display: the test run holds a connection of its own from before the first program on.
+        Static display As IntPtr = XOpenDisplay(IntPtr.Zero)
         Dim tmp As String = IO.Path.Combine(IO.Path.GetTempPath(), "Woodlot4Tests-" & Guid.NewGuid.ToString("N")) & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(tmp)
         If prepare IsNot Nothing Then prepare(tmp)
