@@ -42,11 +42,16 @@ Public Module StartedProgram
         Return 0
     End Function
 
+    Private Declare Function XOpenDisplay Lib "libX11" (ByVal name As IntPtr) As IntPtr
+
     ''' <summary>
     ''' Runs the child in a temp folder of the test's own, which holds the batch program's folder
     ''' and the program's temp folder, and returns its output lines.
     ''' </summary>
     Friend Function Run(ByVal job As String) As String()
+        ' Xvfb resets when its last client leaves, and a program started meanwhile cannot open the
+        ' display: the test run holds a connection of its own from before the first program on.
+        Static display As IntPtr = XOpenDisplay(IntPtr.Zero)
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "TIPSYcsvTests-" & Guid.NewGuid.ToString("N"))
         IO.Directory.CreateDirectory(folder & "/btipsy")
         IO.File.WriteAllText(folder & "/btipsy/btipsy.exe", "")
