@@ -470,7 +470,7 @@ Retry:
 
         AddMsgComplete(loadIdx, "", True)
         frmWoodlot.proPercent1.Value = 0
-        frmWoodlot.proPercent1.Maximum = cResultant.GetUpperBound(0)
+        frmWoodlot.proPercent1.Maximum = Math.Max(0, cResultant.GetUpperBound(0))
         frmWoodlot.proPercent1.Minimum = 0
         loadIdx = AddMsg("Calculating Area", eMsgTyp.PendingTask, True)
         ' Net areas are computed only after all resultants and shapes are loaded.

@@ -160,6 +160,16 @@ Public Module ProjectProbe
         Console.WriteLine("description=" & (cProject.Description = typed) & ":" & cProject.tmpNumChanges & ":" & cProject.Description.Replace(vbLf, "/"))
     End Sub
 
+    Public Sub EmptyProjectOpens(ByVal f As frmWoodlot, ByVal tmp As String)
+        Answer(tmp & "empty.wlt", tmp & "empty.wlt")
+        f.txtTenure.Text = "W0042"
+        f.cmbCoastInterior.SelectedIndex = 1
+        f.tsmSaveAs.PerformClick()
+        f.tsmNew.PerformClick()
+        f.tsmOpen.PerformClick()
+        Console.WriteLine("empty=" & f.Visible & ":" & cProject.Tenure & ":" & cProject.CoastInterior.ToString & ":" & cResultant.Length & ":" & cSpecVRI.Length)
+    End Sub
+
     Public Sub OpenRecalculates(ByVal f As frmWoodlot, ByVal tmp As String)
         WriteStands(tmp & "stands.txt")
         Answer(tmp & "stands.txt", tmp & "plan.wlt", tmp & "plan.wlt")
@@ -418,6 +428,12 @@ Public Class ProjectTests
     Public Sub MultiLineDescriptionTypedUnderMonoOpensAgainTheSame()
         Dim out As String = RunProbe("ProjectProbe.MultiLineDescription")
         Assert.Contains("description=True:0:North block/2026 plan/roads", out)
+    End Sub
+
+    <Fact>
+    Public Sub ProjectSavedWithNoStandsOpensAgain()
+        Dim out As String = RunProbe("ProjectProbe.EmptyProjectOpens")
+        Assert.Contains("empty=True:W0042:Coast:0:24", out)
     End Sub
 
     <Fact>
