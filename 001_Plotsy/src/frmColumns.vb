@@ -147,8 +147,8 @@ Public Class frmColumns
     Private Sub lstSelected_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstSelected.DoubleClick
         If lstSelected.SelectedIndex = -1 Then Exit Sub
 
-        lstColumns.Items.Add(lstSelected.SelectedItem)
         lstSelected.Items.Remove(lstSelected.SelectedItem)
+        UpdateList()
 
         EnableColumnButtons()
     End Sub
