@@ -274,8 +274,8 @@ Partial Public Class frmEditTemplate
         If edtGraph.AppTypeID = -1 Then Exit Sub
         If AxisID = -1 Then Exit Sub
 
-        ' Updating makes chkMinMax_CheckedChanged return at once while the axis loads, so setting
-        ' chkMinMax here neither writes back nor changes the enabled state of the min/max boxes.
+        ' Updating makes chkMinMax_CheckedChanged return after setting the enabled state of the
+        ' min/max boxes while the axis loads, so setting chkMinMax here does not write back.
         Updating = True
 
         ' The change handlers return while tbsEditGraph is hidden, so hiding it here stops the
@@ -533,14 +533,14 @@ Partial Public Class frmEditTemplate
     End Sub
 
     Private Sub chkMinMax_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkMinMax.CheckedChanged
-        ' This is checked before the enabling below, so loading an axis does not toggle the
-        ' min/max boxes.
-        If Updating Then Exit Sub
-
         numScaleMax.Enabled = chkMinMax.Checked
         numScaleMin.Enabled = chkMinMax.Checked
         lblScaleMin.Enabled = chkMinMax.Checked
         lblScaleMax.Enabled = chkMinMax.Checked
+
+        ' This is checked after the enabling above, so loading an axis sets the min/max boxes
+        ' without writing back.
+        If Updating Then Exit Sub
 
         If tbsEditGraph.Visible = False Then Exit Sub
 
