@@ -120,7 +120,7 @@ Partial Public Class frmEditTemplate
         Dim i As Integer
 
         e.DrawBackground()
-        Dim brFilled As New SolidBrush(Color.Red)
+        Dim brFilled As Brush = Brushes.Red
 
         ' Make sure we have an item
         If e.Index = -1 Then Exit Sub
