@@ -229,6 +229,7 @@ Private Sub DrawInput()
         picReport.Width = maxCol + 1
 
         If reptB IsNot Nothing Then reptB.Dispose()
+        If reptG IsNot Nothing Then reptG.Dispose()
         reptB = New Bitmap(picReport.Width, picReport.Height)
         reptG = Graphics.FromImage(reptB)
 
@@ -243,6 +244,7 @@ Private Sub DrawInput()
             rect.Height = hdrht
             rect.X = 0
             rect.Width = hdrwd
+            If HeaderBrush IsNot Nothing Then HeaderBrush.Dispose()
             HeaderBrush = New LinearGradientBrush(rect, colButtonLight, colButtonDark, LinearGradientMode.Vertical)
             reptG.FillRectangle(HeaderBrush, rect)
             reptG.DrawRectangle(HeaderPen, rect)
@@ -323,6 +325,7 @@ Private Sub DrawInput()
             ' LinearGradientBrush throws on a zero-size rectangle, so the row-number brush is only
             ' rebuilt when rect has width.
             If rect.Width > 0 Then
+                HeaderBrush.Dispose()
                 HeaderBrush = New LinearGradientBrush(rect, colButtonLight, colButtonDark, LinearGradientMode.Vertical)
             End If
             For j2 = 0 To System.Math.Min(RowMax, cTextFile.DataRows.GetUpperBound(0))
@@ -365,7 +368,11 @@ Private Sub DrawInput()
                     ' line up under their headers. Delimiters inside quotes are treated like any
                     ' other, as in the Split used to size cols.
                     If tchars(ichar) = ch1 Then
-                        rect.X = (hdrwd) + cols(usecol) * cwd
+                        If usecol <= cols.GetUpperBound(0) Then
+                            rect.X = (hdrwd) + cols(usecol) * cwd
+                        Else
+                            rect.X += cwd
+                        End If
                         usecol += 1
                     Else
                         reptG.DrawString(tchars(ichar), frnt, frncol, rect, HAlign)
@@ -808,6 +815,7 @@ Private Sub EditColumn(curItemID As Integer)
             End If
         End If
     End With
+    f.Dispose()
     
     ShowInput
     
@@ -826,18 +834,19 @@ Private Sub FindColumns()
     ' find the columns automatically
     
     With cTextFile.cTemplate
+        ' Delimited column names come from RowHeader, or the first file line when there is no
+        ' header row or it lies past the end of the file, so DataRows must hold at least one line.
+        Dim hdr As Integer = If(.RowHeader > cTextFile.DataRows.GetUpperBound(0), 0, System.Math.Max(.RowHeader, 0))
         If .eDel = eDelim.Fixed Then
             ProcessFixed()     ' fixed
         ElseIf .eDel = eDelim.TASS Then
             ' ProcessTASS must run first because ProcessFixed scans from the RowFirst it sets.
             ProcessTASS()
-            ProcessFixed()
+            If .RowFirst > -1 Then ProcessFixed()
         ElseIf .eDel = eDelim.Other Then
-            ' Delimited column names always come from the first file line, not from RowHeader, so
-            ' DataRows must hold at least one line.
-            ProcessColumns(cTextFile.DataRows(0),.OtherDelim)   ' other
+            ProcessColumns(cTextFile.DataRows(hdr),.OtherDelim)   ' other
         Else
-            ProcessColumns(cTextFile.DataRows(0),cDelim(.eDel))
+            ProcessColumns(cTextFile.DataRows(hdr),cDelim(.eDel))
         End If
     End With
     
@@ -957,7 +966,7 @@ Friend Shared Function SplitCSV(lin As String, delim As Char) As String()
     ' utility to to extract CSV values
     
     Dim mark As Boolean = False
-    ' Holds at most 101 fields; a line with more unquoted delimiters overflows the array.
+    ' Starts with room for 101 fields and grows when a line has more.
     Dim strngs() As String = New String(100) {}, i As Integer, opos As Integer
 
     Dim strng As Integer = -1 ' String index
@@ -976,6 +985,7 @@ Friend Shared Function SplitCSV(lin As String, delim As Char) As String()
         ElseIf lin.Chars(i) = delim Then
             If mark Then Continue For
             strng += 1
+            If strng > strngs.GetUpperBound(0) Then ReDim Preserve strngs(strng)
             strngs(strng) =  lin.Substring(station, llen-1).Trim().Replace("""","")
             llen = 0
             station = i+1
@@ -983,6 +993,7 @@ Friend Shared Function SplitCSV(lin As String, delim As Char) As String()
     Next
     strng += 1
     llen += 1
+    If strng > strngs.GetUpperBound(0) Then ReDim Preserve strngs(strng)
     strngs(strng) =  lin.Substring(station, llen-1).Trim().Replace("""","")   ' last
 
 

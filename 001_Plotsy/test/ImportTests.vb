@@ -145,6 +145,8 @@ Public Class ImportTests
         Assert.Equal(Heights, Column(ds, 1))
         Assert.Equal(BADVAL, ds.Data(2, 1))
         Assert.Equal(340.0, ds.Data(2, 7))
+        ' A line of more than 101 fields keeps them all.
+        Assert.Equal("119", frmImport.SplitCSV(String.Join(",", Enumerable.Range(0, 120)), ","c)(119))
         Assert.Empty(unanswered)
     End Sub
 
