@@ -107,7 +107,7 @@ Partial Public Class frmPLOTSY
 
         ' Exactly one of the Series and Themes buttons is shown, chosen by whether the template
         ' has a theme column. With no template selected, both keep their last visibility.
-        If lstGraphTemplate.SelectedIndex <> -1 Then
+        If lstGraphTemplate.SelectedIndex <> -1 AndAlso lstGraphTemplate.SelectedIndex <= Graph.GetUpperBound(0) Then
             butSeries.Visible = (Graph(lstGraphTemplate.SelectedIndex).defThemeColID = -1)
             butThemes.Visible = (Graph(lstGraphTemplate.SelectedIndex).defThemeColID <> -1)
         End If

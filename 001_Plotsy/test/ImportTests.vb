@@ -42,6 +42,7 @@ Public Class ImportTests
         File.Delete(pathUser & "monitor.dat")
         AppInfo = {}
         Graph = {}
+        glbGraphID = -1
         cMonitor = {}
         For Each t In Directory.GetFiles(pathTemplates, "*.int")
             File.Delete(t)
