@@ -452,6 +452,7 @@ Partial Public Class frmPLOTSY
         'Clear memory, as these are unmanaged resources.
         txtf.Dispose()
         fntSerThm.Dispose()
+        fntTitle.Dispose()
         txtbrush.Dispose()
         pn.Dispose()
         ptc.Dispose()
