@@ -63,8 +63,8 @@ Partial Public Class frmPLOTSY
             ' Set up data display
             If curDisplayMode = eDisplayMode.Overlay Then
                 ' Overlay keeps only runs whose template X-axis units equal those of the first
-                ' run's template. Runs without a template after SetDataSourceCurGraphTemplate are
-                ' dropped.
+                ' run with a template. Runs without a template after SetDataSourceCurGraphTemplate
+                ' are dropped.
                 ReDim DataSource(curDataSource.GetUpperBound(0))
 
                 ovelayStartID = -1
@@ -74,7 +74,7 @@ Partial Public Class frmPLOTSY
                         SetDataSourceCurGraphTemplate(curDataSource(i))
                     End If
                     If curDataSource(i).curGraphTemplateID <> -1 Then
-                        If Graph(curDataSource(i).curGraphTemplateID).Axes(0).calcUnits = Graph(curDataSource(0).curGraphTemplateID).Axes(0).calcUnits Then
+                        If ovelayStartID = -1 OrElse Graph(curDataSource(i).curGraphTemplateID).Axes(0).calcUnits = Graph(DataSource(0).curGraphTemplateID).Axes(0).calcUnits Then
                             ovelayStartID = ovelayStartID + 1
                             DataSource(ovelayStartID) = curDataSource(i)
                         End If
@@ -91,7 +91,7 @@ Partial Public Class frmPLOTSY
             '----------------------------------
             ' Calculate general parameters
             '----------------------------------	
-            If DataSource(0).curGraphTemplateID <> -1 Then
+            If DataSource.GetUpperBound(0) >= 0 AndAlso DataSource(0).curGraphTemplateID <> -1 Then
                 ' Get scaling to maximise graph size
                 If chkScale.Checked Then
                     ' When checked, axes are sized over all loaded runs, so every page or overlay
@@ -200,7 +200,7 @@ Partial Public Class frmPLOTSY
                             If Graph(DataSource(0).curGraphTemplateID).Axes(2).LockXAxis = 1 Then
                                 msl = (Graph(DataSource(0).curGraphTemplateID).Axes(2).calcMax - Graph(DataSource(0).curGraphTemplateID).Axes(2).calcMin) * Graph(DataSource(0).curGraphTemplateID).Axes(2).calcScale
                             End If
-                            gr.DrawLine(p2, .x, .y, .x, .y + CL.ay2.ht)
+                            gr.DrawLine(p2, .x, .y + CL.ay2.ht - msl, .x, .y + CL.ay2.ht)
                         End With
                     End If
                     p2.Dispose()
@@ -346,7 +346,7 @@ Partial Public Class frmPLOTSY
     Private Sub frmPLOTSY_DragOver(ByVal sender As Object, ByVal e As DragEventArgs) Handles Me.DragOver
         If e.Data.GetDataPresent(DataFormats.FileDrop) = True Then
             ' Without a drop effect the DragDrop event is not raised.
-            e.Effect = DragDropEffects.Move
+            e.Effect = DragDropEffects.Copy
         End If
     End Sub
 
