@@ -412,6 +412,7 @@ Partial Public Class frmPLOTSY
 
     If Me.Visible = False Then Exit Sub
 
+    If Not (g Is Nothing) Then g.Dispose()
     If Not (b Is Nothing) Then b.Dispose()
     b = New Bitmap(picMain.Width, picMain.Height)
     g = Graphics.FromImage(b)
@@ -548,6 +549,7 @@ Partial Public Class frmPLOTSY
           Me.tsmRecentFiles.DropDownItems.Add(i.ToString & " " & tmpFile, Nothing, AddressOf RecentFile)
         End If
       Next
+      .Close()
     End With
   End Sub
 
