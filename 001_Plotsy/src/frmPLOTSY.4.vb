@@ -429,6 +429,7 @@ Partial Public Class frmPLOTSY
         End If
 
         For ds = 0 To curDataSource.GetUpperBound(0)
+            If curDataSource(ds).Data Is Nothing Then Continue For
             Dim idCnt As Integer
             Dim idCnt2 As Integer = -1
             Dim cVal() As Double = {}

@@ -274,8 +274,8 @@ Partial Public Class frmPLOTSY
 
                     'for each section
                     For i = 0 To curDataSource.GetUpperBound(0)
-                        ' Only sources on the same template as the first one are scanned.
-                        If curDataSource(0).curGraphTemplateID = curDataSource(i).curGraphTemplateID Then
+                        ' Only sources with data on the same template as the first one are scanned.
+                        If curDataSource(0).curGraphTemplateID = curDataSource(i).curGraphTemplateID AndAlso curDataSource(i).Data IsNot Nothing Then
                             'for each lower limit value
                             For m = 0 To LowerLimit.GetUpperBound(0)
                                 'look up value in related colid.
