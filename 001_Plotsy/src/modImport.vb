@@ -135,7 +135,7 @@ Module modImport
                 ElseIf eSect = eSectTemplate.none Then
                     Continue For
                 ElseIf eSect = eSectTemplate.Template Then
-                    ProcessTemplate(ln, cTemplate)
+                    ProcessTemplate(lns(i).TrimStart, cTemplate)
                 ElseIf eSect = eSectTemplate.Colums Then
                     ProcessColumns(ln, cTemplate)
                 End If
@@ -198,7 +198,7 @@ Module modImport
 
     Private Sub ProcessTemplate(ln As String, ctemplate As clsTextTemplate)
 
-        Dim lns() As String = ln.Split(CChar("="))
+        Dim lns() As String = ln.TrimEnd.Split(New Char() {CChar("=")}, 2)
         With ctemplate
 
             Select Case lns(0).ToLower
@@ -210,7 +210,7 @@ Module modImport
                 ' eDelim range.
                 Case "delimiter" : .eDel = CType(Convert.ToInt32(lns(1)), eDelim)
                 ' Only the first character of the value is kept.
-                Case "otherdelim" : .OtherDelim = lns(1)(0)
+                Case "otherdelim" : .OtherDelim = ln.Substring(ln.IndexOf("="c) + 1)(0)
                 Case Else
                     AddMsg("[TEMPLATE] item not found:" & ln, eMsgTyp.warn)
             End Select
