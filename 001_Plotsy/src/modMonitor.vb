@@ -55,7 +55,7 @@ Module modMonitor
                         cMonitor(cMonitor.GetUpperBound(0)) = cTempMonitor
                     ElseIf cTempMonitor IsNot Nothing AndAlso
                             ln.Contains("=") Then
-                        Dim lns2() As String = ln.Split(CChar("="))
+                        Dim lns2() As String = ln.Split(New Char() {CChar("=")}, 2)
                         ' Keys are matched without regard to case, and unknown keys are ignored.
                         ' Keys that are not present keep the clsMonitor defaults. IsMonitoring is
                         ' never read, so loaded monitors start with it False.
