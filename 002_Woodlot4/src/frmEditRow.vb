@@ -108,6 +108,7 @@ Public Class frmEditRow
             End If
             ' cRow must already be set here. Saved entries are matched case-insensitively on the
             ' same key GetRow stores, and only the first match is ticked.
+            AllowCheck = True
             For i As Integer = 0 To cRow.sList.GetUpperBound(0)
                 For j As Integer = 0 To lstItems.Items.Count - 1
                     If cLists(ListID).Classifier Is Nothing Then
@@ -121,12 +122,13 @@ Public Class frmEditRow
                     End If
                 Next
             Next
+            AllowCheck = False
         End If
     End Sub
 
     Private Sub lstItems_ItemCheck(sender As Object, e As System.Windows.Forms.ItemCheckEventArgs) Handles lstItems.ItemCheck
         ' While AllowCheck is False, every check change is reverted. Only the mouse click handler
-        ' turns it on, and only around its own toggle.
+        ' and the column change turn it on, and only around their own ticking.
         If AllowCheck = False Then
             e.NewValue = e.CurrentValue
         End If
