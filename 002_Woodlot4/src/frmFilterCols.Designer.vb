@@ -249,7 +249,7 @@ Partial Class frmFilterCols
         '
         Me.cmdOK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.cmdOK.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.cmdOK.Location = New System.Drawing.Point(508, 557)
+        Me.cmdOK.Location = New System.Drawing.Point(508, 465)
         Me.cmdOK.Name = "cmdOK"
         Me.cmdOK.Size = New System.Drawing.Size(133, 28)
         Me.cmdOK.TabIndex = 19
