@@ -93,7 +93,7 @@ Public Class frmFilterCols
             ReDim Preserve cColFilter(i)
             cColFilter(i) = New clsColFilter
             cColFilter(i).sName = newName
-            Me.cmbColFilter.Items.Add(cColFilter(i))
+            ShowColFilter()
             Me.cmbColFilter.SelectedItem = cColFilter(i)
         End If
     End Sub
@@ -280,7 +280,7 @@ Public Class frmFilterCols
     Private Sub cmdDeleteFilter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteFilter.Click
         Dim tCurIndex As Integer
 
-        If curColFilter IsNot Nothing Then
+        If curColFilter IsNot Nothing AndAlso curColFilter IsNot NewColFilter Then
             tCurIndex = Me.cmbColFilter.SelectedIndex
             If System.Windows.Forms.MessageBox.Show("Delete Column Filter '" & curColFilter.sName & "'", _
                                                     "Delete Column Filter", _
@@ -310,6 +310,7 @@ Public Class frmFilterCols
     End Sub
 
     Private Sub cmdExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExport.Click
+        If curColFilter Is Nothing Then Exit Sub
         Dim mySaveFileDialog As New SaveFileDialog
 
         '     Set the Filter string. 
