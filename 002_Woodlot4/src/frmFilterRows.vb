@@ -29,11 +29,14 @@ Public Class frmFilterRows
 
         lstFilter.Items.Clear()
         If Not curRowFilter Is Nothing Then
+            Dim prevAllow As Boolean = AllowCheckFilter
+            AllowCheckFilter = True
             With curRowFilter
                 For i As Integer = 0 To .cRows.GetUpperBound(0)
                     lstFilter.Items.Add(.cRows(i), .cRows(i).inUse)
                 Next
             End With
+            AllowCheckFilter = prevAllow
         End If
         UpdateButtons()
     End Sub
@@ -228,6 +231,7 @@ Public Class frmFilterRows
     Private Sub cmdExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExport.Click
         'Export current row filter
 
+        If curRowFilter Is Nothing Then Exit Sub
         Dim dialog As New SaveFileDialog
         dialog.Filter = "Row Filter (*.wrf)|*.wrf"
         dialog.Title = "Export Woodlot Row Filter"
