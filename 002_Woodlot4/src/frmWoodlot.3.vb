@@ -75,10 +75,11 @@ Partial Public Class frmWoodlot
     End Sub
 
     ''' <summary>
-    ''' The cancel flag is set from CloseProject, but the placement is saved in either case.
+    ''' The cancel flag is set from CloseProject, and the placement is saved only when the close goes ahead.
     ''' </summary>
     Private Sub frmWoodlot_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         e.Cancel = Not CloseProject()
+        If e.Cancel Then Exit Sub
 
         rgkWoodlot.SetValue("ScreenMode", Convert.ToInt32(Me.WindowState))
         ' The window is switched to Normal before its bounds are read, so a maximized or minimized
@@ -315,7 +316,7 @@ Partial Public Class frmWoodlot
         frm.ShowDialog()
         ' The active row filter follows the selection made in the dialog, not the one in the main
         ' list.
-        curRowFilter = cRowFilter(frm.cmbRowFilter.SelectedIndex)
+        If frm.cmbRowFilter.SelectedIndex = -1 Then curRowFilter = Nothing Else curRowFilter = cRowFilter(frm.cmbRowFilter.SelectedIndex)
         ShowRowFilters()
         frm.Dispose()
     End Sub
