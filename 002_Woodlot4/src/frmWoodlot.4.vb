@@ -89,12 +89,14 @@ Partial Public Class frmWoodlot
 
     Private Sub tvwResultants_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles tvwResultants.NodeMouseClick
         Dim r As Integer
+        Dim s As Integer
 
         HideResultant()
 
-        ' r stays -1 for stand nodes and for names without a numeric suffix. A left click then
-        ' clears the resultant selection.
+        ' r stays -1 for stand nodes and for names without a numeric suffix. A left click on a
+        ' stand node shows that stand's summary; on other such nodes it clears the selection.
         r = -1
+        s = -1
         If e.Node Is Nothing = False Then
 
             If e.Node.Name.Substring(0, 1) = "R" Then
@@ -105,7 +107,7 @@ Partial Public Class frmWoodlot
 
             If e.Node.Name.Substring(0, 1) = "S" Then
                 If gIsNumeric(e.Node.Name.Substring(1)) = True Then
-                    Dim s As Integer = Convert.ToInt32(e.Node.Name.Substring(1))
+                    s = Convert.ToInt32(e.Node.Name.Substring(1))
                     curResID = -1
                     curStandID = s
                 End If
@@ -113,7 +115,12 @@ Partial Public Class frmWoodlot
         End If
         If e.Button = Windows.Forms.MouseButtons.Left Then
 
-            SelectNode(r)
+            If r = -1 AndAlso s <> -1 Then
+                ShowResultant()
+                EnableButtons()
+            Else
+                SelectNode(r)
+            End If
         ElseIf e.Button = Windows.Forms.MouseButtons.Right AndAlso r <> -1 Then
             mncTreeview.Tag = r
             mncTreeview.Show(tvwResultants, e.X, e.Y)
@@ -258,7 +265,7 @@ Partial Public Class frmWoodlot
             End If
             If cForest.sErrMsg = "" Then
                 For i = 0 To cYield.Errors.GetUpperBound(0)
-                    cForest.sErrMsg = cYield.Errors(i) & vbCrLf
+                    cForest.sErrMsg = cForest.sErrMsg & cYield.Errors(i) & vbCrLf
                 Next
             End If
             If cForest.sErrMsg = "" Then
@@ -357,15 +364,15 @@ Partial Public Class frmWoodlot
 
                 If maxMAIyr > 0 Then g.DrawLine(Pens.DarkCyan, CType(maxMAIyr * GraphSclFactX, Single), 0, CType(maxMAIyr * GraphSclFactX, Single), graphHt)
                 g.DrawString("Culmination: " & maxMAIyr.ToString("0") & " yrs (" & cYield.GetVolume(maxMAIyr).ToString("0.0") & "m³)", pnl.Font, Brushes.DarkCyan, CType(maxMAIyr * GraphSclFactX, Single), 0)
-                g.DrawString("cMAI: " & (cYield.GetVolume(maxMAIyr) / maxMAIyr).ToString("0.00") & " m³/ha/yrs", pnl.Font, Brushes.DarkGreen, CType(maxMAIyr * GraphSclFactX, Single), 32)
+                If maxMAIyr > 0 Then g.DrawString("cMAI: " & (cYield.GetVolume(maxMAIyr) / maxMAIyr).ToString("0.00") & " m³/ha/yrs", pnl.Font, Brushes.DarkGreen, CType(maxMAIyr * GraphSclFactX, Single), 32)
 
                 ' With no harvest age set, the minimum harvest age is derived. For partial cuts it
                 ' is offset by the years since the current resultant's stand was established.
                 If letHarvAge = -1 Then
                     Dim youth As Integer = 0
-                    If cStand(curStandID).cReForest(0).Silvi = eSilv.PartialCut Then
-                        If cResultant(curResID).cStand.YearEstablished <> 0 Then
-                            youth = curYear - cResultant(curResID).cStand.YearEstablished
+                    If cStand(curStandID).cReForest.GetUpperBound(0) > -1 AndAlso cStand(curStandID).cReForest(0).Silvi = eSilv.PartialCut Then
+                        If cStand(curStandID).YearEstablished <> 0 Then
+                            youth = curYear - cStand(curStandID).YearEstablished
                         End If
                     End If
 

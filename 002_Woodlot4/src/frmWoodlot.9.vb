@@ -523,12 +523,14 @@ Partial Public Class frmWoodlot
             updateYieldGraph(bGF, gGF, pnlGraphF, Nothing)
             cmdPlotsyF.Enabled = False
         Else
-            cResultant(curResID).cStand.cReForest(0).cForest = c
+            ' A stand node shows the stand summary, with no resultant selected.
+            Dim st As clsStand = If(curResID = -1, cStand(curStandID), cResultant(curResID).cStand)
+            st.cReForest(0).cForest = c
             ' A result above zero means a default BEC was applied to one or more yields.
-            If PrepYield(cResultant(curResID).cStand) > 0 Then MessageBox.Show("Default BEC applied to yields because no BEC was specified, select a default BEC on the project screen or select each polygons BEC independently.")
-            pnlForestF.Tag = cResultant(curResID).cStand.cReForest(0).cForest
-            pnlGraphF.Tag = cResultant(curResID).cStand.cReForest(0).cYield
-            updatePanelForest(bF, gF, pnlForestF, c, cResultant(curResID).cStand.SiteIndexX10)
+            If PrepYield(st) > 0 Then MessageBox.Show("Default BEC applied to yields because no BEC was specified, select a default BEC on the project screen or select each polygons BEC independently.")
+            pnlForestF.Tag = st.cReForest(0).cForest
+            pnlGraphF.Tag = st.cReForest(0).cYield
+            updatePanelForest(bF, gF, pnlForestF, c, st.SiteIndexX10)
             updateYieldGraph(bGF, gGF, pnlGraphF, c)
             ' The Boolean result of updateYieldGraph enables the plots button.
             cmdPlotsyF.Enabled = updateYieldGraph(bGF, gGF, pnlGraphF, c)

@@ -290,6 +290,9 @@ Public Module PolygonProbe
         Fire(f, "tsbPolygonSplit_Click")
         Dump("split", eColumn.Polygon, eColumn.Subpolygon, eColumn.AreaGross)
         Tree(f, "splittree")
+        ' A left click on the stand node shows the stand's summary.
+        Fire(f, "tvwResultants_NodeMouseClick", New TreeNodeMouseClickEventArgs(cResultant(1).node.Parent, MouseButtons.Left, 1, 0, 0))
+        Console.WriteLine("standnode=" & curResID & "," & curStandID & "|" & f.lblMapPolySub.Text & "|" & f.pnlSummary.Visible)
         ' Unlink piece B into a stand of its own, then delete it.
         f.mncTreeview.Tag = 2
         Fire(f, "mnuUnlinkPolygon_Click")
@@ -624,6 +627,7 @@ Public Class PolygonTests
         Assert.Contains("split1=12,,0.5", out)
         Assert.Contains("split2=12,B,0.5", out)
         Assert.Contains("splittree=FMLB:True[R00000:093A001 11:issue.ico,S00001:093A001 12:[R00001:0:issue.ico,R00002:1:issue.ico]]", out)
+        Assert.Contains("standnode=-1,1|093A001 12 (piece 1) (2 pieces)|True", out)
         Assert.Contains("unlink=3:True", out)
         Assert.Contains("unlinktree=FMLB:True[R00000:093A001 11:issue.ico,R00001:093A001 12:issue.ico,R00002:093A001 12:issue.ico]", out)
         Assert.Contains("deltree=FMLB:True[R00000:093A001 11:issue.ico,R00001:093A001 12:issue.ico]", out)
