@@ -94,9 +94,9 @@ Partial Public Class frmWoodlot
                     y = y + rowht
                 End If
 
-                ' All three tables share this fixed top, four rows down, whatever optional rows
-                ' were drawn above. Their headers therefore line up.
-                xp = rowht * 4
+                ' All three tables share this top, four rows down or below the last optional row
+                ' drawn above. Their headers therefore line up.
+                xp = Math.Max(rowht * 4, y)
                 y = xp
                 x = 10
                 For i As Integer = 0 To colWs.GetUpperBound(0)
@@ -118,7 +118,7 @@ Partial Public Class frmWoodlot
                 For i As Integer = 0 To .Species.GetUpperBound(0)
                     For cn As Integer = 0 To colWs.GetUpperBound(0)
                         rects(cn).Y = rects(cn).Y + rects(cn).Height
-                        rects(cn).Height = rowht
+                        rects(cn).Height = rowht * YF
                     Next
                     g.DrawRectangles(Pens.SlateBlue, rects)
                     If .Species(i) IsNot Nothing Then
@@ -136,7 +136,7 @@ Partial Public Class frmWoodlot
                 Next
                 For cn As Integer = 0 To colWs.GetUpperBound(0)
                     rects(cn).Y = rects(cn).Y + rects(cn).Height
-                    rects(cn).Height = rowht
+                    rects(cn).Height = rowht * YF
                 Next
                 g.FillRectangles(Brushes.Lavender, rects)
                 g.DrawRectangles(Pens.SlateBlue, rects)
@@ -148,7 +148,7 @@ Partial Public Class frmWoodlot
                 g.DrawString(((.LiveVolTotx10(iColPEM) + .DeadVolTotx10(iColPEM)) / 10).ToString("0.0"), pnl.Font, Brushes.Black, rects(4), fmtR)
                 For cn As Integer = 0 To colWs.GetUpperBound(0)
                     rects(cn).Y = rects(cn).Y + rects(cn).Height
-                    rects(cn).Height = rowht
+                    rects(cn).Height = rowht * YF
                 Next
                 g.FillRectangles(Brushes.Lavender, rects)
                 g.DrawRectangles(Pens.SlateBlue, rects)
@@ -164,7 +164,7 @@ Partial Public Class frmWoodlot
                 ' Always five rows, so BCLCS_LV must have entries 0 to 4.
                 For i As Integer = 0 To 4
                     r2.Y = r2.Y + r2.Height
-                    r2.Height = rowht
+                    r2.Height = rowht * YF
                     g.DrawRectangle(Pens.SlateBlue, r2.X, r2.Y, r2.Width, r2.Height)
                     g.DrawString((i + 1).ToString + ". " + .BCLCS_LV(i).desc, pnl.Font, Brushes.Black, r2, fmtL)
                 Next
@@ -191,7 +191,7 @@ Partial Public Class frmWoodlot
                 For k As Integer = 0 To sHdrs.GetUpperBound(0)
                     For cn As Integer = 0 To colWs2.GetUpperBound(0)
                         rects2(cn).Y = rects2(cn).Y + rects2(cn).Height
-                        rects2(cn).Height = rowht
+                        rects2(cn).Height = rowht * YF
                     Next
                     g.DrawRectangles(Pens.SlateBlue, rects2)
                     g.DrawString(sHdrs(k), pnl.Font, Brushes.SlateBlue, rects2(0), fmtL)
@@ -288,7 +288,7 @@ Partial Public Class frmWoodlot
                         ' not a whole number, for example when it is empty.
                         CalcSindexHeight(Forest, SiteIndexX10, Convert.ToInt32(sRefAge))
                         g.DrawString(GetColumnForest(eColumn.RefHeight, Forest, False, False), pnl.Font, Brushes.Black, 180 * XF, y * YF)
-                        g.DrawString("VAF: ", pnl.Font, bFor, 220 * XF, y)
+                        g.DrawString("VAF: ", pnl.Font, bFor, 220 * XF, y * YF)
                         g.DrawString(.VAF.ToString("0.0%"), pnl.Font, Brushes.Black, 250 * XF, y * YF)
                         y = y + rowht
                         ' FIP-started stands show crown closure in place of trees per hectare and
@@ -343,6 +343,7 @@ Partial Public Class frmWoodlot
                             g.DrawString(.FertAge.ToString + " m", pnl.Font, Brushes.Black, 90 * XF, y * YF)
                         End If
                         If .ComThin Then
+                            If .Fert Then y = y + rowht
                             g.DrawString("Comm. Thin: ", pnl.Font, bFor, 10 * XF, y * YF)
                             g.DrawString(.CTHeight.ToString + " m", pnl.Font, Brushes.Black, 90 * XF, y * YF)
                             g.DrawString(.CTStemha.ToString + " stems/ha", pnl.Font, Brushes.Black, 130 * XF, y * YF)
@@ -354,7 +355,7 @@ Partial Public Class frmWoodlot
                 End Select
 
                 Dim xp As Integer = 0
-                Dim y1 As Integer = 60
+                Dim y1 As Integer = Math.Max(60, y)
                 ' NC and NSR leave this array empty. Its upper bound is then -1, so the species
                 ' table is skipped.
                 Dim colWs() As Integer = New Integer() {}
@@ -388,10 +389,10 @@ Partial Public Class frmWoodlot
                     For cn As Integer = 0 To colWs.GetUpperBound(0)
                         rects(cn).Height = rowht * YF
                     Next
-                    y1 = 74
+                    y1 = y1 + hdrht
                     For i As Integer = 0 To Forest.Species.GetUpperBound(0)
                         For cn As Integer = 0 To colWs.GetUpperBound(0)
-                            rects(cn).Y = y1 * XF
+                            rects(cn).Y = y1 * YF
                         Next
                         g.DrawRectangles(pFor, rects)
                         If .Species(i) IsNot Nothing Then
@@ -426,6 +427,8 @@ Partial Public Class frmWoodlot
                         y1 = y1 + rowht
                     Next
                 End If
+                bFor.Dispose()
+                pFor.Dispose()
             End With
         End If
         pnl.BackgroundImage = b
