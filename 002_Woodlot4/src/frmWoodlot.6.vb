@@ -478,6 +478,8 @@ Partial Public Class frmWoodlot
                 Return
             End If
             AddMsg("TIPSY not found: " & pathTIPSY & "btipsy.exe", eMsgTyp.err, True)
+            proPercent2.Visible = False
+            Me.Cursor = Cursors.Default
         End If
     End Sub
 #End Region
