@@ -106,7 +106,7 @@ Partial Public Class frmWoodlot
             Dim Aminy As Integer = MinMaxPolygon.minY \ gridsize * gridsize
             Dim Amaxy As Integer = ((CInt(bPolygon.Height / sclPolygon) + MinMaxPolygon.minY) \ gridsize + 1) * gridsize
             For Ay As Single = Aminy To Amaxy Step gridsize
-                Dim AY2 As Single = CSng(CDbl(Ay - MinMaxPolygon.minY) * sclPolygon)
+                Dim AY2 As Single = CSng(CDbl(MinMaxPolygon.maxY - Ay) * sclPolygon)
                 gPolygon.DrawLine(dashpen, 0, AY2, bPolygon.Width, AY2)
             Next
         End If
