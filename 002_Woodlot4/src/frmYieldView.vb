@@ -96,7 +96,7 @@ Public Class frmYieldView
                                 itmX.SubItems.Add((.BasalAreax100 / 100).ToString("0.00"))
                                 itmX.SubItems.Add((.TPHx10 / 10).ToString("0.0"))
                                 For lngSpec As Integer = 0 To yldYield.cSpecies.GetUpperBound(0)
-                                    If yldYield.cSpecies(lngSpec) IsNot Nothing Then
+                                    If yldYield.cSpecies(lngSpec) IsNot Nothing AndAlso yldYield.cSpecies(lngSpec).SpecVRI IsNot Nothing Then
                                         itmX.SubItems.Add((.SpecVolx10(lngSpec) / 10).ToString("0.0"))
                                     End If
                                 Next
