@@ -387,6 +387,7 @@ Module modBTP
     Friend Sub LoadBTP(ByVal filename As String)
         BTP = New clsBTP
         Dim br As New System.IO.BinaryReader(System.IO.File.Open(filename, IO.FileMode.Open, IO.FileAccess.Read))
+        Try
 
         'signature as integer,			'batch input file signature
         'version	as integer,			'major version number
@@ -500,7 +501,9 @@ Module modBTP
         ReadSnagCoefs(br, BTP)
         ReadCwdCoefs(br, BTP)
 
-        br.Close()
+        Finally
+            br.Close()
+        End Try
         br = Nothing
 
         ' Names built from xxx-prefixed members keep the prefix, because lowercase letters at the
@@ -722,12 +725,12 @@ Module modBTP
         For Each ch As Char In bc.Name.ToCharArray
             Select Case ch
                 Case "A"c To "Z"c
-                    If alpha Then name &= " "
+                    If alpha AndAlso Not name.EndsWith(" ") Then name &= " "
                     alpha = 0
                 Case "a"c To "z"c
                     alpha = 1
                 Case "0"c To "9"c
-                    If alpha <> 2 Then name &= " "
+                    If alpha <> 2 AndAlso Not name.EndsWith(" ") Then name &= " "
                     alpha = 2
                 Case Else
                     alpha = 3
@@ -755,6 +758,7 @@ Module modBTP
     ''' </summary>
     Friend Sub SaveBTP(ByVal BTP As clsBTP, ByVal filename As String)
         Dim bw As New System.IO.BinaryWriter(System.IO.File.Create(filename))
+        Try
 
         'signature as integer,			'batch input file signature
         'version	as integer,			'major version number
@@ -860,7 +864,9 @@ Module modBTP
         WriteCwdCoefs(bw, BTP)
 
         bw.Flush()
-        bw.Close()
+        Finally
+            bw.Close()
+        End Try
         bw = Nothing
 
 

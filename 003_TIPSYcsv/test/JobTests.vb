@@ -271,8 +271,8 @@ Public Class JobTests
     Public Sub SaveWritesEveryRowAndTheColumnsItsDatHas()
         Dim lines() As String = Run("save")
         Assert.Equal("Press run to start!", lines(0))
-        Assert.Equal({"Table Num=1 Species  1=FD SIndex  1=25 SComp  1=100 FIZ=C Init Density=1600",
-                      "Table Num=4 Species  1=SW SIndex  1=16 SComp  1=100 FIZ=I Init Density=1400"}, {lines(1), lines(4)})
+        Assert.Equal({"Table Num=1 Species 1=FD SIndex 1=25 SComp 1=100 FIZ=C Init Density=1600",
+                      "Table Num=4 Species 1=SW SIndex 1=16 SComp 1=100 FIZ=I Init Density=1400"}, {lines(1), lines(4)})
         Assert.Equal(5, lines.Length)
     End Sub
 
