@@ -212,9 +212,9 @@ Module modCalculate
 
                             'check to see if the classifier is correct
                             If .ClassifierID = -1 OrElse cClassifiers(.ClassifierID).ResultantItem(cHarvestOrder(i).ResID) Is .Item Then
-                                ' Stands at or above the threshold age add their current
+                                ' Stands above the threshold age add their current
                                 ' unharvested area.
-                                If curYear - cHarvestOrder(i).Established0 >= .value Then
+                                If curYear - cHarvestOrder(i).Established0 > .value Then
                                     .AreaC(y) += cHarvestOrder(i).UnHarvestedArea
                                 End If
                             End If
@@ -228,7 +228,7 @@ Module modCalculate
                             'check to see if the classifier is correct
                             If .ClassifierID = -1 OrElse cClassifiers(.ClassifierID).ResultantItem(cHarvestOrder(i).ResID) Is .Item Then
                                 ' The height comes from the yield at the stand's age in curYear.
-                                If cHarvestOrder(i).cYield.GetHeight(curYear - cHarvestOrder(i).Established0) >= .value Then
+                                If cHarvestOrder(i).cYield.GetHeight(curYear - cHarvestOrder(i).Established0) > .value Then
                                     .AreaC(y) += cHarvestOrder(i).UnHarvestedArea
                                 End If
                             End If
@@ -1284,7 +1284,7 @@ Module modCalculate
                                 ' entry before the CT entry and the CT entry itself, so tID must
                                 ' be at least 1.
                                 VolHa = .cYield.cSpecData(tID - 1).VolumeTotx10 - .cYield.cSpecData(tID).VolumeTotx10
-                                Call Harvest(.UnHarvestedArea, VolHa, .cYield.GetDecidPortion(tID), VolumeToHarvest, HarvVol, HarvDecid, HarvArea)
+                                Call Harvest(.UnHarvestedArea, VolHa, .cYield.GetDecidPortion(.cYield.cSpecData(tID).Age), VolumeToHarvest, HarvVol, HarvDecid, HarvArea)
 
                                 If CreateReport Then
                                     AddReportPoly(y, curYear, i, eMethod.CommercialThin)
@@ -1508,11 +1508,11 @@ Module modCalculate
                                 .UnHarvestedArea -= HarvArea
 
                                 If CreateReport Then
-                                    ' The method value indexes the first dimension of dHarvVolume
-                                    ' directly.
-                                    dHarvVolume(SubMethod, y) += HarvVol
+                                    ' Partial cut methods go to the Partialcut row and all other
+                                    ' methods to the Clearcut row.
+                                    dHarvVolume(If(SubMethod = eMethod.ParitalCutMultiAge OrElse SubMethod = eMethod.ParitalCutFirst OrElse SubMethod = eMethod.ParitalCutSubsequent, eVolHarv.Partialcut, eVolHarv.Clearcut), y) += HarvVol
                                     dHarvVolume(eVolHarv.Deciduous, y) += HarvDecid
-                                    dHarvVolume(eVolHarv.HarvestAge, y) += HarvVol * (curYear - .Established0)
+                                    If .Established0 <> 0 Then dHarvVolume(eVolHarv.HarvestAge, y) += HarvVol * (curYear - .Established0)
                                     If cProject.YearManaged = 0 Then
                                         Select Case cHarvestOrder(BestHarvID).cYield.cYldGrp.YieldType
                                             Case eYieldType.VDYP, eYieldType.NC, eYieldType.NSR
@@ -2027,8 +2027,12 @@ Module modCalculate
                 PG.FillRectangle(myBrush, r)
             End If
         Next
+        myBrush.Dispose()
+        PG.Dispose()
 
+        Dim oldImage As Image = picCalc.BackgroundImage
         picCalc.BackgroundImage = sT
+        If oldImage IsNot Nothing AndAlso oldImage IsNot bV AndAlso oldImage IsNot sT Then oldImage.Dispose()
         picCalc.Refresh()
 
     End Sub
@@ -2116,6 +2120,7 @@ Module modCalculate
                     ' shows only its own series.
                     For y = 0 To FillPath.GetUpperBound(0)
                         gV.FillPath(fill(y), FillPath(y))
+                        FillPath(y).Dispose()
                     Next y
 
                     ReDim pFillBrush(1)
@@ -2144,6 +2149,8 @@ Module modCalculate
                         rect1.Width = Convert.ToSingle(cProject.PlanningHorizon * dx1) - rect1.X
                         gV.FillRectangle(pFillBrush(issues - 1), rect1)
                     End If
+                    pFillBrush(0).Dispose()
+                    pFillBrush(1).Dispose()
                 Else
                     'nothing is being harvested
                     gV.Clear(Color.LightCoral)
@@ -2949,10 +2956,10 @@ Module modCalculate
                 Dim sMissed As String = "Simulation completed prior To this polygon being harvested"
                 If cResultant(ResID).cStand.cReForest(0).Silvi = eSilv.DoNotHarvest Then
                     sMissed = "Don't harvest: " & cResultant(ResID).cStand.cReForest(0).NoHarvReason
-                ElseIf cResultant(ResID).cStand.cReForest(0).Silvi = eSilv.ClearcutSame And cResultant(ResID).cStand.cExForest.YieldType = eYieldType.NC Then
+                ElseIf cResultant(ResID).cStand.cReForest(0).Silvi = eSilv.ClearcutSame AndAlso cResultant(ResID).cStand.cExForest IsNot Nothing AndAlso cResultant(ResID).cStand.cExForest.YieldType = eYieldType.NC Then
                     'set to do not harvest for an NC
                     sMissed = "NC without Reforest"
-                ElseIf cResultant(ResID).cStand.cReForest(0).Silvi = eSilv.ClearcutSame And cResultant(ResID).cStand.cExForest.YieldType = eYieldType.NSR Then
+                ElseIf cResultant(ResID).cStand.cReForest(0).Silvi = eSilv.ClearcutSame AndAlso cResultant(ResID).cStand.cExForest IsNot Nothing AndAlso cResultant(ResID).cStand.cExForest.YieldType = eYieldType.NSR Then
                     'set to do not harvest for an NSR
                     sMissed = "NSR without Reforest"
 

@@ -83,6 +83,9 @@ Public Module HarvestProbe
 
     Public Sub Calculate(ByVal f As frmWoodlot, ByVal tmp As String)
         Open(f, tmp)
+        ' Each year's cut, by method, adds up to its natural and managed volume.
+        Dim rows = Enumerable.Range(0, eVolHarv.Max + 1).Select(Function(r) Enumerable.Range(0, dHarvVolume.GetLength(1)).Sum(Function(y) dHarvVolume(r, y))).ToArray
+        Console.WriteLine("volrows=" & Math.Round(rows(eVolHarv.Clearcut) + rows(eVolHarv.Partialcut) + rows(eVolHarv.CommericalThin) + rows(eVolHarv.Road) - rows(eVolHarv.HarvNatural) - rows(eVolHarv.HarvManaged)) & ":" & (rows(eVolHarv.Partialcut) > 0))
         Dim brute As Integer = 0
         For v As Integer = 1 To 2 * cProject.AAC
             If TestAAC(v, True, False) Then brute = v
@@ -371,6 +374,7 @@ Public Class HarvestTests
     Public Sub CalculateFindsTheLargestVolumeTestAACPassesAndFillsTheReportsAndGraph()
         Dim out As String = RunProbe("HarvestProbe.Calculate")
         Assert.Equal("279:279:279", Value(out, "aac"))
+        Assert.Equal("0:True", Value(out, "volrows"))
         For Each line As String In out.Split({vbLf}, StringSplitOptions.None).Where(Function(l) l.StartsWith("report="))
             Dim r() As String = line.Trim.Split(":"c)
             Assert.True(r(1) = r(2), line)
@@ -511,7 +515,7 @@ Public Class HarvestTests
         Assert.Equal("355000:24500,24500,29500,35500:245000", Value(out, "agegt"))
         Assert.Equal("175000:12500,17500", Value(out, "heightgt"))
         Assert.Equal("1,3,4", Value(out, "blocked"))
-        Assert.Equal("2160:2024 to 2160 ConstraintNotMet:False", Value(out, "issues"))
+        Assert.Equal("2161:2024 to 2161 ConstraintNotMet:False", Value(out, "issues"))
     End Sub
 
     <Fact>
