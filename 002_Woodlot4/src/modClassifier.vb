@@ -278,6 +278,8 @@ Module modClassifier
             RemoveHandler lbl.Click, AddressOf lblEditClassifier
             frmWoodlot.pnlClass.Controls.Remove(lbl)
             frmWoodlot.pnlClass.Controls.Remove(cmb)
+            lbl.Dispose()
+            cmb.Dispose()
         End Sub
         Friend Sub New(ByVal sName As String, ByVal ColType As eColumn, ByVal addClassifier As Integer, Optional ByVal x As Integer = 0, Optional ByVal y As Integer = 0, Optional ByVal wd As Integer = 0, Optional ByVal spc As Integer = 0, Optional ByVal values() As String = Nothing, Optional ByVal iMinMatch As Integer = 0)
             Name = sName
