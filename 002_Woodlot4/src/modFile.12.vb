@@ -470,7 +470,7 @@ Partial Module modFile
                         ' A row at the same age as the one before it, with less volume, marks
                         ' volume removed at that age; the drop is added to prevV so later
                         ' increments still count it as grown.
-                        If cSpecData(I).VolumeTotx10 < cSpecData(I - 1).VolumeTotx10 AndAlso cSpecData(I).Age = cSpecData(I - 1).Age Then prevV += cSpecData(I - 1).VolumeTotx10 - cSpecData(I).VolumeTotx10
+                        If cSpecData(I - 1) IsNot Nothing AndAlso cSpecData(I).VolumeTotx10 < cSpecData(I - 1).VolumeTotx10 AndAlso cSpecData(I).Age = cSpecData(I - 1).Age Then prevV += cSpecData(I - 1).VolumeTotx10 - cSpecData(I).VolumeTotx10
                         ' Volume stays in tenths here; only the comparison matters, so the scale
                         ' does not change the age returned.
                         thisMAI = (cSpecData(I).VolumeTotx10 + prevV) / cSpecData(I).Age
@@ -490,7 +490,7 @@ Partial Module modFile
             For I As Integer = 1 To cSpecData.GetUpperBound(0)
                 If cSpecData(I) IsNot Nothing Then
                     If cSpecData(I).eCT <> eCTType.CT Then
-                        If cSpecData(I).VolumeTotx10 < cSpecData(I - 1).VolumeTotx10 AndAlso cSpecData(I).Age = cSpecData(I - 1).Age Then prevV += cSpecData(I - 1).VolumeTotx10 - cSpecData(I).VolumeTotx10
+                        If cSpecData(I - 1) IsNot Nothing AndAlso cSpecData(I).VolumeTotx10 < cSpecData(I - 1).VolumeTotx10 AndAlso cSpecData(I).Age = cSpecData(I - 1).Age Then prevV += cSpecData(I - 1).VolumeTotx10 - cSpecData(I).VolumeTotx10
                         ' Same calculation as GetCulmination but divided by 10 to leave whole
                         ' units, so 3000 at age 60 gives 5.0.
                         thisMAI = ((cSpecData(I).VolumeTotx10 + prevV) / 10) / cSpecData(I).Age
@@ -515,7 +515,7 @@ Partial Module modFile
             xOffset = 1
             LastAge = age
             For I As Integer = 0 To cSpecData.GetUpperBound(0) - 1
-                If cSpecData(I + 1) IsNot Nothing Then
+                If cSpecData(I) IsNot Nothing AndAlso cSpecData(I + 1) IsNot Nothing Then
                     If cSpecData(I).Age <= age AndAlso cSpecData(I + 1).Age >= age Then
                         ID = I
                         ' Rows at ages 20 and 30 with age 25 give xOffset 0.5.
