@@ -344,7 +344,7 @@ Partial Module modFile
 
             ' The text must be the numeric value of the eDelete member, matching the CInt form
             ' used by GetColumnResultant.
-            Case eColumn.Delete : Changed(cResult.Deleted, CType(CInt(value), eDelete))
+            Case eColumn.Delete : Changed(cResult.Deleted, CType(If(Trim(value) = "", 0, CInt(value)), eDelete))
 
             ' The text is passed through FixFMLB before the classifier is set.
             Case eColumn.FMLB : grpFMLB.SetClassifier(FixFMLB(value), ResultantID, True)
@@ -586,6 +586,7 @@ Partial Module modFile
                 ' CoastInterior setting. A GetUpperBound of -1 means the species array is empty.
                 If cSilv.CrownClosure = -1 Then
                     If cSilv.Species.GetUpperBound(0) = -1 Then Return "[]"
+                    If cSilv.Species(0) Is Nothing Then Return "[]"
                     If cSilv.Species(0).SpecVRI Is Nothing Then Return "[]"
                     If cSilv.Species(0).SpecVRI.cSpecVDYP Is Nothing Then Return "[]"
                     Return "[" & cSilv.Species(0).SpecVRI.cSpecVDYP.defaultCrownClosure(cProject.CoastInterior).ToString & "]"
