@@ -222,6 +222,14 @@ Partial Module modFile
                 'bad dateformat -- use custom parsing
             End Try
         End If
+        'Then the format given by the caller (if any)
+        If OldFmt <> "" Then
+            Try
+                Return Date.ParseExact(sDate, OldFmt, CultureInfo.InvariantCulture)
+            Catch ex As Exception
+                'not in that format -- use custom parsing
+            End Try
+        End If
 
 
         'Custom
@@ -356,6 +364,9 @@ Partial Module modFile
         'sort it
         Dim IsCanadian As Boolean = False
 
+        If month > 9999 And day = 0 And year = 0 Then 'lone number: date serial
+            Return Date.FromOADate(month)
+        End If
         ' A first number over 31 can only be a year, so year-first input is rotated. "2000/4/1"
         ' fills month=2000, day=4, year=1, and the swap gives 2000-04-01.
         If month > 31 Then 'assume year:day:month
@@ -432,7 +443,7 @@ Partial Module modFile
             retVal = retVal.AddMinutes(min)
             If sec >= 0 And sec < 60 Then
                 retVal = retVal.AddSeconds(sec)
-            ElseIf min > 60 Then
+            Else
                 AddMsg("Invalid Second: '" & sDate & "'", eMsgTyp.warn, True)
                 Return retVal
             End If
@@ -713,7 +724,7 @@ Partial Module modFile
                     Return ColNameResultant(ColumnID - 1)
                 End If
             Case Else
-                AddMsg("GetColumnName: " & ColumnID.ToString("0"), eMsgTyp.err, True)
+                AddMsg("GetColumnName: " & CInt(ColumnID).ToString("0"), eMsgTyp.err, True)
                 Return ""
         End Select
     End Function

@@ -72,12 +72,15 @@ Public Module ProjectProbe
         PrintStands()
         Console.WriteLine("block=" & cClassifiers(1).Name & ":" & cClassifiers(1).LookupStr(1))
         Console.WriteLine("shared=" & (cStand(0).cReForest(0).cForest Is cStand(1).cReForest(0).cForest))
+        ' A reference date whose day is a possible month comes back the same.
+        cStand(0).cExForest.dRefDate = New Date(2020, 3, 5)
         f.tsmExportData.PerformClick()
         f.tsmNew.PerformClick()
         f.cmbCoastInterior.SelectedIndex = 1
         f.tsmImportData.PerformClick()
         f.tsmExportData.PerformClick()
         Console.WriteLine("same=" & (IO.File.ReadAllText(tmp & "e1.csv") = IO.File.ReadAllText(tmp & "e2.csv")) & ":" & IO.File.ReadAllLines(tmp & "e1.csv").Length)
+        Console.WriteLine("refdate=" & cStand(0).cExForest.dRefDate.ToString("yyyy-MM-dd"))
     End Sub
 
     ''' <summary>
@@ -390,6 +393,7 @@ Public Class ProjectTests
         Assert.Contains("block=Block:South", out)
         Assert.Contains("shared=True", out)
         Assert.Contains("same=True:5", out)
+        Assert.Contains("refdate=2020-03-05", out)
     End Sub
 
     <Fact>
