@@ -285,7 +285,7 @@ Partial Module modFile
                         If NewResultantIx <> -1 Then UpdatePoly += 1
                     Case eUnique.UniqueID : NewResultantIx = SetResultID(fileTitlesRow(COLnum), UseSPATResultID)
                 End Select
-                If NewResultantIx <> -1 Then
+                If NewResultantIx >= 0 Then
                     ' Makes sure the existing forest and reforest slot 0 both exist before
                     ' PutColumn writes into them.
                     If cResultant(NewResultantIx).cStand.cExForest Is Nothing Then

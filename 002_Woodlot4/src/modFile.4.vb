@@ -60,6 +60,9 @@ Partial Friend Module modFile
         Dim Vol As Double
         Select Case ColumnID
             Case eColumn.CurVolHa
+                If curForest Is Nothing Then
+                    Return ""
+                End If
                 Select Case curForest.YieldType
                     Case eYieldType.NC
                         Vol = curForest.NCVolHaX10 / 10
@@ -85,6 +88,9 @@ Partial Friend Module modFile
                 End Select
 
             Case eColumn.CurVolTot
+                If curForest Is Nothing Then
+                    Return ""
+                End If
                 Select Case curForest.YieldType
                     Case eYieldType.NC
                         Vol = curForest.NCVolHaX10 / 10 * NetAreaM
@@ -138,6 +144,9 @@ Partial Friend Module modFile
                 End Select
 
             Case eColumn.HarvVolTot
+                If curForest Is Nothing Then
+                    Return ""
+                End If
                 Select Case curForest.YieldType
                     Case eYieldType.NC
                         Vol = curForest.NCVolHaX10 / 10 * NetAreaM
@@ -279,6 +288,9 @@ Partial Friend Module modFile
                 Dim NetArea As Double = Math.Round(cResultant(ResultantID).calcArea(3) / 10000, 4)
                 ' Future results need a harvest. ClearcutNew uses the new profile and its yield,
                 ' and ClearcutSame uses the existing ones. No harvest and partial cut show blank.
+                If cResultant(ResultantID).cStand.cReForest.GetUpperBound(0) = -1 Then
+                    Return ""
+                End If
                 Select Case cResultant(ResultantID).cStand.cReForest(0).Silvi
                     Case eSilv.ClearcutNew
                         If cResultant(ResultantID).cStand.cReForest(0).cForest Is Nothing Then
@@ -706,6 +718,9 @@ Partial Friend Module modFile
                                     Case 1
                                         UpdatePoly += 1
                                         Return x
+                                    Case 0
+                                        DuplicateSkip += 1
+                                        Return -3
                                     Case Else
                                         Exit For
                                 End Select
