@@ -279,8 +279,8 @@ Partial Module modFile
                             lStand = cResultant(i).cStand.cResultants.GetUpperBound(0) + 1
                             ReDim Preserve cResultant(i).cStand.cResultants(lStand + cResultant(j).cStand.cResultants.GetUpperBound(0))
                             Dim OldStand As clsStand = cResultant(j).cStand
-                            For k = 0 To cResultant(j).cStand.cResultants.GetUpperBound(0)
-                                cResultant(i).cStand.cResultants(lStand + k) = cResultant(j).cStand.cResultants(k)
+                            For k = 0 To OldStand.cResultants.GetUpperBound(0)
+                                cResultant(i).cStand.cResultants(lStand + k) = OldStand.cResultants(k)
                                 cResultant(i).cStand.cResultants(lStand + k).cStand = cResultant(i).cStand
                             Next
                             OldStand.cResultants = New clsResultant() {}
@@ -351,6 +351,7 @@ Partial Module modFile
                                                             Exit For
                                                         End If
                                                     Next
+                                                    If bSegMatch Then Exit For
                                                 End If
                                             Next
                                             If bSegMatch = False Then
