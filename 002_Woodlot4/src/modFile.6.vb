@@ -155,7 +155,7 @@ Retry:
                             ' Segment lines are consumed here by peeking at the next raw,
                             ' untrimmed line. The main loop never sees them. A segment line with
                             ' leading whitespace ends the shape.
-                            Do While lines(lineIdx + 1).StartsWith("*Segment=")
+                            Do While lineIdx < lines.GetUpperBound(0) AndAlso lines(lineIdx + 1).StartsWith("*Segment=")
                                 lineIdx += 1
                                 LoadSeg(lines(lineIdx).Substring(10), tmpVRI) ' trim off the *Segment=... part
                             Loop
