@@ -302,6 +302,7 @@ Partial Module modFile
                         ' Expected form is "-util<group> = <value>". Groups not listed in
                         ' SpeciesGroupVDYP are ignored, and groups with no line keep "n/a".
                         sIn = .lines(idx).Substring(5).Split("="c)
+                        If sIn.GetUpperBound(0) < 1 Then Continue For
                         Dim sSpeciesGroup As String = sIn(0).Trim
                         For idx2 As Integer = 0 To SpeciesGroupVDYP.GetUpperBound(0)
                             If String.Compare(SpeciesGroupVDYP(idx2), sSpeciesGroup, True) = 0 Then
@@ -359,7 +360,7 @@ Partial Module modFile
 
                 Select Case eSec
                     Case eSectSpecies.VDYP
-                        If parts.GetUpperBound(0) < 3 Then Continue For
+                        If parts.GetUpperBound(0) < 8 Then Continue For
 
                         ReDim Preserve cSpecVDYP(cSpecVDYP.GetUpperBound(0) + 1)
                         cSpecVDYP(cSpecVDYP.GetUpperBound(0)) = New clsSpeciesVDYP
@@ -391,7 +392,7 @@ Partial Module modFile
                         End With
 
                     Case eSectSpecies.TIPSY
-                        If parts.GetUpperBound(0) < 3 Then Continue For
+                        If parts.GetUpperBound(0) < 7 Then Continue For
 
                         ReDim Preserve cSpecTIPSY(cSpecTIPSY.GetUpperBound(0) + 1)
                         cSpecTIPSY(cSpecTIPSY.GetUpperBound(0)) = New clsSpeciesTIPSY
@@ -444,7 +445,7 @@ Partial Module modFile
                                 ElseIf sCat = "exotics" Then
                                     .eCategory = enumTreeCategory.Exotics
                                 Else
-                                    Debugger.Break()
+                                    If Debugger.IsAttached Then Debugger.Break()
                                 End If
                             End If
                             .Deciduous = False
