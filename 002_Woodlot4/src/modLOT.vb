@@ -485,6 +485,7 @@ Module modLOT
         End If
 
         Dim fs As New IO.BinaryReader(IO.File.OpenRead(filename))
+        Try
         Dim poly() As Integer = {}
 
         LoadHeader(fs)
@@ -611,20 +612,25 @@ Module modLOT
 
         For i = 0 To num
             Dim tmpyc As clsYield
+            Dim tmpFor As clsForest = Nothing
             If cResultant(i).cStand.cExForest.YieldType = eYieldType.VDYP Then
                 tmpyc = cResultant(i).cStand.cExYield
+                tmpFor = cResultant(i).cStand.cExForest
             ElseIf cResultant(i).cStand.cReForest(0).cForest IsNot Nothing AndAlso cResultant(i).cStand.cReForest(0).cForest.YieldType = eYieldType.VDYP Then
                 tmpyc = cResultant(i).cStand.cReForest(0).cYield
+                tmpFor = cResultant(i).cStand.cReForest(0).cForest
             Else
                 tmpyc = cForYield
             End If
             With tmpyc
                 .cSpecies = New clsSpecies(5) {}
-                For s As Integer = 0 To cResultant(i).cStand.cExForest.Species.GetUpperBound(0)
-                    ' Species references from the existing forest fill the six slots; slots past
+                If tmpFor IsNot Nothing Then
+                For s As Integer = 0 To tmpFor.Species.GetUpperBound(0)
+                    ' Species references from the VDYP forest fill the six slots; slots past
                     ' its trimmed length stay Nothing.
-                    .cSpecies(s) = cResultant(i).cStand.cExForest.Species(s)
+                    .cSpecies(s) = tmpFor.Species(s)
                 Next s
+                End If
                 If Load3 Then
                     For t As Integer = 0 To Vcnt
                         .cSpecData(t).VolumeDecx10 = 0
@@ -729,7 +735,9 @@ Module modLOT
         'read scheduling data
         LoadCalc3(fs)
 
-        fs.Close()
+        Finally
+            fs.Close()
+        End Try
 
         'convert woodlot priority ranking
         ' make all existing types: not in use ... add sort with in use=true and percent=1
