@@ -31,6 +31,12 @@ Module modReport
         wd = colpos.ToString("0")
     End Function
 
+    ' Escape RTF control characters in user text
+    Private Function rtfText(ByVal s As String, ByVal isRTF As Boolean) As String
+        If Not isRTF Then Return s
+        Return s.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
+    End Function
+
     ''' <summary>
     ''' Any mode other than exactly "RTF" (case-sensitive) produces tab-separated plain text. The
     ''' same code builds both, with the markup strings set to empty or to tabs and line breaks.
@@ -137,7 +143,7 @@ Module modReport
         sb.Append(para)
         sb.Append(para & para & ibold3 & "Project Description:" & ibold)
         ' Line breaks in the description become paragraph marks, because RTF ignores plain CR/LF.
-        sb.Append(para & cProject.Description.Trim.Replace(vbCrLf, para))
+        sb.Append(para & rtfText(cProject.Description.Trim, isRTF).Replace(vbCrLf, para))
 
         sb.Append(para)
         sb.Append(para)
@@ -256,7 +262,7 @@ Module modReport
                 If i = cReportInput.GetUpperBound(0) Then ' the total line - bold it
                     sb.Append(ibold2)
                 End If
-                sb.Append(intbl & leftpage & .Name)
+                sb.Append(intbl & leftpage & rtfText(.Name, isRTF))
                 sb.Append(cell & rightpage & .AreaGross)
                 sb.Append(cell & .AreaNet)
                 sb.Append(cell & .Age)
@@ -313,7 +319,7 @@ Module modReport
         For i As Integer = 0 To cReportOrder.GetUpperBound(0)
             With cReportOrder(i)
                 sb.Append(intbl & leftpage & .name)
-                sb.Append(cell & .text & endrow)
+                sb.Append(cell & rtfText(.text, isRTF) & endrow)
             End With
         Next
         sb.Append(tcbot)
@@ -444,7 +450,7 @@ Module modReport
                 If i = cReportSkipped.GetUpperBound(0) Then
                     sb.Append(ibold2) ' Bold last line which is the total
                 End If
-                sb.Append(intbl & leftpage & .name)
+                sb.Append(intbl & leftpage & rtfText(.name, isRTF))
                 sb.Append(cell & .text)
                 sb.Append(cell & rightpage & .area & endrow)
             End With
@@ -472,8 +478,8 @@ Module modReport
                     Dim s As String = GetColumnResultant(.ResID, eColumn.Comment).Trim
                     If s <> "" Then
                         ' "|" in a stored comment marks a line break and becomes a paragraph mark.
-                        s = s.Replace("|", para)
-                        sb.Append(intbl & leftpage & .Name)
+                        s = rtfText(s, isRTF).Replace("|", para)
+                        sb.Append(intbl & leftpage & rtfText(.Name, isRTF))
                         sb.Append(cell & leftpage & s & endrow)
                     End If
                 End If
@@ -503,7 +509,11 @@ Module modReport
         While True
             Try
                 ' Send to file
-                File.WriteAllText(filename, sb.ToString())
+                If isRTF Then
+                    File.WriteAllText(filename, sb.ToString(), Text.Encoding.GetEncoding(1252))
+                Else
+                    File.WriteAllText(filename, sb.ToString())
+                End If
                 ' Leaving only after a successful write avoids prompting again.
                 Exit While
             Catch ex As Exception
