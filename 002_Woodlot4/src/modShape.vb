@@ -288,13 +288,16 @@ Friend Module modShape
 
                                         'M range and values
                                         Select Case RecShapeType
-                                            ' The M range and M values are skipped the same way.
+                                            ' The M range and M values are skipped the same way. Z
+                                            ' records may leave the M block out.
                                             Case eShapeFormat.PolyLineZ, eShapeFormat.PolygonZ, eShapeFormat.PolyLineM, eShapeFormat.PolygonM
+                                                If br.BaseStream.Position < RecordEnd Then
                                                 br.ReadDouble()
                                                 br.ReadDouble()
                                                 For PntIdx As Integer = 0 To NumPoints - 1
                                                     br.ReadDouble()
                                                 Next
+                                                End If
                                         End Select
 
                                         ' These counters hold the last used index, starting at -1,
@@ -315,6 +318,10 @@ Friend Module modShape
                                             br.ReadDouble()
                                         End If
                                 End Select
+
+                                If br.BaseStream.Position <> RecordEnd Then
+                                    br.BaseStream.Position = RecordEnd
+                                End If
                             End While
 
                             ' Trims the chunked growth back to the used length. When there are no
@@ -324,10 +331,6 @@ Friend Module modShape
                             ReDim Preserve .Poly(PolyID)
                             ReDim Preserve .cShape(shpID)
                         End With
-
-                        If br.BaseStream.Position <> RecordEnd Then
-                            br.BaseStream.Position = RecordEnd
-                        End If
 
                     Case Else
                         AddMsgFailed(Msg, "", True)
@@ -353,9 +356,9 @@ Friend Module modShape
         End If
 
         With curMap
-            Dim cmd As OleDb.OleDbCommand
+            Dim cmd As OleDb.OleDbCommand = Nothing
             Dim conn As OleDb.OleDbConnection
-            Dim rdr As OleDb.OleDbDataReader
+            Dim rdr As OleDb.OleDbDataReader = Nothing
             Dim tmpTable As String = TableName
             Dim ConnStr As String = ""
             Dim tmpID As Integer = 0
@@ -374,6 +377,7 @@ Friend Module modShape
             ' table.
             ConnStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & pathTemp & ";Extended Properties=dBASE 5.0;"
             conn = New OleDb.OleDbConnection(ConnStr)
+            Try
             conn.Open()
             cmd = New OleDb.OleDbCommand("SELECT * FROM [" & tmpTable & "]", conn)
             rdr = cmd.ExecuteReader()
@@ -469,21 +473,23 @@ Friend Module modShape
                 End If
             End While
 
-            rdr.Close()
-            cmd.Dispose()
-            conn.Close()
-            conn.Dispose()
+            Finally
+                If rdr IsNot Nothing Then rdr.Close()
+                If cmd IsNot Nothing Then cmd.Dispose()
+                conn.Close()
+                conn.Dispose()
+
+                If TableName <> tmpTable Then
+                    Try
+                        My.Computer.FileSystem.DeleteFile(pathTemp & tmpTable & ".dbf")
+                    Catch ex As Exception
+                        AddMsg("Error deleting " & tmpTable & ".dbf - " & ex.Message, eMsgTyp.warn, True)
+                    End Try
+                End If
+            End Try
 
             AddMsgComplete(Msg, "", True)
             frmWoodlot.proPercent1.Visible = False
-
-            If TableName <> tmpTable Then
-                Try
-                    My.Computer.FileSystem.DeleteFile(pathTemp & tmpTable & ".dbf")
-                Catch ex As Exception
-                    AddMsg("Error deleting " & tmpTable & ".dbf - " & ex.Message, eMsgTyp.warn, True)
-                End Try
-            End If
         End With
     End Sub
 
@@ -843,7 +849,9 @@ Friend Module modShape
                         ' black background. Resultant 299 gives 300 = 0x12C, drawn as RGB (44, 1,
                         ' 0). Beyond 16,777,215 the top byte is lost.
                         b = BitConverter.GetBytes(I1 + 1)
-                        Display.gmap.FillPath(New SolidBrush(Color.FromArgb(255, CInt(b(0)), CInt(b(1)), CInt(b(2)))), mapPath)
+                        Using hitBrush As New SolidBrush(Color.FromArgb(255, CInt(b(0)), CInt(b(1)), CInt(b(2))))
+                            Display.gmap.FillPath(hitBrush, mapPath)
+                        End Using
 
                         ' Selected paths are kept open and painted after the loop, so the hatch
                         ' sits above every neighbour's fill and outline.
@@ -1829,9 +1837,9 @@ Friend Module modShape
                             ExcludeReasonA = 100
                             If ExcludeReasonT <> "" Then ExcludeReasonT &= ", "
                             If .cStand.cVRI.BCLCS_LV(1).code = "W" Then
-                                ExcludeReasonT = .cStand.cVRI.BCLCS_LV(4).desc
+                                ExcludeReasonT &= .cStand.cVRI.BCLCS_LV(4).desc
                             Else
-                                ExcludeReasonT = .cStand.cVRI.BCLCS_LV(0).desc
+                                ExcludeReasonT &= .cStand.cVRI.BCLCS_LV(0).desc
                             End If
 
                         End If
