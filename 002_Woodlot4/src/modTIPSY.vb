@@ -181,7 +181,7 @@ Module modTIPSY
             Dim oaf1num As Integer = .OAF1
             Dim oaf2num As Integer = .OAF2
             If oaf1num = -1 Then oaf1num = cProject.OAF1
-            If oaf1num = -1 Then oaf2num = cProject.OAF2
+            If oaf2num = -1 Then oaf2num = cProject.OAF2
 
             PutInCharArray(chr, pos, 4, FixOAF(oaf1num, 1), "0.00")
             Dim OAF2 As Double = FixOAF(oaf2num, 2)
@@ -338,15 +338,15 @@ Module modTIPSY
     ''' </summary>
     Friend Sub PutInCharArray(ByRef c() As Char, ByRef pos As Integer, ByVal sz As Integer, ByVal txt As String)
         Dim cnt As Char() = txt.ToCharArray
-        If sz < cnt.GetUpperBound(0) Then
+        If sz < cnt.GetLength(0) Then
             AddMsg("String: " & txt & " is longer than " & sz.ToString & " characters", eMsgTyp.warn, True)
-            ReDim Preserve cnt(sz)
+            ReDim Preserve cnt(sz - 1)
         End If
         Dim cPos As Integer
         For cPos = 0 To cnt.GetUpperBound(0)
             c(pos + cPos) = cnt(cPos)
         Next
-        For cPos = cnt.GetLength(0) To sz
+        For cPos = cnt.GetLength(0) To sz - 1
             c(pos + cPos) = " "c
         Next
         pos += sz
@@ -526,7 +526,7 @@ Module modTIPSY
             Next
             ' When any thinning point was found, the last row is left out by the trim below.
             If .CTid.GetUpperBound(0) <> -1 Then
-                MessageBox.Show(.cSpecData(.CTid(0)).Age.ToString)
+                System.Diagnostics.Debug.WriteLine(.cSpecData(.CTid(0)).Age.ToString)
                 cnt -= 1
             End If
             ReDim Preserve .cSpecData(cnt)

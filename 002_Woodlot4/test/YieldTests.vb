@@ -94,6 +94,13 @@ Public Module YieldProbe
         Console.WriteLine("ex1is4=" & (cStand(0).cExYield Is cStand(3).cExYield))
         Dim fd As clsYield() = {cStand(0).cReForest(0).cYield, cStand(1).cReForest(0).cYield}
         Console.WriteLine("fdplant=" & (fd(0).cYldGrp Is fd(1).cYldGrp) & ":" & (fd(0) Is fd(1)) & ":" & fd(0).cYldGrp.cYield.Length)
+        ' A TIPSY table with a thinning, its age repeated, loads without a dialog.
+        Console.WriteLine("thinning")
+        Dim thinned As New clsYield
+        modTIPSY.LoadWGMFile(thinned, {"*WoodlotData", "#Age", "10" & vbTab & "1" & vbTab & "1" & vbTab & "1" & vbTab & "1",
+                                       "20" & vbTab & "2" & vbTab & "2" & vbTab & "2" & vbTab & "2", "20" & vbTab & "2" & vbTab & "2" & vbTab & "1" & vbTab & "1",
+                                       "30" & vbTab & "3" & vbTab & "3" & vbTab & "3" & vbTab & "3"})
+        Console.WriteLine("thinned=" & String.Join(",", thinned.CTid))
     End Sub
 
     Public Sub EditYield(ByVal f As frmWoodlot, ByVal tmp As String)
@@ -249,6 +256,7 @@ Public Class YieldCalculation
         Next
         Assert.Contains("yield=TIPSY|CWH  28.0050|1|0|0|0|0|0|Error: unknown species 'BL'", o)
         Assert.Contains("yield=VDYP|CWH   0.0050|1|0|0|0|0|0|No usable site index: '0.0'", o)
+        Assert.Contains("thinning" & vbLf & "thinned=2", o.Replace(vbCr, ""))
     End Sub
 
     ''' <summary>
