@@ -36,11 +36,11 @@ Friend Module modTheme
         Public Function AddResultant(ByVal r As Integer, ByVal Word As String) As Integer
             Select Case eMode
                 Case enumThemeMode.Code
-                    If String.Compare(Word, cProp(ResultantIDX(r)).sCode, True) <> 0 Then
+                    If ResultantIDX(r) < 0 OrElse String.Compare(Word, cProp(ResultantIDX(r)).sCode, True) <> 0 Then
                         ResultantIDX(r) = -1
-                        ' The scan starts at 1 and ignores case, and sCode is stored upper-cased.
+                        ' The scan starts at 0 and ignores case, and sCode is stored upper-cased.
                         ' A result of -1 means no class has this code.
-                        For i As Integer = 1 To cProp.GetUpperBound(0)
+                        For i As Integer = 0 To cProp.GetUpperBound(0)
                             If String.Compare(Word, cProp(i).sCode, True) = 0 Then
                                 ResultantIDX(r) = i
                                 Exit For
@@ -158,7 +158,8 @@ Friend Module modTheme
     End Sub
     ''' <summary>
     ''' amt holds ascending thresholds. Class 0 is a grey band from 0 to 0 that no value satisfies,
-    ''' so it only appears as the fallback. Class a covers lastamt up to amt(a) - amt(0).
+    ''' so it only appears as the fallback. Class a covers lastamt - amt(0) up to amt(a) - amt(0),
+    ''' titled lastamt to amt(a) - amt(0).
     ''' </summary>
     Friend Sub addRange(ByVal curtheme As clsTheme, ByVal fmt As String, ByVal amt() As Double, ByVal rfact As Double, ByVal gfact As Double, ByVal bfact As Double, ByVal TextColor As Color, ByVal AndAbove As Boolean)
         Dim i As Double = 0, lastamt As Double = 0, br As SolidBrush, t As String = ""
@@ -180,7 +181,7 @@ Friend Module modTheme
                         t = lastamt.ToString(fmt) & "+"
                     End If
                 End If
-                curtheme.cProp(a) = New clsThemeProperties(fmt, lastamt, CDbl(amt(a) - amt(0)), br, TextColor, t)
+                curtheme.cProp(a) = New clsThemeProperties(fmt, CDbl(lastamt - amt(0)), CDbl(amt(a) - amt(0)), br, TextColor, If(t = "", lastamt.ToString(fmt) & " to " & (amt(a) - amt(0)).ToString(fmt), t))
             End If
             lastamt = amt(a)
         Next
@@ -189,7 +190,7 @@ Friend Module modTheme
     Friend Sub ThemeDeadPercent(ByVal curtheme As clsTheme)
         curtheme.Name = "VRI Dead Percent"
         curtheme.eColType = eColumn.DeadPercent
-        ' With amt(0) = 1 the classes are (1,10], (11,20] ... (91,100].
+        ' With amt(0) = 1 the classes are (0,10], (10,20] ... (90,100], titled 1 to 10 ... 91 to 100.
         Dim amt() As Double = {1, 11, 21, 31, 41, 51, 61, 71, 81, 91, 101}
         addRange(curtheme, "0", amt, 100, 200, 200, Color.FromArgb(255, 32, 0, 0), False)
     End Sub

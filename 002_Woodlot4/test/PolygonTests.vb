@@ -188,7 +188,8 @@ Public Module PolygonProbe
     End Sub
 
     Public Sub MapView(ByVal f As frmWoodlot, ByVal tmp As String)
-        Import(f, tmp)
+        ' 31 dead percent lies on the lower edge of the 31 to 40 class.
+        Import(f, tmp, change:=Sub(v) v("DEAD_PCT") = {"0", "31"})
         f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Map
         For t As Integer = 0 To f.tslMapTheme.Items.Count - 1
             f.tslMapTheme.SelectedIndex = t
