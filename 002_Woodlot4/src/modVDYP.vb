@@ -719,12 +719,12 @@ Module modVDYP
                 fid = FID2
             End If
             sn += 1
-            cYldGrp(g).cYield(y).cSpecData(sn) = New clsSpecData
-            cYldGrp(g).cYield(y).ModelVersion = VersionVDYP
-            cYldGrp(g).cYield(y).RunDate = Now
             If sn > cYldGrp(g).cYield(y).cSpecData.GetUpperBound(0) Then
                 ReDim Preserve cYldGrp(g).cYield(y).cSpecData(cYldGrp(g).cYield(y).cSpecData.GetUpperBound(0) + 50)
             End If
+            cYldGrp(g).cYield(y).cSpecData(sn) = New clsSpecData
+            cYldGrp(g).cYield(y).ModelVersion = VersionVDYP
+            cYldGrp(g).cYield(y).RunDate = Now
             ' Values are stored as scaled integers: height x100, diameter and stems per ha x10,
             ' basal area x100, and volumes x10. For example, a volume of 5.8250003 is stored as
             ' 58.
@@ -846,8 +846,9 @@ Module modVDYP
         If debug Then
             ln.AppendLine("-d " & pathTemp & "Debug")
             ln.AppendLine("-dbg Yes")
+        Else
+            ln.AppendLine("-dbg No")
         End If
-        ln.AppendLine("-dbg No")
         For j As Integer = 0 To cVDYP(i).cUtil.lines.GetUpperBound(0)
             ln.AppendLine(cVDYP(i).cUtil.lines(j))
         Next
