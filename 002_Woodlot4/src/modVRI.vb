@@ -31,7 +31,7 @@ Module modVRI
         cLists(0) = New clsLists(eColumn.YieldMeth, sYieldTypeCode, sYieldTypeNames, False)
 
 
-        cLists(1) = New clsLists(eColumn.SECTIONsilviculture, sSilviName, sSilviCode, False)
+        cLists(1) = New clsLists(eColumn.SECTIONsilviculture, sSilviCode, sSilviName, False)
 
         cLists(2) = New clsLists(eColumn.UtilizationFile)
         ReDim cLists(2).cItems(cUtilization.GetUpperBound(0))
