@@ -845,6 +845,7 @@ Public Class frmTIPSY
             End If
 
         Next
+        reader.Close()
         cFiles(PreviewFileID).bPreview = True
 
         txtInputData.Lines = cFiles(PreviewFileID).sLines
