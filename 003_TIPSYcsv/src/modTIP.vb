@@ -584,8 +584,9 @@ Module modTIP
         ' release 60) last only until the header below overwrites them.
         cTIP = New clsTIP
         ' The file is opened read-only and must already exist. The reader is closed at the end
-        ' only if every read before it succeeds.
+        ' whether or not the reads succeed.
         Dim br As System.IO.BinaryReader = New System.IO.BinaryReader(System.IO.File.Open(filename, IO.FileMode.Open, IO.FileAccess.Read))
+        Try
 
         ' Only the text after the last backslash or slash is kept; a name with neither is kept
         ' whole.
@@ -731,7 +732,7 @@ Module modTIP
                 cTIP.crop_index(index, jindex) = br.ReadInt16
             Next
         Next
-        cTIP.num_fert_apps = br.ReadInt16
+        cTIP.num_fert_mixtures = br.ReadInt16
 
         For index As Integer = 0 To 4
             ' Five names of 10 chars each, always read in full.
@@ -806,9 +807,11 @@ Module modTIP
         cTIP.windthrow_al = br.ReadSingle
         cTIP.windthrow_ccwt = br.ReadSingle
 
-        ' Closing the reader also closes the file stream it wraps.
-        br.Close()
-        br = Nothing
+        Finally
+            ' Closing the reader also closes the file stream it wraps.
+            br.Close()
+            br = Nothing
+        End Try
 
     End Sub
 
