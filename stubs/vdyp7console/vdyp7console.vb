@@ -1,5 +1,5 @@
 ' Stand-in for the yield projection console vdyp7console.exe, which can't be had here. It is not
-' that program: it does only what Woodlot4 (frmWoodlot.6.vb CalculateVDYP, modVDYP.vb) uses. It
+' that program: it does only what Woodlot4 (frmWoodlot.YieldRuns.vb CalculateVDYP, modVDYP.vb) uses. It
 ' reads "-p params.txt", the params' -i input CSV (columns by header name), -o, -e and
 ' -agestart/-ageend/-inc (other flags are ignored), and projects each row with a simple growth
 ' model of its own, driven by the row's site index and species percents: dominant height, basal
