@@ -119,9 +119,9 @@ Public Class frmData
                 For iCol = 0 To curDataSource.Data.GetUpperBound(0)
                     If curDataSource.ColImported(iCol) > 0 Then
                         j += 1
-                        ' The -100000000.0 marker is tested before the lookup branch, so it shows
+                        ' The BADVAL marker is tested before the lookup branch, so it shows
                         ' as "--" and is never used as a Words index.
-                        If curDataSource.Data(iCol, iRow) = -100000000.0 Then
+                        If curDataSource.Data(iCol, iRow) = BADVAL Then
                             .Rows(iRow).Cells(j).Value = "--"
                         ElseIf AppInfo(curDataSource.AppTypeID).Lookup(iCol).FieldType = eFieldType.lookup Then
                             ' Convert.ToInt32 rounds the stored value to the nearest index, with

@@ -191,7 +191,7 @@ Partial Public Class frmEditTemplate
     Private Sub cmdLineAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSelectColumns.Click
         SelectSeries(edtGraph)
         RefreshSeries()
-        RefreshPagesVisible(False, CType(1023, eRedraw))
+        RefreshPagesVisible(False, eRedraw.all)
     End Sub
 
     Private Sub EditGraphType()
@@ -418,7 +418,7 @@ Partial Public Class frmEditTemplate
         ' are redrawn.
         edtGraph.TitleSize = numTitleHeight.Value * 1000
         CalcGraphLayout(curLayoutID, edtGraphID, frmPLOTSY.chkGraphOnly.Checked, eMode.screen)
-        RefreshPagesVisible(False, CType(1023, eRedraw))
+        RefreshPagesVisible(False, eRedraw.all)
     End Sub
 
     Private Sub numAxisSize_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numAxisSize.ValueChanged
@@ -426,7 +426,7 @@ Partial Public Class frmEditTemplate
 
         edtGraph.Axes(curAxisID).AxisSize = numAxisSize.Value * 1000
         CalcGraphLayout(curLayoutID, edtGraphID, frmPLOTSY.chkGraphOnly.Checked, eMode.screen)
-        RefreshPagesVisible(False, CType(1023, eRedraw))
+        RefreshPagesVisible(False, eRedraw.all)
     End Sub
 
     Private Sub txtAxisTitle_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAxisTitle.TextChanged
@@ -475,7 +475,7 @@ Partial Public Class frmEditTemplate
         edtGraph.Axes(curAxisID).GridColour = cmbColorAG.Text
         edtGraph.Axes(curAxisID).GridColourID = cmbColorAG.SelectedIndex
 
-        RefreshPagesVisible(False, CType(1023, eRedraw))
+        RefreshPagesVisible(False, eRedraw.all)
     End Sub
 
     Private Sub cmbLineStyleAG_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbLineStyleAG.SelectedIndexChanged
@@ -483,7 +483,7 @@ Partial Public Class frmEditTemplate
 
         edtGraph.Axes(curAxisID).GridLineType = cmbLineStyleAG.Text
         edtGraph.Axes(curAxisID).GridLineTypeID = cmbLineStyleAG.SelectedIndex
-        RefreshPagesVisible(False, CType(1023, eRedraw))
+        RefreshPagesVisible(False, eRedraw.all)
     End Sub
 
     Private Sub cmbMinor_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbMinor.SelectedIndexChanged
@@ -499,7 +499,7 @@ Partial Public Class frmEditTemplate
             Case 3
                 edtGraph.Axes(curAxisID).TicMinor = 10
         End Select
-        RefreshPagesVisible(False, CType(1023, eRedraw))
+        RefreshPagesVisible(False, eRedraw.all)
     End Sub
 
     Private Sub numTickSizeLeft_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numTickSizeLeft.ValueChanged

@@ -327,7 +327,7 @@ Partial Public Class frmEditTemplate
     ''' The default 1023 sets all ten low eRedraw bits. The values passed elsewhere are sums of
     ''' bits: 384 = 256 + 128, 400 adds 16, and 144 = 128 + 16.
     ''' </summary>
-    Private Sub RefreshPagesVisible(ByVal Optional Editing As Boolean = False, ByVal Optional redraw As eRedraw = CType(1023, eRedraw))
+    Private Sub RefreshPagesVisible(ByVal Optional Editing As Boolean = False, ByVal Optional redraw As eRedraw = eRedraw.all)
         frmPlotsy.RefreshPagesVisible(Editing, redraw)
     End Sub
 
@@ -337,9 +337,9 @@ Partial Public Class frmEditTemplate
     ''' </summary>
     Private Sub RefreshPageAxisID(ByRef gr As Graphics, ByVal DataSourceID As Integer, ByVal AxisID As Integer, ByVal Optional additional As eRedraw = CType(0, eRedraw))
         Select Case AxisID
-            Case 0 : frmPlotsy.RefreshPagesVisible(True, 16 + additional)
-            Case 1 : frmPlotsy.RefreshPagesVisible(True, 32 + additional)
-            Case 2 : frmPlotsy.RefreshPagesVisible(True, 64 + additional)
+            Case 0 : frmPlotsy.RefreshPagesVisible(True, eRedraw.Xaxis + additional)
+            Case 1 : frmPlotsy.RefreshPagesVisible(True, eRedraw.Y1axis + additional)
+            Case 2 : frmPlotsy.RefreshPagesVisible(True, eRedraw.Y2axis + additional)
         End Select
     End Sub
 

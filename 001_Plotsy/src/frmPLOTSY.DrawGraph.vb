@@ -196,11 +196,11 @@ Partial Public Class frmPLOTSY
                                             CurY = curDataSource(n).Data(.SerThm(s).YColID, row)
                                         End If
                                 End Select
-                                ' A Y value of -100000000 marks a missing reading. Such rows get
+                                ' A Y value of BADVAL marks a missing reading. Such rows get
                                 ' no slot in drawpoints, so the line joins the points on either
                                 ' side of the gap, and firstin counts only the points that were
                                 ' kept.
-                                If CurY <> -100000000 Then 'only add good data to line series
+                                If CurY <> BADVAL Then 'only add good data to line series
                                     firstin = firstin + 1
                                     ' For example, with x 50, scale 10, calcMin 2 and CurX 5, the
                                     ' point lands at 50 + 10 * 3 = 80.

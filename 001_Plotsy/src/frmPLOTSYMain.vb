@@ -639,9 +639,9 @@ Partial Public Class frmPLOTSY
             For i = 0 To curDataSource.Data.GetUpperBound(1)
                 dVal = curDataSource.Data(ColID, i)
 
-                ' Values equal to -100000000 are skipped. A column holding only that value leaves
+                ' Values equal to BADVAL are skipped. A column holding only that value leaves
                 ' min/max untouched.
-                If dVal <> -100000000.0 Then
+                If dVal <> BADVAL Then
                     If InitializeFirst Then
                         max = dVal
                         min = dVal

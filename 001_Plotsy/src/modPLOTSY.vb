@@ -218,8 +218,8 @@ Module modPLOTSY
         Legend = &H100
         Table = &H200
 
-        ' The full redraw (frmEditTemplate's 1023): RefreshCurrentPage clears the page only for this
-        ' value. The main form asks for it under all three names.
+        ' The full redraw: RefreshCurrentPage clears the page only for this value. The main form
+        ' asks for it under all three names.
         all = &H3FF
         TitleAndGraph = all
         dt_gr_axes_keytext_data = all
