@@ -664,11 +664,11 @@ Partial Public Class frmPLOTSY
             ' Values are written by tsmSaveScreenLayoutDefaults as CInt(curDisplayMode). Numbers
             ' outside 1–5 leave the current option.
             Select Case CInt(rgkValue)
-                Case 1 : optSingle.Checked = True
-                Case 2 : optHorz.Checked = True
-                Case 3 : optVert.Checked = True
-                Case 4 : optFour.Checked = True
-                Case 5 : optOverlay.Checked = True
+                Case eDisplayMode.Full : optSingle.Checked = True
+                Case eDisplayMode.Horizontal : optHorz.Checked = True
+                Case eDisplayMode.Vertical : optVert.Checked = True
+                Case eDisplayMode.Four : optFour.Checked = True
+                Case eDisplayMode.Overlay : optOverlay.Checked = True
             End Select
         End If
 

@@ -509,14 +509,14 @@ Public Class frmTIPSY
                 ' four and preselect the second.
                 Case enumMode.BTP, enumMode.FIXED
                     cmbDelim.Items.Clear()
-                    cmbDelim.Items.Add(cDelim(4))
+                    cmbDelim.Items.Add(cDelim(eDelim.Fixed))
                     cmbDelim.SelectedIndex = 0
                 Case enumMode.DELIMITED
                     cmbDelim.Items.Clear()
-                    cmbDelim.Items.Add(cDelim(0))
-                    cmbDelim.Items.Add(cDelim(1))
-                    cmbDelim.Items.Add(cDelim(2))
-                    cmbDelim.Items.Add(cDelim(3))
+                    cmbDelim.Items.Add(cDelim(eDelim.Tab))
+                    cmbDelim.Items.Add(cDelim(eDelim.Comma))
+                    cmbDelim.Items.Add(cDelim(eDelim.Space))
+                    cmbDelim.Items.Add(cDelim(eDelim.Other))
                     cmbDelim.SelectedIndex = 1
             End Select
 
