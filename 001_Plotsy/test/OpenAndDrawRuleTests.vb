@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' The rules issue 9's jobs rest on: template and column lookups, the .tcl search and a file whose
+''' The rules the main form's jobs rest on: template and column lookups, the .tcl search and a file whose
 ''' AppType it does not find, the AppType of a graph saved from imported data, layout borders (of a
 ''' layout in the user folder), the template editor's series list and the bar graph drawing.
 ''' </summary>

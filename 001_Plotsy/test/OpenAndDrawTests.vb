@@ -5,7 +5,7 @@ Imports System.Windows.Forms
 Imports Xunit
 
 ''' <summary>
-''' Issue 9's jobs on the main form: data sources and graphs are opened, viewed, templated,
+''' The jobs on the main form: data sources and graphs are opened, viewed, templated,
 ''' displayed, put out and styled. The data (test/data) is a Stand.tcl, two plots and a hand-over
 ''' .tdt written from LoadDataSource's and LoadColumns' formats, and a Stand.grt in
 ''' txtGraphTemplate's.
@@ -13,7 +13,7 @@ Imports Xunit
 Public Class OpenAndDrawTests
 
     ''' <summary>
-    ''' Job 1: a template and a data source dropped together load through LoadFile, as the command
+    ''' A template and a data source dropped together load through LoadFile, as the command
     ''' line does; the source finds the template and its graph is drawn.
     ''' </summary>
     <Fact>
@@ -42,7 +42,7 @@ Public Class OpenAndDrawTests
     End Sub
 
     ''' <summary>
-    ''' Job 1, the hand-over from 002: a .tcl and a .tdt written into Plotsy's watched temp folder
+    ''' The hand-over from 002: a .tcl and a .tdt written into Plotsy's watched temp folder
     ''' are loaded, selected and drawn. A source opened from a file is already listed, which the
     ''' monitor column count must pass over.
     ''' </summary>
@@ -72,7 +72,7 @@ Public Class OpenAndDrawTests
     End Sub
 
     ''' <summary>
-    ''' Job 2: View Data Source shows the grid, header and run information; the source is renamed
+    ''' View Data Source shows the grid, header and run information; the source is renamed
     ''' through gInputBox and deleted from the list.
     ''' </summary>
     <Fact>
@@ -109,7 +109,7 @@ Public Class OpenAndDrawTests
     End Sub
 
     ''' <summary>
-    ''' Job 3: a source with no template starts a new graph through the series picker; the
+    ''' A source with no template starts a new graph through the series picker; the
     ''' template editor's changes stay on OK and are undone on Cancel; Save Graph Template writes
     ''' them to Documents\Plotsy\Stand\, from where the template loads again; then it is deleted.
     ''' </summary>
@@ -165,7 +165,7 @@ Public Class OpenAndDrawTests
     End Sub
 
     ''' <summary>
-    ''' Job 3 and the recent graphs of job 1: Save Graph writes a .gph; in a new session it opens
+    ''' Save Graph writes a .gph; in a new session it opens
     ''' from File > Recent Files with its own template, no series dialog, and draws the same plot.
     ''' </summary>
     <Fact>
@@ -204,7 +204,7 @@ Public Class OpenAndDrawTests
     End Sub
 
     ''' <summary>
-    ''' Job 4: with two sources the single view pages with the scroll bar; the split views draw a
+    ''' With two sources the single view pages with the scroll bar; the split views draw a
     ''' pane each, overlay one; graph only sizes the pane to the graph; same scale gives both pages
     ''' the axes of all sources; the toolbar hides; the screen layout defaults come back at the next
     ''' start.
@@ -258,7 +258,7 @@ Public Class OpenAndDrawTests
     End Sub
 
     ''' <summary>
-    ''' Job 5: printing gives one page for each selected source (the pages go through the
+    ''' Printing gives one page for each selected source (the pages go through the
     ''' document's PrintPage handler onto bitmaps, as no printer is installed here); the graph is
     ''' copied as an image and exported as PNG.
     ''' </summary>
@@ -303,7 +303,7 @@ Public Class OpenAndDrawTests
     End Sub
 
     ''' <summary>
-    ''' Job 6: in Edit Styles a colour is added and a line style edited through frmLineStyle; OK
+    ''' In Edit Styles a colour is added and a line style edited through frmLineStyle; OK
     ''' saves them to the program folder's style.txt, which loads them back. About shows the
     ''' version; Help asks for Plotsy.chm in the program folder.
     ''' </summary>

@@ -481,7 +481,7 @@ Retry:
         AddMsgComplete(loadIdx, "", True)
         frmWoodlot.proPercent1.Visible = False
 
-        ' set the reference age (mi 9)
+        ' set the reference age
         For i As Integer = 0 To cStand.GetUpperBound(0)
             ' A RefAge of -1 means unset. It is computed from the project base year, or the
             ' current year when none is set. For example, base year 2000 with establishment 1960
@@ -497,11 +497,10 @@ Retry:
             End If
         Next
 
-        ' MI 12
         FixMapsheets()
         ' update classifiers that store master item id's ... no longer use master items becasue of performance issues
         UpdateAllClassifiers()
-        ' MI 6 -- update all yield information to current list (correctly creates new yields for resultants, and updates to current age in existing yields being used)
+        ' update all yield information to current list (correctly creates new yields for resultants, and updates to current age in existing yields being used)
         PrepYields()
         ' clear % correct fields 
         frmWoodlot.CheckAllYields()

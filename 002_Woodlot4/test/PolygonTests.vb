@@ -155,7 +155,7 @@ Public Module PolygonProbe
     End Sub
 
     ''' <summary>
-    ''' Issue 6's pair through modShape: three records, the middle one deleted and the last one with
+    ''' A small shapefile pair through modShape: three records, the middle one deleted and the last one with
     ''' empty number and date.
     ''' </summary>
     Public Sub ShapeData(ByVal f As frmWoodlot, ByVal tmp As String)
