@@ -501,7 +501,7 @@ Public Class frmImport
         For rpos = 0 To cResultant.GetUpperBound(0)
             If cResultant(rpos).Deleted = 0 Then
                 linkcnt = linkcnt + 1
-                warncnt = warncnt + cResultant(rpos).calcArea(3) 'total area
+                warncnt = warncnt + cResultant(rpos).calcArea(eArea.Inc) 'total area
                 cLinkRes(rpos) = New clsLinkRes
                 With cLinkRes(rpos)
                     .ResID = rpos

@@ -543,7 +543,7 @@ NoCurRes:
 
             UpdateArea(False)
 
-            chkPartExclude.Checked = cResultant(curResID).calcArea(1) > 0
+            chkPartExclude.Checked = cResultant(curResID).calcArea(eArea.Sub) > 0
 
             'Class 2 - Silv
             If .cStand.BEC Is Nothing Then .cStand.BEC = DefaultBEC

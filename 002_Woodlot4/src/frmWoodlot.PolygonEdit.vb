@@ -279,7 +279,7 @@ Partial Public Class frmWoodlot
     Private Sub SplitPolygon(ByVal ResultantID As Integer)
         ' The area is held in square metres and shown in hectares. For a 12.5 ha resultant,
         ' splitting off 3 ha stores 30000 on the new one and 95000 on the original.
-        Dim curArea As Double = cResultant(ResultantID).calcArea(0) / 10000
+        Dim curArea As Double = cResultant(ResultantID).calcArea(eArea.Gross) / 10000
 
         Dim splt As String = InputBox("Split the resultant '" & GetColumn(ResultantID, eColumn.SECTIONresultantoutput, False, False) & _
                                       "' in to two resultants.  Enter the gross area (ha) for the new resultant (0.0001 ha to " & curArea.ToString("0.0###") & ")" & _

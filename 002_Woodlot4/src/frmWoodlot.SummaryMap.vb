@@ -321,12 +321,12 @@ Partial Public Class frmWoodlot
         For ri As Integer = 0 To cResultant.GetUpperBound(0)
             If cResultant(ri).Deleted = eDeleted.Active Then
                 classTotals(0, cTyp.ResultantItemID(ri)) += 1
-                classTotals(1, cTyp.ResultantItemID(ri)) += cResultant(ri).calcArea(0)
+                classTotals(1, cTyp.ResultantItemID(ri)) += cResultant(ri).calcArea(eArea.Gross)
 
                 ' An FMLB item ID of 0 counts toward net area and volume. Any other ID counts as
                 ' non-FMLB area.
                 If grpFMLB.ResultantItemID(ri) = 0 Then
-                    classTotals(3, cTyp.ResultantItemID(ri)) += cResultant(ri).calcArea(3)
+                    classTotals(3, cTyp.ResultantItemID(ri)) += cResultant(ri).calcArea(eArea.Inc)
                     'Standing Volume Calculations
                     If (cResultant(ri).cStand.cExForest IsNot Nothing) AndAlso (cResultant(ri).cStand.cExYield IsNot Nothing) Then
                         Dim age As Integer = 0
@@ -336,20 +336,20 @@ Partial Public Class frmWoodlot
                         If cResultant(ri).cStand.YearEstablished <> 0 Then age = year - cResultant(ri).cStand.YearEstablished
                         ' Areas are held in m² and divided by 10000 when shown. For example,
                         ' 20,000 m² × 150 from GetVolume gives 3,000,000, which is shown as 300.
-                        tvol = cResultant(ri).calcArea(3) * cResultant(ri).cStand.cExYield.GetVolume(age)
+                        tvol = cResultant(ri).calcArea(eArea.Inc) * cResultant(ri).cStand.cExYield.GetVolume(age)
                         classTotals(4, cTyp.ResultantItemID(ri)) += tvol
                         totAreas(4) += tvol
                     End If
                 Else
-                    classTotals(2, cTyp.ResultantItemID(ri)) += cResultant(ri).calcArea(0)
+                    classTotals(2, cTyp.ResultantItemID(ri)) += cResultant(ri).calcArea(eArea.Gross)
                 End If
 
                 totAreas(0) += 1
-                totAreas(1) += cResultant(ri).calcArea(0)
+                totAreas(1) += cResultant(ri).calcArea(eArea.Gross)
                 If grpFMLB.ResultantItemID(ri) = 0 Then
-                    totAreas(3) += cResultant(ri).calcArea(3)
+                    totAreas(3) += cResultant(ri).calcArea(eArea.Inc)
                 Else
-                    totAreas(2) += cResultant(ri).calcArea(0)
+                    totAreas(2) += cResultant(ri).calcArea(eArea.Gross)
                 End If
             End If
         Next

@@ -156,8 +156,8 @@ Module modClassifier
             Next
             For n = 0 To cResultant.GetUpperBound(0)
                 If cResultant(n).Deleted = eDelete.none Then
-                    cItems(ResultantItemID(n)).AreaGross += cResultant(n).calcArea(0)
-                    cItems(ResultantItemID(n)).AreaNet += cResultant(n).calcArea(3)
+                    cItems(ResultantItemID(n)).AreaGross += cResultant(n).calcArea(eArea.Gross)
+                    cItems(ResultantItemID(n)).AreaNet += cResultant(n).calcArea(eArea.Inc)
                     cItems(ResultantItemID(n)).tmpCount += 1
                 End If
             Next

@@ -205,7 +205,7 @@ Partial Module modFile
         ''' <summary>
         ''' Four entries, indexes 0 to 3.
         ''' </summary>
-        Friend calcArea(3) As Integer
+        Friend calcArea(eArea.Inc) As Integer
         Friend cStand As clsStand = Nothing
         Friend node As Windows.Forms.TreeNode = Nothing
 

@@ -283,9 +283,9 @@ Partial Friend Module modFile
             Case 290 To 295
                 Return ""
             Case 270 To 288
-                ' calcArea(3) is divided by 10000 and rounded to four places, so 12345.6 gives
+                ' calcArea(eArea.Inc) is divided by 10000 and rounded to four places, so 12345.6 gives
                 ' 1.2346. This factor turns the per-area volumes into the total columns.
-                Dim NetArea As Double = Math.Round(cResultant(ResultantID).calcArea(3) / 10000, 4)
+                Dim NetArea As Double = Math.Round(cResultant(ResultantID).calcArea(eArea.Inc) / 10000, 4)
                 ' Future results need a harvest. ClearcutNew uses the new profile and its yield,
                 ' and ClearcutSame uses the existing ones. No harvest and partial cut show blank.
                 If cResultant(ResultantID).cStand.cReForest.GetUpperBound(0) = -1 Then
@@ -334,7 +334,7 @@ Partial Friend Module modFile
                     Return GetColumnReForest(ColumnID, cResultant(ResultantID).cStand.cReForest(0))
                 End If
             Case 170 To 188
-                Dim NetArea As Double = Math.Round(cResultant(ResultantID).calcArea(3) / 10000, 4)
+                Dim NetArea As Double = Math.Round(cResultant(ResultantID).calcArea(eArea.Inc) / 10000, 4)
                 ' Existing-stand results pass no regeneration record.
                 Return GetColumnResultsRotation(CType(ColumnID - 0, eColumn), cResultant(ResultantID).cStand, cResultant(ResultantID).cStand.cExForest, cResultant(ResultantID).cStand.cExYield, Nothing, NetArea, False)
             Case 160 To 165

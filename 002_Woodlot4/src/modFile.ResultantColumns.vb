@@ -140,9 +140,9 @@ Partial Module modFile
                 ' brackets. Areas are held in m² and shown in ha, so 12345 becomes "1.2345" and
                 ' 5000 becomes "0.5".
                 If cResult.GrossArea = -1 Then
-                    Return "[" & (cResult.calcArea(0) / 10000).ToString("0.0###") & "]"
+                    Return "[" & (cResult.calcArea(eArea.Gross) / 10000).ToString("0.0###") & "]"
                 Else
-                    Return (cResult.calcArea(0) / 10000).ToString("0.0###")
+                    Return (cResult.calcArea(eArea.Gross) / 10000).ToString("0.0###")
                 End If
             Case eColumn.AreaExclude
                 ' A negative value is a percentage in tenths of a percent; a positive value is an
@@ -162,7 +162,7 @@ Partial Module modFile
                     Return (cResult.FutureRoadArea / 10000).ToString("0.0###")
                 End If
             ' Net area is always derived, so it is always shown in brackets.
-            Case eColumn.AreaNet : Return "[" & (cResult.calcArea(3) / 10000).ToString("0.0###") & "]"
+            Case eColumn.AreaNet : Return "[" & (cResult.calcArea(eArea.Inc) / 10000).ToString("0.0###") & "]"
 
             Case eColumn.Ownership : Return grpOwnership.LookupStr(ResultantID, True)
 
@@ -349,7 +349,7 @@ Partial Module modFile
             ' The text is passed through FixFMLB before the classifier is set.
             Case eColumn.FMLB : grpFMLB.SetClassifier(FixFMLB(value), ResultantID, True)
 
-            ' CalcNetArea runs after each area edit so that calcArea(3) stays current for the
+            ' CalcNetArea runs after each area edit so that calcArea(eArea.Inc) stays current for the
             ' AreaNet column.
             Case eColumn.AreaGross : Changed(cResult.GrossArea, gArea(value)) : CalcNetArea(ResultantID)
             ' Clamped at -1000 so an excluded percentage never passes 100%.

@@ -1643,12 +1643,12 @@ Friend Module modShape
             For Each xRes As clsResultant In xStand.cResultants
                 If xRes.Deleted = eDelete.NotDeleted Then
                     OrigCount += 1
-                    If xRes.calcArea(0) <= 0 Then
+                    If xRes.calcArea(eArea.Gross) <= 0 Then
                         CalcNetArea(xRes.tmpGlobalResID)
                     End If
 
-                    OrigGrossArea += xRes.calcArea(0)
-                    OrigNetArea += xRes.calcArea(3)
+                    OrigGrossArea += xRes.calcArea(eArea.Gross)
+                    OrigNetArea += xRes.calcArea(eArea.Inc)
                 Else
                     OrigCountDeleted += 1
                 End If
@@ -1769,12 +1769,12 @@ Friend Module modShape
             For Each xRes As clsResultant In xStand.cResultants
                 If xRes.Deleted = eDelete.NotDeleted Then
                     NewCount += 1
-                    If xRes.calcArea(0) <= 0 Then
+                    If xRes.calcArea(eArea.Gross) <= 0 Then
                         CalcNetArea(xRes.tmpGlobalResID)
                     End If
 
-                    NewGrossArea += xRes.calcArea(0)
-                    NewNetArea += xRes.calcArea(3)
+                    NewGrossArea += xRes.calcArea(eArea.Gross)
+                    NewNetArea += xRes.calcArea(eArea.Inc)
                 End If
             Next
         Next
@@ -1853,9 +1853,9 @@ Friend Module modShape
 
             ' A zero gross area recycles the resultant. A zero net area puts it in a Non FMLB
             ' group, which the harvest decision further down reads.
-            If .calcArea(0) = 0 Then
+            If .calcArea(eArea.Gross) = 0 Then
                 .Deleted = eDelete.recycle
-            ElseIf .calcArea(3) = 0 Then
+            ElseIf .calcArea(eArea.Inc) = 0 Then
                 If ExcludeReasonT = "" Then
                     grpFMLB.SetClassifier("Non FMLB (0.0 ha)", resID, True)
                 Else
