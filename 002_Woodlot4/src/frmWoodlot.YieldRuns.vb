@@ -202,7 +202,7 @@ Partial Public Class frmWoodlot
             End Select
             ' No default BEC, or either of the first two items in that code list, counts as unset
             ' and is highlighted.
-            If (.DefaultBEC Is Nothing) OrElse (.DefaultBEC Is cCode(ColCodeIdx(4)).cItem(0)) OrElse (.DefaultBEC Is cCode(ColCodeIdx(4)).cItem(1)) Then
+            If (.DefaultBEC Is Nothing) OrElse (.DefaultBEC Is cCode(ColCodeIdx(eCodes.BEC)).cItem(0)) OrElse (.DefaultBEC Is cCode(ColCodeIdx(eCodes.BEC)).cItem(1)) Then
                 lblDefaultBEC.BackColor = Color.LightCoral
             Else
                 lblDefaultBEC.BackColor = Nothing

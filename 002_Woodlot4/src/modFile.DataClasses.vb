@@ -42,9 +42,9 @@ Partial Module modFile
         ' DefaultBEC must be non-null before the next line, which reads its code as the default
         ' for the lookup.
         If cProject.DefaultBEC Is Nothing Then
-            cProject.DefaultBEC = cCode(ColCodeIdx(4)).Find("")
+            cProject.DefaultBEC = cCode(ColCodeIdx(eCodes.BEC)).Find("")
         End If
-        cProject.DefaultBEC = cCode(ColCodeIdx(4)).Find(rgkWoodlot.GetValue("ProjectDefaultBEC", cProject.DefaultBEC.code).ToString)
+        cProject.DefaultBEC = cCode(ColCodeIdx(eCodes.BEC)).Find(rgkWoodlot.GetValue("ProjectDefaultBEC", cProject.DefaultBEC.code).ToString)
     End Sub
 
     ''' <summary>

@@ -449,7 +449,7 @@ Partial Module modFile
         Next
         ' This range is repeated for each stand row and for the padding. All three must stay the
         ' same.
-        For col As eColumn = eColumn.SECTIONstandrotation To CType(165, eColumn)
+        For col As eColumn = eColumn.SECTIONstandrotation To eColumn.SECTIONstandrotationEnd
             AddItem(sb, GetColumnName(col, False), delim)
         Next
         'Classifiers
@@ -499,7 +499,7 @@ Partial Module modFile
                         Case Else : AddItem(sb, TitleBydefault(j), GlobalResultID, delim)
                     End Select
                 Next
-                For col As eColumn = eColumn.SECTIONstandrotation To CType(165, eColumn)
+                For col As eColumn = eColumn.SECTIONstandrotation To eColumn.SECTIONstandrotationEnd
                     AddItem(sb, col, GlobalResultID, delim)
                 Next
                 'Classifiers
@@ -549,7 +549,7 @@ Partial Module modFile
         For col As Integer = 0 To TitleBydefault.GetUpperBound(0)
             StandLevel = StandLevel & delim
         Next
-        For col As eColumn = eColumn.SECTIONstandrotation To CType(165, eColumn)
+        For col As eColumn = eColumn.SECTIONstandrotation To eColumn.SECTIONstandrotationEnd
             StandLevel = StandLevel & delim
         Next
         For j As Integer = 1 To cClassifiers.GetUpperBound(0)

@@ -164,8 +164,8 @@ Partial Module modFile
                         Case Else : .CoastInterior = eCstInt.none
                     End Select
                     SetUtilization("")
-                ' The code list at ColCodeIdx(4) must already be loaded when this line is read.
-                Case itm = "DefaultBEC" : .DefaultBEC = cCode(ColCodeIdx(4)).Find(dta(0))
+                ' The code list at ColCodeIdx(eCodes.BEC) must already be loaded when this line is read.
+                Case itm = "DefaultBEC" : .DefaultBEC = cCode(ColCodeIdx(eCodes.BEC)).Find(dta(0))
                 Case itm = "DefaultUtilizationFileCode"
                     For i As Integer = 0 To cUtilization.GetUpperBound(0)
                         ' The match also requires the region, so CoastInterior must come earlier
@@ -243,7 +243,7 @@ Partial Module modFile
         ReDim CSVeCol(1000)
         Dim col As Integer = -1
         col += 1 : CSVeCol(col) = eColumn.SECTIONresultantoutput
-        For c As eColumn = eColumn.SECTIONresultant To CType(23, eColumn) Step 1
+        For c As eColumn = eColumn.SECTIONresultant To eColumn.SECTIONresultantEND Step 1
             col += 1 : CSVeCol(col) = c
         Next c
 
@@ -252,14 +252,14 @@ Partial Module modFile
             ' in array order.
             col += 1 : CSVeCol(col) = CType((2000 + i), eColumn)
         Next i
-        For c As eColumn = eColumn.SECTIONforest To CType(156, eColumn) Step 1
+        For c As eColumn = eColumn.SECTIONforest To eColumn.SECTIONforestEND Step 1
             col += 1 : CSVeCol(col) = c
         Next c
-        For c As eColumn = eColumn.SECTIONstandrotation To CType(165, eColumn) Step 1
+        For c As eColumn = eColumn.SECTIONstandrotation To eColumn.SECTIONstandrotationEnd Step 1
             col += 1 : CSVeCol(col) = c
         Next c
         col += 1 : CSVeCol(col) = eColumn.SECTIONforest2
-        For c As eColumn = eColumn.SECTIONsilviculture To CType(195, eColumn) Step 1
+        For c As eColumn = eColumn.SECTIONsilviculture To eColumn.SECTIONsilvicultureEND Step 1
             col += 1 : CSVeCol(col) = c
         Next c
         col += 1 : CSVeCol(col) = eColumn.SECTIONstandrotation2

@@ -59,8 +59,8 @@ Partial Module modFile
         cReportYear = New clsReportYear() {}
         ' Only the last dimension can change under ReDim Preserve, so the row count is fixed here
         ' and the columns start empty.
-        ReDim dStandVolume(9, -1)
-        ReDim dHarvVolume(7, -1)
+        ReDim dStandVolume(eVolStand.max, -1)
+        ReDim dHarvVolume(eVolHarv.Max, -1)
         ReDim AgeDist(-1, -1)
         cShapeFiles = New clsShapeFile() {}
         ReDim IsSelected(-1)
@@ -82,8 +82,8 @@ Partial Module modFile
         cReportVolume = New clsReportVolume() {}
         cReportIssues = New clsReportInfo() {}
         cReportSkipped = New clsReportSkipped() {}
-        ReDim dHarvVolume(7, -1)
-        ReDim dStandVolume(9, -1)
+        ReDim dHarvVolume(eVolHarv.Max, -1)
+        ReDim dStandVolume(eVolStand.max, -1)
         ReDim AgeDistAgeMin(-1)
         ReDim AgeDist(-1, -1)
 
@@ -500,8 +500,8 @@ Partial Module modFile
         cReportIssues = New clsReportInfo() {}
         cReportSkipped = New clsReportSkipped() {}
 
-        ReDim dStandVolume(9, -1)
-        ReDim dHarvVolume(7, -1)
+        ReDim dStandVolume(eVolStand.max, -1)
+        ReDim dHarvVolume(eVolHarv.Max, -1)
 
 
         ReDim AgeDistAgeMin(-1)

@@ -364,10 +364,10 @@ Partial Module modFile
                 If value.Trim = "" Then
                     Changed(cResult.cStand.BEC, DefaultBEC)
                 ElseIf value.StartsWith("[") Then
-                    cProject.DefaultBEC = cCode(ColCodeIdx(4)).Find(value.Replace("[", "").Replace("]", "").Trim)
+                    cProject.DefaultBEC = cCode(ColCodeIdx(eCodes.BEC)).Find(value.Replace("[", "").Replace("]", "").Trim)
                     Changed(cResult.cStand.BEC, DefaultBEC)
                 Else
-                    Changed(cResult.cStand.BEC, cCode(ColCodeIdx(4)).Find(value.Trim))
+                    Changed(cResult.cStand.BEC, cCode(ColCodeIdx(eCodes.BEC)).Find(value.Trim))
                 End If
 
             Case eColumn.BEC_Subzone_Variant : Changed(cResult.cStand.BEC_subzone_variant, value)

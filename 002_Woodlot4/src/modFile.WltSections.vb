@@ -319,7 +319,7 @@ Partial Module modFile
                 Next i
             End If
             .EstSiteMethod = cCode(ColCodeIdx(32)).Find(itm(19))
-            .BEC = cCode(ColCodeIdx(4)).Find(itm(20))
+            .BEC = cCode(ColCodeIdx(eCodes.BEC)).Find(itm(20))
             .ProjAge = Convert.ToInt32(itm(21))
             .dProjDate = gDate(itm(22), "")
             .ProjHeight = Convert.ToDouble(itm(23))
@@ -488,7 +488,7 @@ Partial Module modFile
             ElseIf itm(2).StartsWith("[") Then
                 .BEC = DefaultBEC
             Else
-                .BEC = cCode(ColCodeIdx(4)).Find(itm(2).Trim)
+                .BEC = cCode(ColCodeIdx(eCodes.BEC)).Find(itm(2).Trim)
             End If
             .YearEstablished = Convert.ToInt32(itm(3))
             .HarvestAge = Convert.ToInt32(itm(4))

@@ -1503,7 +1503,7 @@ Friend Module modShape
 
             .OpeningNumber = CInt(GetFieldDouble(VRIColID(47), shpID))
 
-            .BEC = cCode(ColCodeIdx(4)).Find(GetFieldString(VRIColID(4), shpID))
+            .BEC = cCode(ColCodeIdx(eCodes.BEC)).Find(GetFieldString(VRIColID(4), shpID))
             .BECsubzone = GetFieldString(VRIColID(5), shpID)
             .BECvariant = GetFieldString(VRIColID(6), shpID)
 

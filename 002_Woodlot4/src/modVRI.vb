@@ -50,9 +50,9 @@ Module modVRI
         cLists(7) = New clsLists(eColumn.FMLB, grpFMLB)
 
 
-        ' Requires LoadCodes to have run and found BEC_ZONE_CODE. Otherwise ColCodeIdx(4) is -1 or
+        ' Requires LoadCodes to have run and found BEC_ZONE_CODE. Otherwise ColCodeIdx(eCodes.BEC) is -1 or
         ' unset.
-        cLists(8) = New clsLists(eColumn.BEC, cCode(ColCodeIdx(4)).cItem)
+        cLists(8) = New clsLists(eColumn.BEC, cCode(ColCodeIdx(eCodes.BEC)).cItem)
 
         cLists(9) = New clsLists(eColumn.SECTIONforest)
 
@@ -120,7 +120,7 @@ Module modVRI
             Dim codeName As String = cCode(I).name
             ' These fixed indices are eVRI positions. For example, 33, 35, ..., 43 are SPEC_CD_1
             ' to SPEC_CD_6, and 16, 18, 20 are NVEG_TYP_1 to NVEG_TYP_3.
-            If codeName = "BEC_ZONE_CODE" Then : ColCodeIdx(4) = I
+            If codeName = "BEC_ZONE_CODE" Then : ColCodeIdx(eCodes.BEC) = I
             ElseIf codeName = "BCLCS_LEVEL1_CODE" Then : ColCodeIdx(9) = I
             ElseIf codeName = "BCLCS_LEVEL2_CODE" Then : ColCodeIdx(10) = I
             ElseIf codeName = "BCLCS_LEVEL3_CODE" Then : ColCodeIdx(11) = I
