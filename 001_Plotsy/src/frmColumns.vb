@@ -63,7 +63,6 @@ Public Class frmColumns
 
         Dim a As Integer
         Dim b As Integer
-        Dim c As Integer
 
         With AppInfo(colGraph.AppTypeID)
             ' Custom columns come from the first data source's view only.

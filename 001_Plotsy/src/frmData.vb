@@ -83,7 +83,7 @@ Public Class frmData
         ' LoadDataSource stores a run line's parts joined by "|", so "Site index|20" draws in two
         ' columns. The tab appended before Split guarantees at least two parts, so s(1) exists
         ' even for items without one: "Date" gives {"Date", ""}. A third part is never drawn.
-        s = CStr(Me.lstRunInfo.Items(e.Index).ToString & tab).Split(New Char() {CChar(vbTab), "|"c})
+        s = (Me.lstRunInfo.Items(e.Index).ToString & tab).Split(New Char() {CChar(vbTab), "|"c})
         e.Graphics.DrawString(s(0), Me.Font, br, New RectangleF(e.Bounds.X, e.Bounds.Y, tabPos, e.Bounds.Height))
         e.Graphics.DrawString(s(1), Me.Font, br, New RectangleF(e.Bounds.X + tabPos, e.Bounds.Y, e.Bounds.Width - tabPos, e.Bounds.Height))
         e.DrawFocusRectangle()

@@ -7,7 +7,7 @@ Partial Public Class frmEditTemplate
     Inherits System.Windows.Forms.Form
 
     Private Sub lstSeries_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles lstSeries.DrawItem
-        Dim Fore As Brush, sw As Integer, sh As Integer, p As Pen, swBox As Integer, shBox As Integer
+        Dim Fore As Brush, sw As Integer, p As Pen
         Dim swPic As Integer, shPic As Integer
         ' The preview takes the first pw = 40 pixels of each item, and w2 is its horizontal
         ' centre. h2 is the vertical centre of the item.
@@ -96,7 +96,7 @@ Partial Public Class frmEditTemplate
 
                 If (.SeriesType And eSeriesType.Point) = eSeriesType.Point Then
                     Dim PolyPt() As PointF, PolyLine() As PointF
-                    Dim i As Integer, MinX As Integer, MaxX As Integer
+                    Dim i As Integer
                     Dim sc As Single
                     ' ShapeSize is in tenths and sc is the radius. A ShapeSize of 40 gives an 8
                     ' pixel marker centred at (w2, h2).
@@ -171,7 +171,7 @@ Partial Public Class frmEditTemplate
         DrawItemFont(e)
     End Sub
 
-    Private Sub lstLineStyles_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cmbLineStyleAG.DrawItem, cmbSeriesLineStyle.DrawItem
+    Private Sub cmbLineStyle_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cmbLineStyleAG.DrawItem, cmbSeriesLineStyle.DrawItem
         DrawItemLineStyle(e)
     End Sub
 
@@ -188,7 +188,7 @@ Partial Public Class frmEditTemplate
         grpSeriesTheme.Visible = False
     End Sub
 
-    Private Sub cmdLineAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSelectColumns.Click
+    Private Sub cmdSelectColumns_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSelectColumns.Click
         SelectSeries(edtGraph)
         RefreshSeries()
         RefreshPagesVisible(False, eRedraw.all)
@@ -207,7 +207,7 @@ Partial Public Class frmEditTemplate
 
 
     Friend Sub EditGraph()
-        Dim AxisID As Integer, i As Integer, AxisTitle As String
+        Dim AxisID As Integer, AxisTitle As String
 
         With edtGraph
             If .AppTypeID = -1 Then Exit Sub
@@ -268,7 +268,7 @@ Partial Public Class frmEditTemplate
 
 
     Private Sub EditAxes(ByVal edtGraph As clsGraph, ByVal AxisID As Integer)
-        Dim Force As Boolean, j As Integer, i As Integer
+        Dim formatFound As Boolean, j As Integer
 
 
         If edtGraph.AppTypeID = -1 Then Exit Sub
@@ -306,18 +306,18 @@ Partial Public Class frmEditTemplate
             txtAxisTitle.Text = .TitleText
             cmbColorAT.SelectedIndex = cmbColorAT.FindStringExact(.TitleColour)
             cmbFontAT.SelectedIndex = cmbFontAT.FindStringExact(.TitleFont)
-            Force = False
+            formatFound = False
             ' With Option Compare Text this string comparison ignores case. An empty or unmatched
             ' format falls back to the first entry.
             If Not .ScaleFormat = vbNullString Then
                 For j = 0 To cmbFormat.Items.Count - 1
                     If cmbFormat.Items(j).ToString = .ScaleFormat Then
-                        cmbFormat.SelectedIndex = j : Force = True
+                        cmbFormat.SelectedIndex = j : formatFound = True
                         Exit For
                     End If
                 Next j
             End If
-            If Not Force Then cmbFormat.SelectedIndex = 0
+            If Not formatFound Then cmbFormat.SelectedIndex = 0
             cmbColorAS.SelectedIndex = cmbColorAS.FindStringExact(.ScaleColour)
             cmbFontAS.SelectedIndex = cmbFontAS.FindStringExact(.ScaleFont)
             numScaleStep.Value = .inc

@@ -55,7 +55,7 @@ Partial Public Class frmEditTemplate
         End If
     End Sub
 
-    Private Sub cmbColorLine_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSeriesColor.SelectedIndexChanged
+    Private Sub cmbSeriesColor_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSeriesColor.SelectedIndexChanged
         If grpSeriesTheme.Visible Then
             For i As Integer = 0 To lstSeries.SelectedIndices.Count - 1
                 edtGraph.SerThm(lstSeries.SelectedIndices(i)).Color = cmbSeriesColor.Text
@@ -75,7 +75,7 @@ Partial Public Class frmEditTemplate
         End If
     End Sub
 
-    Private Sub cmbCurveType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSeriesType.SelectedIndexChanged
+    Private Sub cmbSeriesType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSeriesType.SelectedIndexChanged
         ' SeriesTypes is indexed by the combo position, so an empty selection in either control
         ' must not reach the loop.
         If cmbSeriesType.SelectedIndex > -1 AndAlso grpSeriesTheme.Visible AndAlso lstSeries.SelectedIndex >= 0 Then
@@ -87,7 +87,7 @@ Partial Public Class frmEditTemplate
         End If
     End Sub
 
-    Private Sub cmbLineStyleLine_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSeriesLineStyle.SelectedIndexChanged
+    Private Sub cmbSeriesLineStyle_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSeriesLineStyle.SelectedIndexChanged
         If grpSeriesTheme.Visible Then
             For i As Integer = 0 To lstSeries.SelectedIndices.Count - 1
                 edtGraph.SerThm(lstSeries.SelectedIndices(i)).LineType = cmbSeriesLineStyle.Text
@@ -99,7 +99,7 @@ Partial Public Class frmEditTemplate
         End If
     End Sub
 
-    Private Sub cmbAxis_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbYAxis.SelectedIndexChanged
+    Private Sub cmbYAxis_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbYAxis.SelectedIndexChanged
         If grpSeriesTheme.Visible Then
             For i As Integer = 0 To lstSeries.SelectedIndices.Count - 1
                 edtGraph.SerThm(lstSeries.SelectedIndices(i)).YAxisID = cmbYAxis.SelectedIndex
@@ -240,7 +240,7 @@ Partial Public Class frmEditTemplate
 
     End Sub
 
-    Private Sub cmbXaxis_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbXPos.SelectedIndexChanged
+    Private Sub cmbXPos_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbXPos.SelectedIndexChanged
         If tbsEditGraph.Visible Then
             ' cmbXPos is offset by one, so index 0 stores column ID -1. cmbYPos below is stored
             ' without an offset.
@@ -272,7 +272,7 @@ Partial Public Class frmEditTemplate
 
     End Sub
 
-    Private Sub txtCurvename_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSeriesname.TextChanged
+    Private Sub txtSeriesname_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSeriesname.TextChanged
         If grpSeriesTheme.Visible Then
             For i As Integer = 0 To lstSeries.SelectedIndices.Count - 1
                 edtGraph.SerThm(lstSeries.SelectedIndices(i)).NameWithFields = txtSeriesname.Text

@@ -160,12 +160,12 @@ Private Sub DrawInput()
     
     If Loading Then Exit Sub
     
-    Dim cW As Integer, RowMax As Integer = 1000, cH As Integer
+    Dim RowMax As Integer = 1000
     Dim ch1 As Char, dScale As Double
     Dim i2 As Integer, j2 As Integer
     Dim maxRow As Integer, maxCol As Integer
     Dim strings() As String, frnt As Font, frncol As Brush
-    Dim rect As Rectangle, ycol As Integer, xcol As Integer, lencol As Integer, idxcol As Integer
+    Dim rect As Rectangle, idxcol As Integer
     Dim tchars() As Char
     Dim ichar As Integer, j As Integer, usecol As Integer
     
@@ -432,7 +432,6 @@ Private Sub SelectDelim()
     Dim Num1 As Integer
     Dim strg() As String, j2 As Integer
     Dim tBuf As String
-    Dim min As Integer, max As Integer
     
     With cTextFile.cTemplate
         For j As Integer = 0 To cDel.GetUpperBound(0)
@@ -520,7 +519,7 @@ End Sub
 Private Function GetCharIdx(x As Integer) As Integer
     ' convert the x value to the character index #
     
-    Return CInt((x - hdrwd) \ cwd)
+    Return (x - hdrwd) \ cwd
     
 End Function
 
@@ -862,7 +861,7 @@ End Sub
 ''' </summary>
 Friend Sub ProcessTASS()
 
-    Dim j As Integer, fnd As Integer, rowFirst As Integer, rowLast As Integer
+    Dim j As Integer, rowFirst As Integer, rowLast As Integer
     Dim nScr As Integer, ebgn As Integer, eend As Integer, hln As Integer
     
     rowFirst = -1
@@ -908,8 +907,8 @@ End Sub
 
 Friend Sub ProcessFixed()
 
-    Dim maxw As Integer, j As Integer, nScr As Integer, cnt As Integer, ichar As Integer, k As Integer
-    Dim firstcol As Integer, lastcol As Integer, inword As Integer, j2 As Integer, thold As Integer
+    Dim maxw As Integer, j As Integer, cnt As Integer
+    Dim j2 As Integer, thold As Integer
     Dim wrd() As Integer = {}, lin() As Char
     
     With cTextFile.cTemplate
@@ -967,12 +966,12 @@ Friend Shared Function SplitCSV(lin As String, delim As Char) As String()
     
     Dim mark As Boolean = False
     ' Starts with room for 101 fields and grows when a line has more.
-    Dim strngs() As String = New String(100) {}, i As Integer, opos As Integer
+    Dim strngs() As String = New String(100) {}, i As Integer
 
     Dim strng As Integer = -1 ' String index
-    Dim station As Integer = 0
+    Dim fieldStart As Integer = 0
     Dim llen As Integer = 0
-    ' llen counts characters since the field start including the delimiter, so Substring(station,
+    ' llen counts characters since the field start including the delimiter, so Substring(fieldStart,
     ' llen - 1) drops the delimiter. "a,b" yields "a" then "b"; an empty line yields one empty
     ' field.
     For i = 0 To lin.Length - 1
@@ -986,15 +985,15 @@ Friend Shared Function SplitCSV(lin As String, delim As Char) As String()
             If mark Then Continue For
             strng += 1
             If strng > strngs.GetUpperBound(0) Then ReDim Preserve strngs(strng)
-            strngs(strng) =  lin.Substring(station, llen-1).Trim().Replace("""","")
+            strngs(strng) =  lin.Substring(fieldStart, llen-1).Trim().Replace("""","")
             llen = 0
-            station = i+1
+            fieldStart = i+1
         End If
     Next
     strng += 1
     llen += 1
     If strng > strngs.GetUpperBound(0) Then ReDim Preserve strngs(strng)
-    strngs(strng) =  lin.Substring(station, llen-1).Trim().Replace("""","")   ' last
+    strngs(strng) =  lin.Substring(fieldStart, llen-1).Trim().Replace("""","")   ' last
 
 
     Redim Preserve strngs(strng)

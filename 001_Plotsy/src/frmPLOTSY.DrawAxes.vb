@@ -29,7 +29,7 @@ Partial Public Class frmPLOTSY
         Dim va As Double
         Dim i As Integer
 
-        Dim penAxis As Pen
+        Dim penMinorTic As Pen
         Dim penTic As Pen
 
         Dim axisX As Single
@@ -109,8 +109,8 @@ Partial Public Class frmPLOTSY
         penTic.DashStyle = LineStyle(curAxis.TicLineTypeID).LineTypeID
 
         ' This pen draws the minor ticks, using the minor tick colour and line style.
-        penAxis = New Pen(Colours(curAxis.TicMinorColourID).colour, CSng(LineStyle(curAxis.TicMinorLineTypeID).Thickness))
-        penAxis.DashStyle = LineStyle(curAxis.TicMinorLineTypeID).LineTypeID
+        penMinorTic = New Pen(Colours(curAxis.TicMinorColourID).colour, CSng(LineStyle(curAxis.TicMinorLineTypeID).Thickness))
+        penMinorTic.DashStyle = LineStyle(curAxis.TicMinorLineTypeID).LineTypeID
 
         frValue = New Font(Fonts(curAxis.ScaleFontID).fnt.FontFamily, Fonts(curAxis.ScaleFontID).fnt.Size * CL.txtscl, Fonts(curAxis.ScaleFontID).fnt.Style)
         brAxisText = New SolidBrush(Colours(curAxis.ScaleColourID).colour)
@@ -230,9 +230,9 @@ Partial Public Class frmPLOTSY
                         curMinor = cur + i * va
                         If curMinor <= curAxis.calcMax Then
                             If AxisID = 0 Then
-                                gr.DrawLine(penAxis, CSng(CL.drw.x + curAxis.calcScale * (curMinor - curAxis.calcMin)), ticX0, CSng(CL.drw.x + curAxis.calcScale * (curMinor - curAxis.calcMin)), ticX1)
+                                gr.DrawLine(penMinorTic, CSng(CL.drw.x + curAxis.calcScale * (curMinor - curAxis.calcMin)), ticX0, CSng(CL.drw.x + curAxis.calcScale * (curMinor - curAxis.calcMin)), ticX1)
                             Else
-                                gr.DrawLine(penAxis, ticX0, CSng(CL.drw.y + CL.drw.ht - curAxis.calcScale * (curMinor - curAxis.calcMin)), ticX1, CSng(CL.drw.y + CL.drw.ht - curAxis.calcScale * (curMinor - curAxis.calcMin)))
+                                gr.DrawLine(penMinorTic, ticX0, CSng(CL.drw.y + CL.drw.ht - curAxis.calcScale * (curMinor - curAxis.calcMin)), ticX1, CSng(CL.drw.y + CL.drw.ht - curAxis.calcScale * (curMinor - curAxis.calcMin)))
                             End If
                         End If
                     Next i

@@ -148,7 +148,7 @@ Partial Public Class frmPLOTSY
                             ' is known only after the loop.
                             Dim drawpoints(curDataSource(n).Data.GetUpperBound(1)) As PointF
                             Dim inview As Boolean = False
-                            Dim firstin As Integer = -1 'used to mark first visible point on screen
+                            Dim lastPoint As Integer = -1 'index of the last point kept for drawing
                             For row = 0 To curDataSource(n).Data.GetUpperBound(1)
                                 Select Case .GraphType
                                     Case modPLOTSY.eGraphType.RecordID
@@ -198,30 +198,30 @@ Partial Public Class frmPLOTSY
                                 End Select
                                 ' A Y value of BADVAL marks a missing reading. Such rows get
                                 ' no slot in drawpoints, so the line joins the points on either
-                                ' side of the gap, and firstin counts only the points that were
+                                ' side of the gap, and lastPoint counts only the points that were
                                 ' kept.
                                 If CurY <> BADVAL Then 'only add good data to line series
-                                    firstin = firstin + 1
+                                    lastPoint = lastPoint + 1
                                     ' For example, with x 50, scale 10, calcMin 2 and CurX 5, the
                                     ' point lands at 50 + 10 * 3 = 80.
-                                    drawpoints(firstin).X = CL.drw.x + Convert.ToSingle((.Axes(0).calcScale * (CurX - .Axes(0).calcMin)))
+                                    drawpoints(lastPoint).X = CL.drw.x + Convert.ToSingle((.Axes(0).calcScale * (CurX - .Axes(0).calcMin)))
                                     ' Screen Y grows downward, so the value is measured up from
                                     ' the bottom of the drawing area. For example, with y 100, ht
                                     ' 400, scale 2, calcMin 0 and CurY 50, the point lands at 100
                                     ' + 400 - 100 = 400.
-                                    drawpoints(firstin).Y = CL.drw.y + CL.drw.ht - Convert.ToSingle(.Axes(.SerThm(s).YAxisID + 1).calcScale * (CurY - .Axes(.SerThm(s).YAxisID + 1).calcMin))
+                                    drawpoints(lastPoint).Y = CL.drw.y + CL.drw.ht - Convert.ToSingle(.Axes(.SerThm(s).YAxisID + 1).calcScale * (CurY - .Axes(.SerThm(s).YAxisID + 1).calcMin))
                                 End If
                             Next
 
                             ' This cuts drawpoints down to the kept points. When no row was kept,
-                            ' firstin is -1 and the array becomes empty, so the line, circle and
+                            ' lastPoint is -1 and the array becomes empty, so the line, circle and
                             ' shape loops below draw nothing.
-                            ReDim Preserve drawpoints(firstin)
+                            ReDim Preserve drawpoints(lastPoint)
                             'add each series ----------------------------------------------------------------------------------
                             If (.SerThm(s).SeriesType And modPLOTSY.eSeriesType.Line) = modPLOTSY.eSeriesType.Line Then
-                                ' DrawLines needs at least two points, and firstin >= 1 means two
+                                ' DrawLines needs at least two points, and lastPoint >= 1 means two
                                 ' or more were kept.
-                                If firstin >= 1 Then gr.DrawLines(pen, drawpoints)
+                                If lastPoint >= 1 Then gr.DrawLines(pen, drawpoints)
                             End If
                             If (.SerThm(s).SeriesType And modPLOTSY.eSeriesType.Bar) = modPLOTSY.eSeriesType.Bar Then
                                 'bar series.
@@ -411,8 +411,8 @@ Partial Public Class frmPLOTSY
                     Rect.Height = h * 0.8F
                     gr.FillRectangle(rb, Rect)
                     ' DrawRectangle is given the sample rounded to whole units.
-                    Dim player As New Rectangle(Convert.ToInt32(Rect.Location.X), Convert.ToInt32(Rect.Location.Y), Convert.ToInt32(Rect.Size.Width), Convert.ToInt32(Rect.Size.Height))
-                    gr.DrawRectangle(ptc, player)
+                    Dim sampleRect As New Rectangle(Convert.ToInt32(Rect.Location.X), Convert.ToInt32(Rect.Location.Y), Convert.ToInt32(Rect.Size.Width), Convert.ToInt32(Rect.Size.Height))
+                    gr.DrawRectangle(ptc, sampleRect)
                 End If
 
                 If (CurG.SerThm(j).SeriesType And modPLOTSY.eSeriesType.Point) = modPLOTSY.eSeriesType.Point Then

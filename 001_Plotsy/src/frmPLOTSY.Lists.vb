@@ -73,7 +73,6 @@ Partial Public Class frmPLOTSY
 
     Dim tmpGrpID As Integer
     Dim i As Integer
-    Dim j As Integer
     Dim tmpDS As clsDataSource
 
     tmpGrpID = lstGraphTemplate.SelectedIndex
@@ -211,7 +210,6 @@ Partial Public Class frmPLOTSY
   Private Function HasMultipleDatasources() As Boolean
 
     Dim tmpCount As Integer
-    Dim cnt As Integer
     Dim R As clsDataSource
     Dim i As Integer
 

@@ -22,14 +22,14 @@ Partial Public Class frmPLOTSY
     ''' or layout selected (-1), or no loaded runs.
     ''' </summary>
     Private Function RefreshCurrentPage(ByRef gr As Graphics, ByVal curRunID As Integer, Optional ByVal redraw As eRedraw = eRedraw.TitleAndGraph) As Boolean
-        Dim i, j, k, l, curGraphTemplateID As Integer
+        Dim i, j, l As Integer
         Dim DataSource() As clsDataSource
-        Dim ovelayStartID As Integer
+        Dim overlayLastID As Integer
         Dim curMSL As Single
         Dim curAxisUnits As String
         Dim curAxisScale As Double
         Dim p1, p2 As Pen
-        Dim rc As RectangleF, rca As RectangleF
+        Dim rca As RectangleF
 
         ' Set up graphics object
         If gr Is Nothing Then
@@ -67,21 +67,21 @@ Partial Public Class frmPLOTSY
                 ' are dropped.
                 ReDim DataSource(curDataSource.GetUpperBound(0))
 
-                ovelayStartID = -1
+                overlayLastID = -1
                 For i = 0 To curDataSource.GetUpperBound(0)
                     ' if graph type not set, then set based on graph type and 
                     If curDataSource(i).curGraphTemplateID = -1 Then
                         SetDataSourceCurGraphTemplate(curDataSource(i))
                     End If
                     If curDataSource(i).curGraphTemplateID <> -1 Then
-                        If ovelayStartID = -1 OrElse Graph(curDataSource(i).curGraphTemplateID).Axes(0).calcUnits = Graph(DataSource(0).curGraphTemplateID).Axes(0).calcUnits Then
-                            ovelayStartID = ovelayStartID + 1
-                            DataSource(ovelayStartID) = curDataSource(i)
+                        If overlayLastID = -1 OrElse Graph(curDataSource(i).curGraphTemplateID).Axes(0).calcUnits = Graph(DataSource(0).curGraphTemplateID).Axes(0).calcUnits Then
+                            overlayLastID = overlayLastID + 1
+                            DataSource(overlayLastID) = curDataSource(i)
                         End If
                     End If
                 Next i
                 ' Trims the array to the number of kept runs.
-                ReDim Preserve DataSource(ovelayStartID)
+                ReDim Preserve DataSource(overlayLastID)
             Else
                 ReDim DataSource(0)
                 ' Outside overlay each call draws one run, which gives one printed page per run.

@@ -211,8 +211,8 @@ Partial Public Class frmPLOTSY
         ReDim sMax(-1)
 
         Dim g As clsGraph
-        Dim Cls As Integer = -1
-        Dim Entm As String
+        Dim keyIdx As Integer = -1
+        Dim axisKey As String
 
         Dim i As Integer
         Dim j As Integer
@@ -330,25 +330,25 @@ Partial Public Class frmPLOTSY
                         If Graph(curDataSource(i).curGraphTemplateID).GraphType = eGraphType.RecordID Then
                             ' RecordID graphs share one x key. Column -1 makes CalcMinMax use row
                             ' positions.
-                            Entm = "RECORDID"
+                            axisKey = "RECORDID"
                             aC(0) = -1
                         Else
                             If ByUnits Then
                                 ' The "X" prefix keeps an x axis apart from a y axis with the same
                                 ' units. Option Compare Text makes these key matches
                                 ' case-insensitive.
-                                Entm = "X" & Graph(curDataSource(i).curGraphTemplateID).Axes(j).calcUnits
+                                axisKey = "X" & Graph(curDataSource(i).curGraphTemplateID).Axes(j).calcUnits
                             Else
-                                Entm = j.ToString("0")
+                                axisKey = j.ToString("0")
                             End If
                             aC(0) = Graph(curDataSource(i).curGraphTemplateID).XAxisColID
                         End If
                     Else
                         'y-axis.  force a y axis even if no y col is assigned.
                         If ByUnits Then
-                            Entm = Graph(curDataSource(i).curGraphTemplateID).Axes(j).calcUnits
+                            axisKey = Graph(curDataSource(i).curGraphTemplateID).Axes(j).calcUnits
                         Else
-                            Entm = j.ToString("0")
+                            axisKey = j.ToString("0")
                         End If
                         For k = 0 To Graph(curDataSource(i).curGraphTemplateID).SerThm.GetUpperBound(0)
                             With Graph(curDataSource(i).curGraphTemplateID).SerThm(k)
@@ -363,37 +363,37 @@ Partial Public Class frmPLOTSY
                     End If
                     'make '' = Unitless so force a __ vs forcing users to create a blank unit
                     'this way they can forcibly insert x to y distances 
-                    If Entm = "" Then Entm = Unitless
-                    If Entm <> "" Then
+                    If axisKey = "" Then axisKey = Unitless
+                    If axisKey <> "" Then
                         'has axis been added yet?
                         For l = 0 To s.GetUpperBound(0)
-                            Cls = -1
-                            If Entm = s(l) Then
-                                Cls = l
+                            keyIdx = -1
+                            If axisKey = s(l) Then
+                                keyIdx = l
                                 Exit For
                             End If
                         Next l
-                        If Cls = -1 Then
+                        If keyIdx = -1 Then
                             'need to add it
                             ReDim Preserve s(s.GetUpperBound(0) + 1)
-                            Cls = s.GetUpperBound(0)
-                            s(Cls) = Entm
+                            keyIdx = s.GetUpperBound(0)
+                            s(keyIdx) = axisKey
                         End If
 
                         ' Only a newly added key starts its min/max from the first column. Later
                         ' columns and sources widen it.
                         bL = False
-                        If Cls > sMin.GetUpperBound(0) Then
+                        If keyIdx > sMin.GetUpperBound(0) Then
                             'more yaxes.
-                            ReDim Preserve sMin(Cls)
-                            ReDim Preserve sMax(Cls)
+                            ReDim Preserve sMin(keyIdx)
+                            ReDim Preserve sMax(keyIdx)
                             bL = True
                         End If
                         'handle only a single cols for the given units
                         'loop in case multiple y's (time and temp). x only has 1.
                         For m = 0 To aC.GetUpperBound(0)
                             'if aC>=0 then get minmax from column. if not, row#
-                            CalcMinMax(curDataSource(i), aC(m), sMin(Cls), sMax(Cls), bL And m = 0)
+                            CalcMinMax(curDataSource(i), aC(m), sMin(keyIdx), sMax(keyIdx), bL And m = 0)
                         Next m
                     End If
                 Next j
@@ -410,30 +410,30 @@ Partial Public Class frmPLOTSY
                             If j = 0 Then
                                 'xaxis - either x units, record of recordid
                                 If Graph(curDataSource(i).curGraphTemplateID).GraphType = eGraphType.RecordID Then
-                                    Entm = "RECORDID"
+                                    axisKey = "RECORDID"
                                 Else
                                     If ByUnits Then
-                                        Entm = "X" & Graph(curDataSource(i).curGraphTemplateID).Axes(j).calcUnits
+                                        axisKey = "X" & Graph(curDataSource(i).curGraphTemplateID).Axes(j).calcUnits
                                     Else
-                                        Entm = j.ToString("0")
+                                        axisKey = j.ToString("0")
                                     End If
                                 End If
                             Else
                                 'y axis
                                 If ByUnits Then
-                                    Entm = Graph(curDataSource(i).curGraphTemplateID).Axes(j).calcUnits
+                                    axisKey = Graph(curDataSource(i).curGraphTemplateID).Axes(j).calcUnits
                                     'make '' = Unitless so force a __ vs forcing users to create a blank unit
                                     'this way they can forcibly insert x to y distances 
-                                    If Entm = "" Then Entm = Unitless
+                                    If axisKey = "" Then axisKey = Unitless
                                 Else
-                                    Entm = j.ToString("0")
+                                    axisKey = j.ToString("0")
                                 End If
                             End If
 
-                            If Entm <> "" Then
+                            If axisKey <> "" Then
                                 'enforce user set min/max
                                 For k = 0 To s.GetUpperBound(0)
-                                    If Entm = s(k) Then
+                                    If axisKey = s(k) Then
                                         ' calcMin/calcMax are reloaded from the shared values
                                         ' before each CalcScale. Repeat calls for sources on the
                                         ' same template therefore do not compound the padding or

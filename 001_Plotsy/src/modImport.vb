@@ -31,8 +31,8 @@ Module modImport
 
         With cTemplate
             sb.AppendLine("[TEMPLATE]")
-            sb.AppendLine("Name=" & .TemplateName.ToString)
-            sb.AppendLine("Extention=" & .Extention.ToString)
+            sb.AppendLine("Name=" & .TemplateName)
+            sb.AppendLine("Extention=" & .Extention)
             sb.AppendLine("RowFirst=" & .RowFirst.ToString)
             sb.AppendLine("RowHeader=" & .RowHeader.ToString)
             sb.AppendLine("Delimiter=" & CInt(.eDel).ToString)

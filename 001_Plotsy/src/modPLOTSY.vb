@@ -3089,7 +3089,7 @@ Module modPLOTSY
     Friend Sub RemoveUnusedYAxis(ByVal glbGraph As clsGraph)
         Dim oldYAxis() As Integer
         Dim i As Integer
-        Dim RowCount As Integer = 0
+        Dim removedCount As Integer = 0
         ReDim oldYAxis(glbGraph.Axes.GetUpperBound(0))
 
         ' Axis 0 (X) is never removed. Each later axis marked "*" is dropped and the ones after it
@@ -3097,19 +3097,19 @@ Module modPLOTSY
         For i = 1 To glbGraph.Axes.GetUpperBound(0)
             If glbGraph.Axes(i).calcUnits = "*" Then
                 oldYAxis(i) = -1
-                RowCount += 1
+                removedCount += 1
             Else
-                oldYAxis(i) = i - RowCount
-                If RowCount > 0 Then
-                    glbGraph.Axes(i - RowCount) = glbGraph.Axes(i)
+                oldYAxis(i) = i - removedCount
+                If removedCount > 0 Then
+                    glbGraph.Axes(i - removedCount) = glbGraph.Axes(i)
                     ' Placeholders are renumbered to follow the axis's new position, for example
                     ' "[Y2Series]" on an axis moved down one slot becomes "[Y1Series]".
-                    glbGraph.Axes(i - RowCount).TitleText = glbGraph.Axes(i - RowCount).TitleText.Replace("[Y" & i.ToString, "[Y" & (i - RowCount).ToString)
+                    glbGraph.Axes(i - removedCount).TitleText = glbGraph.Axes(i - removedCount).TitleText.Replace("[Y" & i.ToString, "[Y" & (i - removedCount).ToString)
                 End If
             End If
         Next
-        If RowCount > 0 Then
-            ReDim Preserve glbGraph.Axes(glbGraph.Axes.GetUpperBound(0) - RowCount)
+        If removedCount > 0 Then
+            ReDim Preserve glbGraph.Axes(glbGraph.Axes.GetUpperBound(0) - removedCount)
         End If
 
         For i = 0 To glbGraph.SerThm.GetUpperBound(0)
@@ -3588,12 +3588,12 @@ Module modPLOTSY
         Dim i As Integer
         ' Replacements are paired by position. CRLF is handled before lone CR and LF so it becomes
         ' one space. Example: "Volume (m³/ha): Site 2" becomes "Volume (m3-ha)- Site 2".
-        Dim Batk() As String = {"\", "/", ":", "*", "?", """", "<", ">", "|", "²", "³", tab, nl, vbCr, vbLf}
-        Dim Anew() As String = {"-", "-", "-", "-", "-", "", "", "", "-", "2", "3", " ", " ", " ", " "}
+        Dim badChars() As String = {"\", "/", ":", "*", "?", """", "<", ">", "|", "²", "³", tab, nl, vbCr, vbLf}
+        Dim newChars() As String = {"-", "-", "-", "-", "-", "", "", "", "-", "2", "3", " ", " ", " ", " "}
 
         Dim tmp As String = filename
-        For i = 0 To Batk.GetUpperBound(0)
-            tmp = tmp.Replace(Batk(i), Anew(i))
+        For i = 0 To badChars.GetUpperBound(0)
+            tmp = tmp.Replace(badChars(i), newChars(i))
         Next
         tmp = Trim(tmp)
         Do While tmp.Contains("  ")
@@ -3625,19 +3625,19 @@ Module modPLOTSY
             End If
 
             Dim dlg As New SaveFileDialog
-            Dim name As String = ""
+            Dim exportText As String = ""
             dlg.Filter = filt
             dlg.FilterIndex = 1
             dlg.FileName = pathUser & FixFilename(curDataSource.ToString)
             dlg.Title = "Export Data Source Data"
             If dlg.ShowDialog() = DialogResult.OK Then
-                If frm.chkHeader.Checked Then name &= (curDataSource.Header & nl)
+                If frm.chkHeader.Checked Then exportText &= (curDataSource.Header & nl)
 
                 If frm.chkRunInfo.Checked Then
                     For i = 0 To curDataSource.RunInfo.GetUpperBound(0)
-                        name &= (curDataSource.RunInfo(i) & nl)
+                        exportText &= (curDataSource.RunInfo(i) & nl)
                     Next
-                    name &= nl
+                    exportText &= nl
                 End If
 
                 If frm.chkColumnHeaders.Checked Then
@@ -3648,13 +3648,13 @@ Module modPLOTSY
                         ' and rows use the same test, so they stay aligned.
                         If curDataSource.ColImported(i) <> 0 Then
                             cnt += 1
-                            If cnt <> 0 Then name &= del
-                            name &= (AppInfo(curDataSource.AppTypeID).Col(i).name)
-                            If AppInfo(curDataSource.AppTypeID).Col(i).units <> "" Then name &= (" (" & AppInfo(curDataSource.AppTypeID).Col(i).units & ")")
+                            If cnt <> 0 Then exportText &= del
+                            exportText &= (AppInfo(curDataSource.AppTypeID).Col(i).name)
+                            If AppInfo(curDataSource.AppTypeID).Col(i).units <> "" Then exportText &= (" (" & AppInfo(curDataSource.AppTypeID).Col(i).units & ")")
                         End If
                     Next
 
-                    name &= nl
+                    exportText &= nl
                 End If
 
                 For i = 0 To curDataSource.Data.GetUpperBound(1)
@@ -3662,22 +3662,22 @@ Module modPLOTSY
                     For j = 0 To curDataSource.Data.GetUpperBound(0)
                         If curDataSource.ColImported(j) > 0 Then
                             cnt += 1
-                            If cnt <> 0 Then name &= del
+                            If cnt <> 0 Then exportText &= del
                             ' Missing values are written as "--", the marker AddValue reads back
                             ' as missing.
                             If curDataSource.Data(j, i) = BADVAL Then
-                                name &= ("--")
+                                exportText &= ("--")
                             ElseIf AppInfo(curDataSource.AppTypeID).Lookup(j).FieldType = eFieldType.lookup Then
-                                name &= AppInfo(curDataSource.AppTypeID).Lookup(j).Words(CType(curDataSource.Data(j, i), Integer))
+                                exportText &= AppInfo(curDataSource.AppTypeID).Lookup(j).Words(CType(curDataSource.Data(j, i), Integer))
                             Else
-                                name &= curDataSource.Data(j, i).ToString
+                                exportText &= curDataSource.Data(j, i).ToString
                             End If
                         End If
                     Next
-                    name &= nl
+                    exportText &= nl
                 Next
 
-                System.IO.File.WriteAllText(dlg.FileName, name)
+                System.IO.File.WriteAllText(dlg.FileName, exportText)
             End If
         End If
 

@@ -1,6 +1,6 @@
 Public Class frmConstraints
 
-    Public Sub PerpareForm()
+    Public Sub PrepareForm()
 
         ' Height and age boxes share one spot; only one is ever visible.
         numAge.Location = numHt.Location

@@ -135,7 +135,7 @@ Public Class frmFilterRows
             If Not editForm.cRow Is Nothing Then
                 If isNew Then
                     'add the new row filter to the end of the list
-                    With CType(cRowFilter(cmbRowFilter.SelectedIndex), clsRowFilter)
+                    With cRowFilter(cmbRowFilter.SelectedIndex)
                         ' Grows the array by one and stores the row at the new last index. For
                         ' example, upper bound 2 becomes 3, and the row goes to index 3.
                         ReDim Preserve .cRows(.cRows.GetUpperBound(0) + 1)
@@ -166,7 +166,7 @@ Public Class frmFilterRows
     Private Sub cmdFilterDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFilterDelete.Click
         'Delete selected filter
 
-        With CType(cRowFilter(cmbRowFilter.SelectedIndex), clsRowFilter)
+        With cRowFilter(cmbRowFilter.SelectedIndex)
             Dim iFilter As Integer = lstFilter.SelectedIndex
             If iFilter > -1 Then
                 If MessageBox.Show("Delete filter '" & .cRows(iFilter).ToString & "'", "Delete Row", MessageBoxButtons.OKCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button1) = Windows.Forms.DialogResult.OK Then

@@ -471,7 +471,6 @@ Public Class frmImport
     ''' </summary>
     Private Sub CalcLinkage()
         Dim rpos As Integer, wlpos As Integer
-        Dim warncnt As Integer
         Dim linkcnt As Integer, newcnt As Integer, updatecnt, dupcnt As Integer, issuecnt As Integer
         Dim same As Boolean
 
@@ -488,7 +487,6 @@ Public Class frmImport
         Me.Cursor = Cursors.WaitCursor
 
 
-        warncnt = 0
         linkcnt = 0
 
         ' cLinkRes is indexed by global resultant ID, so it is sized to cResultant. Deleted
@@ -499,9 +497,8 @@ Public Class frmImport
         'build related stand / resultant linkage
         'resultants
         For rpos = 0 To cResultant.GetUpperBound(0)
-            If cResultant(rpos).Deleted = 0 Then
+            If cResultant(rpos).Deleted = eDelete.none Then
                 linkcnt = linkcnt + 1
-                warncnt = warncnt + cResultant(rpos).calcArea(eArea.Inc) 'total area
                 cLinkRes(rpos) = New clsLinkRes
                 With cLinkRes(rpos)
                     .ResID = rpos
@@ -529,7 +526,7 @@ Public Class frmImport
                 .Poly_ID = cStand(x).Poly_ID
                 ReDim .cLinkRes(cStand(x).cResultants.GetUpperBound(0))
                 For rpos = 0 To cStand(x).cResultants.GetUpperBound(0)
-                    If cStand(x).cResultants(rpos).Deleted = 0 Then
+                    If cStand(x).cResultants(rpos).Deleted = eDelete.none Then
                         ' tmpGlobalResID indexes cLinkRes. A stand and its resultants then share
                         ' one link object, and each link points back to its stand.
                         .cLinkRes(rpos) = cLinkRes(cStand(x).cResultants(rpos).tmpGlobalResID)

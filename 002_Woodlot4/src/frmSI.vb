@@ -1,6 +1,6 @@
 Public Class frmSI
 
-    Friend Sub ShowSpescies(ByVal SpecCode As String)
+    Friend Sub ShowSpecies(ByVal SpecCode As String)
 
         cmbSpecies.Items.Clear()
         ' CalcSI casts SelectedItem to clsSpeciesVRI, so the list must hold only cSpecVRI entries.

@@ -587,7 +587,7 @@ Partial Public Class frmWoodlot
     Private Sub cmdCalcSIE_Click(sender As Object, e As EventArgs) Handles cmdCalcSIE.Click
         If Not CoastIntSet("calculating a site index!") Then Exit Sub 'the curves are by coast or interior
         Dim loSI As New frmSI
-        loSI.ShowSpescies(GetColumn(curResID, eColumn.SISpecies, False, False))
+        loSI.ShowSpecies(GetColumn(curResID, eColumn.SISpecies, False, False))
         loSI.txtAgeBH.Text = GetColumn(curResID, eColumn.SIAgeBH, False, False)
         loSI.txtAgeT.Text = GetColumn(curResID, eColumn.SIAgeT, False, False)
         loSI.txtHeight.Text = GetColumn(curResID, eColumn.SIHeight, False, False)

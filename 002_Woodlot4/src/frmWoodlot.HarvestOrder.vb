@@ -186,7 +186,7 @@ Partial Public Class frmWoodlot
     Private Sub cmdConstraintAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdConstraintAdd.Click
         Dim frmCon As New frmConstraints
         Dim iConID As Integer
-        frmCon.PerpareForm()
+        frmCon.PrepareForm()
         If frmCon.ShowDialog = DialogResult.OK Then
             iConID = cConstraints.GetUpperBound(0) + 1
             ReDim Preserve cConstraints(iConID)
@@ -237,7 +237,7 @@ Partial Public Class frmWoodlot
         End If
 
         Dim frmCon As New frmConstraints
-        frmCon.PerpareForm()
+        frmCon.PrepareForm()
         LoadConstraint(iConID, frmCon)
         If frmCon.ShowDialog = DialogResult.OK Then
             SaveConstraint(iConID, frmCon)

@@ -22,7 +22,7 @@ Partial Public Class frmWoodlot
         If modShape.Display.bmap IsNot Nothing Then modShape.Display.bmap.Dispose() : modShape.Display.bmap = Nothing
         If fb IsNot Nothing Then fb.Dispose()
         If dashpen IsNot Nothing Then dashpen.Dispose()
-        If fcfnts IsNot Nothing Then fcfnts.Dispose()
+        If mapLabelFont IsNot Nothing Then mapLabelFont.Dispose()
         If gPolygon IsNot Nothing Then gPolygon.Dispose()
         If bPolygon IsNot Nothing Then bPolygon.Dispose()
         If gV IsNot Nothing Then gV.Dispose() : gV = Nothing
@@ -422,9 +422,9 @@ Partial Public Class frmWoodlot
             PutColumn(curResID, eColumn.SECTIONsilviculture, cmbSilvi.Text)
 
             PutColumnReForest(eColumn.NoHarvReason, .cStand.cReForest(0), txtNoHarvReason.Text)
-            ' The regrowth delay comes from txtRegenDelaySame when silviculture index 1 is
-            ' selected, and from txtRegenDelayF otherwise.
-            If cmbSilvi.SelectedIndex = 1 Then PutColumnReForest(eColumn.RegenDelay, .cStand.cReForest(0), txtRegenDelaySame.Text) Else PutColumnReForest(eColumn.RegenDelay, .cStand.cReForest(0), txtRegenDelayF.Text)
+            ' The regrowth delay comes from txtRegenDelaySame when ClearcutSame is selected, and
+            ' from txtRegenDelayF otherwise.
+            If cmbSilvi.SelectedIndex = eSilv.ClearcutSame Then PutColumnReForest(eColumn.RegenDelay, .cStand.cReForest(0), txtRegenDelaySame.Text) Else PutColumnReForest(eColumn.RegenDelay, .cStand.cReForest(0), txtRegenDelayF.Text)
             .cStand.cReForest(0).cForest = cmbReForest.SelectedItem
             PutColumn(curResID, eColumn.SECTIONstandrotation2, txtSiteIndexF.Text)
             PutColumn(curResID, eColumn.SECTIONstandrotationEnd2, txtHarvF.Text)

@@ -480,7 +480,7 @@ Partial Public Class frmWoodlot
             End If
             c.YieldName = ""
 
-            Call EditYield("Future Forest", CType(c, clsForest), txtSiteIndexF.Text, CType(Me.cmbBEC.SelectedItem, clsItem))
+            Call EditYield("Future Forest", c, txtSiteIndexF.Text, CType(Me.cmbBEC.SelectedItem, clsItem))
             ' The new forest becomes the stand's first re-forestation entry whatever EditYield
             ' returns.
             cResultant(curResID).cStand.cReForest(0).cForest = c

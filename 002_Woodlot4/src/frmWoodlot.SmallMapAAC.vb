@@ -27,7 +27,7 @@ Partial Public Class frmWoodlot
         End If
         Dim Apath As New GraphicsPath
         Dim Ari As Integer
-        Dim AencMapLabel As String
+        Dim mapLabel As String
         Dim Apoint(-1) As PointF, S As clsStandShape
 
         'fill in other stand parts
@@ -86,7 +86,7 @@ Partial Public Class frmWoodlot
             End If
         End If
 
-        ' Only the path is disposed. dashpen and fcfnts are created once and kept across calls.
+        ' Only the path is disposed. dashpen and mapLabelFont are created once and kept across calls.
         Apath.Dispose()
 
         'draw grid
@@ -112,25 +112,25 @@ Partial Public Class frmWoodlot
         End If
 
         'write label
-        If fcfnts Is Nothing Then
-            fcfnts = New Font("Forestry", 10)
+        If mapLabelFont Is Nothing Then
+            mapLabelFont = New Font("Forestry", 10)
         End If
-        AencMapLabel = ""
+        mapLabel = ""
         ' A non-empty override label takes precedence over the VRI label and the generated label.
         ' In both stored labels, "\" marks a line break.
         If cResultant(ResultantID).encMapLabelOverride = "" Then
             If cResultant(ResultantID).cStand.cVRI Is Nothing Then
                 ' Trim removes the trailing space when SubPolygon is empty.
-                AencMapLabel = (cResultant(ResultantID).cStand.Poly_ID & " " & cResultant(ResultantID).SubPolygon).Trim
-                AencMapLabel &= ControlChars.NewLine & GetColumn(ResultantID, eColumn.GeneratedLabel, False, False)
+                mapLabel = (cResultant(ResultantID).cStand.Poly_ID & " " & cResultant(ResultantID).SubPolygon).Trim
+                mapLabel &= ControlChars.NewLine & GetColumn(ResultantID, eColumn.GeneratedLabel, False, False)
             Else
-                AencMapLabel = cResultant(ResultantID).cStand.cVRI.encFullLabel.Replace("\", ControlChars.NewLine)
+                mapLabel = cResultant(ResultantID).cStand.cVRI.encFullLabel.Replace("\", ControlChars.NewLine)
             End If
         Else
-            AencMapLabel = cResultant(ResultantID).encMapLabelOverride.Replace("\", ControlChars.NewLine)
+            mapLabel = cResultant(ResultantID).encMapLabelOverride.Replace("\", ControlChars.NewLine)
         End If
         ' The label is drawn last so it sits above the shapes and grid.
-        gPolygon.DrawString(AencMapLabel, fcfnts, Brushes.Black, 2, 2)
+        gPolygon.DrawString(mapLabel, mapLabelFont, Brushes.Black, 2, 2)
 
         'display new image
         pnlPolygon.Refresh()
@@ -492,10 +492,10 @@ Partial Public Class frmWoodlot
         ' Existing and silviculture panels appear only when a resultant is selected and grpFMLB is
         ' at index 0.
         pnlExisting.Visible = curResID <> -1 AndAlso grpFMLB.cmb.SelectedIndex = 0
-        pnlSilvNo.Visible = curResID <> -1 AndAlso (cmbSilvi.SelectedIndex = 0 And grpFMLB.cmb.SelectedIndex = 0)
-        pnlSilvSame.Visible = curResID <> -1 AndAlso (cmbSilvi.SelectedIndex = 1 And grpFMLB.cmb.SelectedIndex = 0)
-        pnlSilvReforest.Visible = curResID <> -1 AndAlso (cmbSilvi.SelectedIndex = 2 And grpFMLB.cmb.SelectedIndex = 0)
-        pnlSilvPC.Visible = curResID <> -1 AndAlso (cmbSilvi.SelectedIndex = 3 And grpFMLB.cmb.SelectedIndex = 0)
+        pnlSilvNo.Visible = curResID <> -1 AndAlso (cmbSilvi.SelectedIndex = eSilv.DontHarvest And grpFMLB.cmb.SelectedIndex = 0)
+        pnlSilvSame.Visible = curResID <> -1 AndAlso (cmbSilvi.SelectedIndex = eSilv.ClearcutSame And grpFMLB.cmb.SelectedIndex = 0)
+        pnlSilvReforest.Visible = curResID <> -1 AndAlso (cmbSilvi.SelectedIndex = eSilv.ClearcutNew And grpFMLB.cmb.SelectedIndex = 0)
+        pnlSilvPC.Visible = curResID <> -1 AndAlso (cmbSilvi.SelectedIndex = eSilv.PartialCut And grpFMLB.cmb.SelectedIndex = 0)
 
         ShowSmallMap()
 
@@ -577,21 +577,21 @@ Partial Public Class frmWoodlot
             ' fails. Backing off 8192 lands in the middle of the last bracket. For example, if
             ' 32768 fails and 16384 passed, the search continues from 24576.
             AAClow = bitval + bitval
-            While TestAAC(CInt(AAClow), True, False)
+            While TestAAC(AAClow, True, False)
                 AAClow += bitval + bitval
             End While
             AAClow -= bitval
             ' Thirteen halving steps of 4096, 2048, down to 1 refine the volume to the nearest
             ' unit. Each step adds the bit when the volume passes and removes it when it fails.
             ' Starting from 8192, the reachable range is 1 to 16383.
-            For Abinsearcher As Integer = aaciterations - 1 To 0 Step -1
-                ' Abinsearcher runs from 12 down to 0, so the progress value stays between 1 and
+            For bitPos As Integer = aaciterations - 1 To 0 Step -1
+                ' bitPos runs from 12 down to 0, so the progress value stays between 1 and
                 ' aaciterations, within Maximum.
-                proPercent1.Value = aaciterations - Abinsearcher
-                If aaciterations - Abinsearcher - 1 > 0 Then proPercent1.Value = aaciterations - Abinsearcher - 1
-                proPercent1.Value = aaciterations - Abinsearcher
+                proPercent1.Value = aaciterations - bitPos
+                If aaciterations - bitPos - 1 > 0 Then proPercent1.Value = aaciterations - bitPos - 1
+                proPercent1.Value = aaciterations - bitPos
                 Application.DoEvents()
-                bitval = CInt(2 ^ Abinsearcher)
+                bitval = CInt(2 ^ bitPos)
                 If TestAAC(AAClow, True, False) Then
                     AAClow += bitval
                 Else
@@ -603,7 +603,7 @@ Partial Public Class frmWoodlot
             If TestAAC(AAClow, True, False) = False Then AAClow -= bitval
 
         End If
-        Changed(cProject.AAC, CInt(AAClow))
+        Changed(cProject.AAC, AAClow)
         ' An AAC of -1 is shown as TBA here and in UpdateScreen.
         If cProject.AAC = -1 Then
             txtVolToCut.Text = "TBA"

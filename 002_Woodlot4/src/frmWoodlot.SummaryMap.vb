@@ -112,7 +112,7 @@ Partial Public Class frmWoodlot
 #End Region
 
 #Region "DisplayMap"
-    Friend MapSelectedResultantdID As Integer = -1
+    Friend MapSelectedResultantID As Integer = -1
 
 #End Region
 
@@ -543,11 +543,11 @@ Partial Public Class frmWoodlot
         ' A right click on a polygon toggles its selection. A right click on empty map zooms out
         ' to 0.75 scale, and a middle click zooms to all.
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            If MapSelectedResultantdID <> -1 Then
-                ToggleSelect(MapSelectedResultantdID)
-                If IsSelected(MapSelectedResultantdID) Then
+            If MapSelectedResultantID <> -1 Then
+                ToggleSelect(MapSelectedResultantID)
+                If IsSelected(MapSelectedResultantID) Then
                     HideResultant()
-                    curResID = MapSelectedResultantdID
+                    curResID = MapSelectedResultantID
                     curStandID = cResultant(curResID).cStand.tmpGlobalStandID
                 Else
                     ' When the clicked polygon was just deselected, the first resultant still
@@ -564,7 +564,7 @@ Partial Public Class frmWoodlot
                 If curResID <> -1 Then tvwResultants.SelectedNode = cResultant(curResID).node
                 ShowResultant()
                 ' Passing the ID skips CreateMap, so only the toggled polygon is repainted.
-                ReDrawMap(MapSelectedResultantdID)
+                ReDrawMap(MapSelectedResultantID)
             Else
                 ZoomScale(0.75)
                 ReDrawMap()
@@ -602,7 +602,7 @@ Partial Public Class frmWoodlot
             lblCoordinates.Text = (curLoc.x / 100).ToString("#,#.0") & "  " & (curLoc.y / 100).ToString("#,#.0")
             ' Cleared before the hit-test so a stale ID is never used when there is no bitmap or
             ' the pointer lies outside it.
-            MapSelectedResultantdID = -1
+            MapSelectedResultantID = -1
             If Display.bmap Is Nothing Then
                 Exit Sub
             End If
@@ -621,18 +621,18 @@ Partial Public Class frmWoodlot
                     ' ID plus one. Bytes are read as R, G, B, 0 into a little-endian Int32. For
                     ' example, pixel (5, 1, 0) gives 5 + 1×256 = 261, which is ID 260. Black gives
                     ' -1, meaning no polygon.
-                    MapSelectedResultantdID = BitConverter.ToInt32(c, 0) - 1
+                    MapSelectedResultantID = BitConverter.ToInt32(c, 0) - 1
                 End If
             End If
-            If MapSelectedResultantdID >= 0 And MapSelectedResultantdID <= cResultant.GetUpperBound(0) Then
-                lblResultant.Text = GetResultantName(MapSelectedResultantdID)
-                If z IsNot cResultant(MapSelectedResultantdID).cStand.cVRI Then
-                    z = cResultant(MapSelectedResultantdID).cStand.cVRI
+            If MapSelectedResultantID >= 0 And MapSelectedResultantID <= cResultant.GetUpperBound(0) Then
+                lblResultant.Text = GetResultantName(MapSelectedResultantID)
+                If z IsNot cResultant(MapSelectedResultantID).cStand.cVRI Then
+                    z = cResultant(MapSelectedResultantID).cStand.cVRI
                 End If
             Else
                 lblResultant.Text = ""
             End If
-            If MapSelectedResultantdID <> -1 Then
+            If MapSelectedResultantID <> -1 Then
                 picMap.Cursor = Cursors.Hand
             Else
                 picMap.Cursor = Cursors.Cross
@@ -720,7 +720,7 @@ Partial Public Class frmWoodlot
 
 #Region "Misc"
     Private dashpen As System.Drawing.Pen = Nothing
-    Private fcfnts As Font = Nothing
+    Private mapLabelFont As Font = Nothing
 
 #End Region
 

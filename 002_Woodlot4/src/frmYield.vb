@@ -293,7 +293,7 @@ Public Class frmYield
             With cSpecCont(i)
                 If sender Is cSpecCont(i).perc Then
                     ndx = i
-                ElseIf CInt(.spec.SelectedIndex) > 0 AndAlso gIsNumeric(.perc.Text) Then
+                ElseIf .spec.SelectedIndex > 0 AndAlso gIsNumeric(.perc.Text) Then
                     t += CInt(CDbl(.perc.Text))
                 End If
             End With
@@ -316,7 +316,7 @@ Public Class frmYield
             With cSpecCont(i)
                 If gIsNumeric(.perc.Text) Then
                     p(i) = CInt(CDbl(.perc.Text))
-                    If CInt(.spec.SelectedIndex) > 0 Then t += p(i)
+                    If .spec.SelectedIndex > 0 Then t += p(i)
                 End If
             End With
         Next
@@ -329,7 +329,7 @@ Public Class frmYield
                 ' must not have a positive percent. A wrong total marks every row.
                 If t <> 100 Then
                     bad = True
-                ElseIf CInt(.spec.SelectedIndex) > 0 Then
+                ElseIf .spec.SelectedIndex > 0 Then
                     If p(i) = 0 Then bad = True
                 ElseIf p(i) > 0 Then
                     bad = True
@@ -363,7 +363,7 @@ Public Class frmYield
                 PutColumnForest(eColumn.SECTIONforest, cforest, "")
                 cforest.Owner = curStand
             Else
-                Dim lvlbetter As Boolean
+                Dim nameTaken As Boolean
                 Dim ncopy As Int32 = 0
                 Dim nstr As String = txtYieldName.Text
                 Dim nname As String = ""
@@ -371,7 +371,7 @@ Public Class frmYield
                 ' example, if "Fir" and "Fir (copy 1)" both exist, the result is "Fir (copy 2)".
                 ' Under Option Compare Text the match ignores case.
                 Do
-                    lvlbetter = False
+                    nameTaken = False
                     nname = nstr
                     If ncopy > 0 Then
                         nname = nname & " (copy " & ncopy.ToString & ")"
@@ -383,11 +383,11 @@ Public Class frmYield
                         ' yields compete for a name.
                         If cGlobalForest(m).Owner Is Nothing AndAlso (Not cGlobalForest(m) Is cforest) AndAlso cGlobalForest(m).YieldName = nname Then
                             ncopy += 1
-                            lvlbetter = True
+                            nameTaken = True
                             Exit For
                         End If
                     Next
-                Loop While lvlbetter
+                Loop While nameTaken
                 PutColumnForest(eColumn.SECTIONforest, cforest, nname)
                 cforest.Owner = Nothing
             End If

@@ -57,7 +57,7 @@ Module modCSV
         ' into separate columns if the value is contained in double quotation
         ' marks or if the value isn't.  It is not expected that values using
         ' double quotation marks will have the delimiter in st.
-        Dim ExpecExtraDelim As Boolean
+        Dim inQuotes As Boolean
         ' Holds at most 301 columns (indexes 0 to 300); it is trimmed to the real count before
         ' returning.
         Dim Col(300) As String
@@ -66,7 +66,7 @@ Module modCSV
         Dim ch As Integer
         Dim LastCol As Integer
 
-        ExpecExtraDelim = False
+        inQuotes = False
         LastCol = -1
         BegSec = 0
         LenSec = 0
@@ -76,8 +76,8 @@ Module modCSV
             ' LenSec - 1. For "a,b" this gives "a" as Substring(0, 1) and "b" as Substring(2, 1).
             LenSec = LenSec + 1
             If lin.Chars(ch) = """"c Then
-                ExpecExtraDelim = Not (ExpecExtraDelim)
-            ElseIf lin.Chars(ch) = delim And Not ExpecExtraDelim Then
+                inQuotes = Not (inQuotes)
+            ElseIf lin.Chars(ch) = delim And Not inQuotes Then
                 LastCol = LastCol + 1
                 Col(LastCol) = lin.Substring(BegSec, LenSec - 1).Trim.Replace("""", "")
                 LenSec = 0
@@ -358,23 +358,23 @@ Module modCSV
     Friend Function gVal(ByVal amt As Object) As Double
         'take numerous variations on money string and turn them into
         'a usable double variable
-        Dim mymoney As String
-        mymoney = ""
+        Dim txt As String
+        txt = ""
         If amt Is Nothing Then
-            mymoney = ""
+            txt = ""
         Else
-            mymoney = System.Convert.ToString(amt).Trim
+            txt = System.Convert.ToString(amt).Trim
         End If
         ' "+" becomes a decimal point, so "+5" reads as 0.5.
-        mymoney = mymoney.Replace("+", ".") 'sometimes density is written like +.5
-        mymoney = mymoney.Replace("$", "")
-        mymoney = mymoney.Replace(",", "")
-        mymoney = mymoney.Replace("%", "")
-        mymoney = mymoney.Trim
-        mymoney = mymoney.Replace(" ", "")
+        txt = txt.Replace("+", ".") 'sometimes density is written like +.5
+        txt = txt.Replace("$", "")
+        txt = txt.Replace(",", "")
+        txt = txt.Replace("%", "")
+        txt = txt.Trim
+        txt = txt.Replace(" ", "")
 
-        If mymoney <> "" Then
-            gVal = Val(mymoney)
+        If txt <> "" Then
+            gVal = Val(txt)
         Else
             gVal = 0
         End If

@@ -541,10 +541,10 @@ Module modCalculate
         ' Updates the dStandVolume array, which is used in calculating priorities.
         ' Also update the AgeDist table.
         '-------------------------------------------------------------------------------------------------------------------
-        Dim age As Integer, volHa As Double, area12 As Double, area23 As Double, volDecHa As Double, volConHa As Double
+        Dim age As Integer, volHa As Double, volTot As Double, volCon As Double, volDecHa As Double, volConHa As Double
         Dim age_minus_1 As Integer, volHa_minus_1 As Double, volHa_diff As Double
         Dim i As Integer
-        Dim volumeX As Double
+        Dim volDec As Double
 
         ' Zero some variables.
         For i = 0 To eVolStand.max
@@ -569,11 +569,11 @@ Module modCalculate
                         ' are in m³.
                         volDecHa = System.Math.Round(volHa * System.Math.Round(.cYield.GetDecidPortion(age), 2), 5)
                         volConHa = volHa - volDecHa
-                        ' area12 is the total volume of the uncut area.
-                        ' area23 is the conifer volume of the uncut area.
-                        area12 = System.Math.Round(volHa * .UnHarvestedArea, 1)
-                        volumeX = System.Math.Round(volDecHa * .UnHarvestedArea, 1) 'volDecArea
-                        area23 = System.Math.Round(volConHa * .UnHarvestedArea, 1)
+                        ' volTot is the total volume of the uncut area.
+                        ' volCon is the conifer volume of the uncut area.
+                        volTot = System.Math.Round(volHa * .UnHarvestedArea, 1)
+                        volDec = System.Math.Round(volDecHa * .UnHarvestedArea, 1) 'volDecArea
+                        volCon = System.Math.Round(volConHa * .UnHarvestedArea, 1)
 
                         For j As Integer = 0 To AgeDistAgeMin.GetUpperBound(0)
                             ' Classes are searched in order and an age goes in the first class
@@ -589,21 +589,21 @@ Module modCalculate
                             Case eMethod.DoNotHarvest
                                 ' DoNotHarvest stands are reported with net down volume rather
                                 ' than as immature or mature.
-                                dStandVolume(eVolStand.StandNetDownVol, y_plus_1) += area12
+                                dStandVolume(eVolStand.StandNetDownVol, y_plus_1) += volTot
                             Case Else
                                 ' Stands still below their harvest year count as immature, the
                                 ' rest as mature.
                                 If .MinHarvestYear > curYear Then
-                                    dStandVolume(eVolStand.StandImmConVol, y_plus_1) += area23
-                                    dStandVolume(eVolStand.StandImmDecVol, y_plus_1) += volumeX
+                                    dStandVolume(eVolStand.StandImmConVol, y_plus_1) += volCon
+                                    dStandVolume(eVolStand.StandImmDecVol, y_plus_1) += volDec
                                 Else
-                                    dStandVolume(eVolStand.StandMatConVol, y_plus_1) += area23
-                                    dStandVolume(eVolStand.StandMatDecVol, y_plus_1) += volumeX
+                                    dStandVolume(eVolStand.StandMatConVol, y_plus_1) += volCon
+                                    dStandVolume(eVolStand.StandMatDecVol, y_plus_1) += volDec
                                 End If
 
                         End Select
 
-                        dStandVolume(eVolStand.StandTotal, y_plus_1) += area12
+                        dStandVolume(eVolStand.StandTotal, y_plus_1) += volTot
 
                         If age > 0 Then
                             age_minus_1 = age - 1
@@ -611,7 +611,7 @@ Module modCalculate
                             ' Ingrowth is this year's volume on the current area minus last
                             ' year's. Example: 0.025 and 0.0245 m³/m² on 20 000 m² gives 500 - 490
                             ' = 10 m³.
-                            volHa_diff = area12 - System.Math.Round(volHa_minus_1 * .UnHarvestedArea, 1)
+                            volHa_diff = volTot - System.Math.Round(volHa_minus_1 * .UnHarvestedArea, 1)
                             dStandVolume(eVolStand.Ingrowth, y_plus_1) += volHa_diff
                             ' Stored in hectares, so that Ingrowth / UnharvestArea gives the
                             ' annual increment per ha.
@@ -623,15 +623,15 @@ Module modCalculate
                         If cProject.YearManaged = 0 Then
                             Select Case cHarvestOrder(HarvID).cYield.cYldGrp.YieldType
                                 Case eYieldType.VDYP, eYieldType.NC, eYieldType.NSR
-                                    dStandVolume(eVolStand.StandNatural, y_plus_1) += area12
+                                    dStandVolume(eVolStand.StandNatural, y_plus_1) += volTot
                                 Case eYieldType.TIPSY, eYieldType.Custom, eYieldType.TASS
-                                    dStandVolume(eVolStand.StandManaged, y_plus_1) += area12
+                                    dStandVolume(eVolStand.StandManaged, y_plus_1) += volTot
                             End Select
                         Else
                             If .Established0 < cProject.YearManaged Then
-                                dStandVolume(eVolStand.StandNatural, y_plus_1) += area12
+                                dStandVolume(eVolStand.StandNatural, y_plus_1) += volTot
                             Else
-                                dStandVolume(eVolStand.StandManaged, y_plus_1) += area12
+                                dStandVolume(eVolStand.StandManaged, y_plus_1) += volTot
                             End If
                         End If
                     End If
@@ -640,11 +640,11 @@ Module modCalculate
                     ' the net down area stays standing.
                     If .NetDownArea > 0 Then
                         'calculate the volume that is allocated to the constraint
-                        volumeX = System.Math.Round(volHa * (.NetDownArea + .UnHarvestedArea), 1) - System.Math.Round(volHa * .UnHarvestedArea, 1)
+                        volDec = System.Math.Round(volHa * (.NetDownArea + .UnHarvestedArea), 1) - System.Math.Round(volHa * .UnHarvestedArea, 1)
                         ' This is the volume on the net down area, taken as a difference of
-                        ' rounded products so it matches the rounding of area12.
-                        dStandVolume(eVolStand.StandNetDownVol, y_plus_1) += volumeX
-                        dStandVolume(eVolStand.StandTotal, y_plus_1) += volumeX
+                        ' rounded products so it matches the rounding of volTot.
+                        dStandVolume(eVolStand.StandNetDownVol, y_plus_1) += volDec
+                        dStandVolume(eVolStand.StandTotal, y_plus_1) += volDec
                     End If
                 End If
             End With
@@ -843,7 +843,6 @@ Module modCalculate
             If .cYield IsNot Nothing Then
                 Dim age As Integer = 0
                 If .Established0 <> 0 Then age = curYear - .Established0
-                Dim Area As Double = .UnHarvestedArea
                 ' This is volume per ha, compared with PCMinVolHa in m³/ha. Example: 180 with a
                 ' 25% deciduous share under ConiferOnly gives 135, which fails against a minimum
                 ' of 150.

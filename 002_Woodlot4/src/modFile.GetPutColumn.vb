@@ -336,9 +336,9 @@ Partial Friend Module modFile
             Case 170 To 188
                 Dim NetArea As Double = Math.Round(cResultant(ResultantID).calcArea(eArea.Inc) / 10000, 4)
                 ' Existing-stand results pass no regeneration record.
-                Return GetColumnResultsRotation(CType(ColumnID - 0, eColumn), cResultant(ResultantID).cStand, cResultant(ResultantID).cStand.cExForest, cResultant(ResultantID).cStand.cExYield, Nothing, NetArea, False)
+                Return GetColumnResultsRotation(ColumnID, cResultant(ResultantID).cStand, cResultant(ResultantID).cStand.cExForest, cResultant(ResultantID).cStand.cExYield, Nothing, NetArea, False)
             Case 160 To 165
-                Return GetColumnStandRotation(CType(ColumnID - 0, eColumn), 0, cResultant(ResultantID).cStand)
+                Return GetColumnStandRotation(ColumnID, 0, cResultant(ResultantID).cStand)
             Case 100 To 156
                 If cResultant(ResultantID).cStand.cExForest Is Nothing Then
                     Return ""
@@ -402,7 +402,7 @@ Partial Friend Module modFile
             Case Is >= 170
                 Return ""
             Case Is >= 160
-                Return GetColumnStandRotation(CType(ColumnID - 0, eColumn), 0, cStand(StandID))
+                Return GetColumnStandRotation(ColumnID, 0, cStand(StandID))
             Case Is >= 100
                 If cStand(StandID).cExForest Is Nothing Then
                     Return ""

@@ -53,7 +53,7 @@ Partial Module modFile
         Dim forestColNo As Integer = -1
         Dim subPolyColNo As Integer = -1
         Dim COLnum As Integer = -1
-        Dim COLclassit As Integer = -1
+        Dim colRowID As Integer = -1
         Dim COLresultantID As Integer = -1
         Dim COLResultantIDSPAT As Integer = -1
         Dim SECTIONclassifierscolnum As Integer() = New Integer() {}
@@ -106,7 +106,7 @@ Partial Module modFile
                         cProject.UsingUniqueID = eUnique.UniqueID
                         fileTitles(col) = eColumn.SECTIONresultant
                     Case eColumn.RowID
-                        COLclassit = col
+                        colRowID = col
                         cProject.UsingUniqueID = eUnique.RowID
                     Case eColumn.Sort
                         ' Turning on sorting needs a SortIndex priority. One is added only if none
@@ -163,7 +163,7 @@ Partial Module modFile
             End If
         Next col
         ' At least one column that can identify a row is required.
-        If (fileTitleRowNo = -1 Or (polyColNo = -1 And COLnum = -1 And COLclassit = -1 And COLResultantIDSPAT = -1 And COLresultantID = -1)) Then
+        If (fileTitleRowNo = -1 Or (polyColNo = -1 And COLnum = -1 And colRowID = -1 And COLResultantIDSPAT = -1 And COLresultantID = -1)) Then
             AddMsgFailed(msg, "", True)
             AddMsg("No Header row found", eMsgTyp.err, True)
             Exit Sub
@@ -270,11 +270,11 @@ Partial Module modFile
                         Dim UseRowID As String = ""
                         ' Without a RowID column, the row's position is the resultant index.
                         ' Indexes out of range give -1, and the row is then dropped.
-                        If COLclassit = -1 Then
+                        If colRowID = -1 Then
                             NewResultantIx = NewImportRowCount
                             If NewResultantIx < 0 Or NewResultantIx > cResultant.GetUpperBound(0) Then NewResultantIx = -1
                         Else
-                            UseRowID = fileTitlesRow(COLclassit)
+                            UseRowID = fileTitlesRow(colRowID)
                             If gIsNumeric(UseRowID) Then
                                 ' Numeric text is rounded to the nearest index, e.g. "4.0" gives
                                 ' 4. Non-numeric text leaves -1.
@@ -435,7 +435,7 @@ Partial Module modFile
         Loop
 
         Dim sb As Text.StringBuilder = New Text.StringBuilder
-        Call CheckUniquness()
+        Call CheckUniqueness()
         ' Only UniqueID and RowID modes write an identifier column. ResultantID mode writes none.
         Select Case cProject.UsingUniqueID
             Case eUnique.UniqueID : AddItem(sb, GetColumnName(eColumn.SECTIONresultant, False), delim)

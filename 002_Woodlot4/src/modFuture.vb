@@ -7,7 +7,7 @@ Module modFuture
     ''' Returns early unless at least one non-deleted stand has a UniqueID. The first loop stops
     ''' once both blank and non-blank IDs have been seen.
     ''' </summary>
-    Friend Sub CheckUniquness()
+    Friend Sub CheckUniqueness()
         Dim bUnique As Boolean = False
         Dim bBlank As Boolean = False
         For n = 0 To cResultant.GetUpperBound(0)

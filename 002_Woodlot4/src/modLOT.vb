@@ -486,7 +486,6 @@ Module modLOT
 
         Dim fs As New IO.BinaryReader(IO.File.OpenRead(filename))
         Try
-        Dim poly() As Integer = {}
 
         LoadHeader(fs)
 

@@ -752,7 +752,7 @@ Friend Module modShape
         End If
     End Sub
 
-    Friend Sub DrawMap(curTheme As modTheme.clsTheme, FCLabales As Integer, UseLabelPos As Boolean, FilterNonFLMB As Boolean, Optional ByVal ResultantID As Integer = -1)
+    Friend Sub DrawMap(curTheme As modTheme.clsTheme, LabelMode As Integer, UseLabelPos As Boolean, HideNonFMLB As Boolean, Optional ByVal ResultantID As Integer = -1)
         Call CalcVisible()
 
         If Display.MinMaxOk = False Then Exit Sub
@@ -807,11 +807,11 @@ Friend Module modShape
                             End If
                         Next
 
-                        ' With FilterNonFLMB set, a resultant in a non-zero FMLB group is painted
+                        ' With HideNonFMLB set, a resultant in a non-zero FMLB group is painted
                         ' only when it is the one passed in ResultantID. Others in that group
                         ' still get their hit-map fill.
                         If grpFMLB.ResultantItemID(I1) <> 0 Then
-                            If FilterNonFLMB Then
+                            If HideNonFMLB Then
                                 'If filtering on nonFLMB's then don't paint the background
                                 If ResultantID = I1 Then
                                     Display.g.FillPath(Brushes.White, mapPath)
@@ -830,7 +830,7 @@ Friend Module modShape
                         End If
 
                         If grpFMLB.ResultantItemID(I1) <> 0 Then
-                            If FilterNonFLMB Then
+                            If HideNonFMLB Then
                                 'If filtering on nonFLMB's then just paint the boundary
                                 If ResultantID = I1 Then
                                     Display.g.DrawPath(Pens.Black, mapPath)
@@ -874,7 +874,7 @@ Friend Module modShape
 
 
 
-        If FCLabales > 0 Then
+        If LabelMode > 0 Then
             ' Label size follows the zoom. 750 hundredths is 7.5 map units, so at Scl 0.01 the
             ' font is 7.5 points. Sizes below 0.3 or above 500 suppress the labels.
             Dim FontSize As Single = CSng(750 * Display.Scl)
@@ -899,8 +899,8 @@ Friend Module modShape
                             CS = Nothing
                         End If
 
-                        If CS IsNot Nothing AndAlso (grpFMLB.ResultantItemID(I1) = 0 Or (FilterNonFLMB = False)) Then
-                            Select Case FCLabales
+                        If CS IsNot Nothing AndAlso (grpFMLB.ResultantItemID(I1) = 0 Or (HideNonFMLB = False)) Then
+                            Select Case LabelMode
 
                                 Case 1
 
@@ -1151,7 +1151,7 @@ Friend Module modShape
 
     End Sub
 
-    Friend Sub CalculateCentriods()
+    Friend Sub CalculateCentroids()
         If cResultant.GetUpperBound(0) = -1 Then Exit Sub
 
         frmWoodlot.proPercent1.Maximum = cResultant.GetUpperBound(0)
@@ -1368,7 +1368,6 @@ Friend Module modShape
         HasID = 0
         For I2 As Integer = 0 To cVRIVar.GetUpperBound(0)
             If VRIColIDs(I2) = -1 Then
-                Dim VRIname As String = cVRIVar(I2).ShortName
                 MissID += 1
             Else
                 HasID += 1
@@ -1671,7 +1670,7 @@ Friend Module modShape
                 Dim tmpStandID As Integer = curMap.cShape(shpID).cLinkStand.StandID
                 Dim resID As Integer = curMap.cShape(shpID).cLinkRes.ResID
 
-                Dim StandPreviouslyAdded As Boolean = False
+                Dim isNewResultant As Boolean = False
                 If cStand.GetUpperBound(0) < tmpStandID Then ReDim Preserve cStand(tmpStandID)
                 If cStand(tmpStandID) Is Nothing Then
                     cStand(tmpStandID) = New clsStand(tmpStandID)
@@ -1681,7 +1680,7 @@ Friend Module modShape
                 ' resultant appended to its stand's list and linked back to the stand below.
                 If cResultant.GetUpperBound(0) < resID Then
                     ReDim Preserve cResultant(resID)
-                    StandPreviouslyAdded = True
+                    isNewResultant = True
                     UpdateAllClassifiers()
                 End If
                 If cResultant(resID) Is Nothing Then
@@ -1694,7 +1693,7 @@ Friend Module modShape
 
                 End If
 
-                If StandPreviouslyAdded Then
+                If isNewResultant Then
                     With cStand(tmpStandID)
                         Dim StandVeg_ID As Integer = .cResultants.GetUpperBound(0) + 1
                         ReDim Preserve .cResultants(StandVeg_ID)

@@ -176,8 +176,7 @@ Module modTIPSY
             End If
             PutInCharArray(chr, pos, 1, sRegenLtr(.Regen))
 
-            Dim OAF1 As Double = 12.5
-            PutInCharArray(chr, pos, 4, OAF1, "0.0")
+            PutInCharArray(chr, pos, 4, 12.5, "0.0")
             Dim oaf1num As Integer = .OAF1
             Dim oaf2num As Integer = .OAF2
             If oaf1num = -1 Then oaf1num = cProject.OAF1

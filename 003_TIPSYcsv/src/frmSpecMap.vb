@@ -334,7 +334,7 @@ Public Class frmSpecMap
         For i As Integer = 1 To lsv.Columns.Count - 1
             s = s & vbTab & lsv.Columns(i).Text
         Next
-        Dim Headers As String = s & vbNewLine
+        Dim tableText As String = s & vbNewLine
 
         'Loop though items, and add them to list if they are part of the group specified
         For i As Integer = 0 To lsv.Items.Count - 1
@@ -344,10 +344,10 @@ Public Class frmSpecMap
                 For j As Integer = 1 To lsv.Items(i).SubItems.Count - 1
                     s = s & vbTab & lsv.Items(i).SubItems(j).Text
                 Next
-                Headers = Headers & s & vbNewLine
+                tableText = tableText & s & vbNewLine
             End If
 
         Next
-        Return Headers
+        Return tableText
     End Function
 End Class

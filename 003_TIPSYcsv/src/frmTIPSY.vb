@@ -45,7 +45,7 @@ Public Class frmTIPSY
 
     End Sub
 
-    Private Sub frmData_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmTIPSY_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         lblBTP.Text = ""
 
@@ -168,7 +168,7 @@ Public Class frmTIPSY
         ReDim cBTPinField(135)
 
         If System.IO.File.Exists(filename) Then
-            Dim fields() As String, i As Integer
+            Dim fields() As String
             For Each line In System.IO.File.ReadAllLines(filename)
                 ' Lines starting with # are skipped, as are lines with fewer than six tab fields.
                 If line.StartsWith("#") = False Then
@@ -739,7 +739,7 @@ Public Class frmTIPSY
             Next
 
             'write coast int code
-            sb.Append(sCstIntCode(CInt(cFile.cTIP.GeogParam.CoastInt)))
+            sb.Append(sCstIntCode(cFile.cTIP.GeogParam.CoastInt))
             sb.Append(spacer)
             sb.Append(cFile.cTIP.Est.ToString("0")) 'write establishment
             sb.Append(spacer)
