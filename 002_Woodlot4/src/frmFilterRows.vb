@@ -114,8 +114,8 @@ Public Class frmFilterRows
     End Sub
 
     Private Sub EditFilter(ByVal isNew As Boolean)
-        Dim constraintIndex As Integer = lstFilter.SelectedIndex
-        If Not isNew And constraintIndex = -1 Then
+        Dim rowIndex As Integer = lstFilter.SelectedIndex
+        If Not isNew And rowIndex = -1 Then
             AddMsg("Please select a constraint to edit.", eMsgTyp.info, True)
             Exit Sub
         End If

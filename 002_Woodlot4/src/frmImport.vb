@@ -586,7 +586,7 @@ Public Class frmImport
                 Next i
                 ' A blank mapsheet is stored as "- none -". Blank rows then share one stand name
                 ' and compare equal to stands already stored that way.
-                If m = "" Then m = "- none -"
+                If m = "" Then m = none
 
 
                 mpsmatch = -1
@@ -748,11 +748,11 @@ Public Class frmImport
 
         'refresh our screen
         lstRows.Items.Clear()
-        For Each clsStand In cLinkRes
-            If clsStand IsNot Nothing Then
-                lstRows.Items.Add(clsStand)
+        For Each linkRes In cLinkRes
+            If linkRes IsNot Nothing Then
+                lstRows.Items.Add(linkRes)
             End If
-        Next clsStand
+        Next linkRes
 
         Me.Cursor = Cursors.Default
 
@@ -805,12 +805,12 @@ Public Class frmImport
     Private Sub lstRows_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles lstRows.DrawItem
         Dim bg As Integer
         Dim tmp As String
-        Dim clsStand As clsLinkRes
+        Dim linkRes As clsLinkRes
 
 
         bg = 0
         If e.Index <> -1 Then
-            clsStand = CType(lstRows.Items(e.Index), clsLinkRes)
+            linkRes = CType(lstRows.Items(e.Index), clsLinkRes)
 
             If ((e.State And DrawItemState.Selected) = DrawItemState.Selected) Then
                 bg = 1
@@ -824,7 +824,7 @@ Public Class frmImport
 
 
             tmp = ""
-            With clsStand
+            With linkRes
                 If .isNew Then
                     If .iRowID.GetUpperBound(0) > 0 Then
                         ' For example, three rows give "(new, 3 pieces)".
@@ -852,14 +852,14 @@ Public Class frmImport
             Dim tmp2 As String
             tmp2 = ""
             ' The second column appears only after at least one file row is linked.
-            If clsStand.iRowID.GetUpperBound(0) > -1 Then
+            If linkRes.iRowID.GetUpperBound(0) > -1 Then
                 Select Case eIdent
                     Case eIdentifier.WoodlotMapPolySub, eIdentifier.VRIMapPoly, eIdentifier.WoodlotName
-                        tmp2 = clsStand.cLinkStand.Mapsheet & " " & clsStand.cLinkStand.Poly_ID
+                        tmp2 = linkRes.cLinkStand.Mapsheet & " " & linkRes.cLinkStand.Poly_ID
                     Case eIdentifier.WoodlotUniqueID
-                        tmp2 = clsStand.UniqueID
+                        tmp2 = linkRes.UniqueID
                     Case eIdentifier.RowID
-                        tmp2 = (clsStand.ResID + 1).ToString() & ") " & clsStand.cLinkStand.Mapsheet & " " & clsStand.cLinkStand.Poly_ID 'test only
+                        tmp2 = (linkRes.ResID + 1).ToString() & ") " & linkRes.cLinkStand.Mapsheet & " " & linkRes.cLinkStand.Poly_ID 'test only
                 End Select
             End If
             If tmp2 <> "" Then
@@ -869,9 +869,9 @@ Public Class frmImport
                 e.Graphics.DrawString(tmp2, e.Font, curBrush(bg), r2)
             End If
             tmp2 = ""
-            For x = 0 To clsStand.iRowID.GetUpperBound(0)
+            For x = 0 To linkRes.iRowID.GetUpperBound(0)
                 ' Row numbers are shown 1-based.
-                tmp2 &= (clsStand.iRowID(x) + 1).ToString("0") & " "
+                tmp2 &= (linkRes.iRowID(x) + 1).ToString("0") & " "
             Next x
             tmp2 = tmp2.Trim
             If tmp2 <> "" Then
@@ -886,11 +886,11 @@ Public Class frmImport
 
     Private Sub lstColumns_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles lstColumns.DrawItem
         Dim bg As Integer
-        Dim clsStand As clsItem
+        Dim colItem As clsItem
 
         bg = 0
         If e.Index <> -1 Then
-            clsStand = CType(lstColumns.Items(e.Index), clsItem)
+            colItem = CType(lstColumns.Items(e.Index), clsItem)
 
             If ((e.State And DrawItemState.Selected) = DrawItemState.Selected) Then
                 bg = 1
@@ -903,19 +903,19 @@ Public Class frmImport
             r.Width = 150
 
             If bg = 0 Then
-                If clsStand.desc = "" Then
+                If colItem.desc = "" Then
                     bg = 3 'red
                 Else
                     bg = 2 'green
                 End If
             End If
-            e.Graphics.DrawString(clsStand.code, e.Font, curBrush(bg), r)
+            e.Graphics.DrawString(colItem.code, e.Font, curBrush(bg), r)
 
-            If clsStand.desc <> "" Then
+            If colItem.desc <> "" Then
                 Dim r2 As RectangleF = e.Bounds 'local for display
                 r2.X = r.Width
                 r2.Width = r2.Width - r.Width
-                e.Graphics.DrawString(clsStand.desc, e.Font, curBrush(bg), r2)
+                e.Graphics.DrawString(colItem.desc, e.Font, curBrush(bg), r2)
             End If
             e.DrawFocusRectangle()
         End If
@@ -983,7 +983,7 @@ Public Class frmImport
                 cFields(cpos).eSection = enumSection.classifiers
                 ' The column type encodes the classifier's position. For example, entry 4 gives
                 ' 2004.
-                cFields(cpos).eColType = CType(2000 + tmpPos, eColumn)
+                cFields(cpos).eColType = CType(eColumn.SECTIONclassifiers + tmpPos, eColumn)
                 chkClassifiers.Enabled = True
                 chkClassifiers.Checked = True
             ElseIf cFields(cpos).eSection = enumSection.classifiers And spos <> -1 Then
@@ -1009,7 +1009,7 @@ Public Class frmImport
 
             'renumber
             For rpos = 1 To cClassifiers.GetUpperBound(0)
-                cClassifiers(rpos).eColType = CType(2000 + rpos - 1, eColumn)
+                cClassifiers(rpos).eColType = CType(eColumn.SECTIONclassifiers + rpos - 1, eColumn)
                 cClassifiers(rpos).cTheme = Nothing
             Next rpos
 

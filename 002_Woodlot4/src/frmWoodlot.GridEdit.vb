@@ -250,7 +250,7 @@ Partial Public Class frmWoodlot
         EditCol = CType(grd.Columns(EditCellCol).Tag, clsAllColumns)
         ' A column whose type is 0 cannot be edited. EditResID stays -1, so FinishEdit and
         ' CancelEdit do nothing.
-        If EditCol.eColType = 0 Then
+        If EditCol.eColType = eColumn.none Then
             EditResID = -1
             Exit Sub
         End If
@@ -467,7 +467,7 @@ Partial Public Class frmWoodlot
             Dim sVal As String = ""
             EditCol = CType(grd.Columns(iCol).Tag, clsAllColumns)
 
-            If EditCol.eColType <> 0 Then
+            If EditCol.eColType <> eColumn.none Then
                 Dim bFound As Boolean = False
 
                 ' The shared field EditCellRow is used as the loop variable, which is why it is

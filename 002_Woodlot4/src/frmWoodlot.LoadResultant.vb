@@ -327,24 +327,24 @@ Partial Public Class frmWoodlot
     ''' 10000 and floored at 0, so "1.5" becomes 15000. Text that is not numeric stores 0.
     ''' </summary>
     Friend Sub UpdateVarArea(ByRef val As Integer, ByVal txt As String)
-        Dim newTree As Integer = 0
+        Dim newVal As Integer = 0
 
         If txt.Contains("%") Then
             txt = txt.Replace("%", "")
             If gIsNumeric(txt) Then
                 ' Convert.ToInt32 rounds halves to the nearest even number and throws
                 ' OverflowException for values outside the Integer range.
-                newTree = Convert.ToInt32(Convert.ToDouble(txt) * -10)
-                If newTree < -1000 Then newTree = -1000
-                If newTree > 0 Then newTree = 0
+                newVal = Convert.ToInt32(Convert.ToDouble(txt) * -10)
+                If newVal < -1000 Then newVal = -1000
+                If newVal > 0 Then newVal = 0
             End If
         ElseIf gIsNumeric(txt) Then
-            newTree = Convert.ToInt32(Convert.ToDouble(txt) * 10000)
-            If newTree < 0 Then newTree = 0
+            newVal = Convert.ToInt32(Convert.ToDouble(txt) * 10000)
+            If newVal < 0 Then newVal = 0
         End If
 
-        If newTree <> val Then
-            val = newTree
+        If newVal <> val Then
+            val = newVal
             curChanges += 1
         End If
     End Sub

@@ -98,12 +98,12 @@ Partial Public Class frmWoodlot
         ' CheckAllYields rebuild them, which is why those two calls must come after this loop.
         ReDim cYldGrp(-1)
 
-        For ivol = 0 To cGlobalForest.GetUpperBound(0)
-            If cGlobalForest(ivol).Imported = False Then
-                cGlobalForest(ivol).cYldGrp = Nothing
+        For iForest = 0 To cGlobalForest.GetUpperBound(0)
+            If cGlobalForest(iForest).Imported = False Then
+                cGlobalForest(iForest).cYldGrp = Nothing
             Else
                 ReDim Preserve cYldGrp(cYldGrp.GetUpperBound(0) + 1)
-                cYldGrp(cYldGrp.GetUpperBound(0)) = cGlobalForest(ivol).cYldGrp
+                cYldGrp(cYldGrp.GetUpperBound(0)) = cGlobalForest(iForest).cYldGrp
             End If
         Next
         PrepYields()

@@ -213,8 +213,8 @@ Partial Public Class frmWoodlot
                                 ' calendar years after the reference gives 80. Only the Year parts
                                 ' are compared, so months are ignored.
                                 Dim yrsReal As Integer = .dProjDate.Year - .dReferenceDate.Year
-                                Dim projYear As Integer = .ProjAge - yrsReal
-                                s1 = projYear.ToString("0")
+                                Dim refAge As Integer = .ProjAge - yrsReal
+                                s1 = refAge.ToString("0")
                                 s2 = .ProjAge.ToString("0")
                             End If
                         Case 1 : s2 = .ProjHeight.ToString("0.0")

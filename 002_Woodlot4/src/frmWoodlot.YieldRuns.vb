@@ -143,7 +143,7 @@ Partial Public Class frmWoodlot
                 Case 2
                     Changed(tmpCoastInt, eCstInt.Interior)
                 Case Else
-                    Changed(tmpCoastInt, -1)
+                    Changed(tmpCoastInt, eCstInt.none)
             End Select
             .CoastInterior = tmpCoastInt
             tmp = -1

@@ -31,9 +31,9 @@ Public Class frmYield
 
         ' amttoshow is the highest row whose GW box is shown, and -1 hides them all. GW also needs
         ' index 1 and chkGW to be checked.
-        lblGW.Visible = (cmbYieldType.SelectedIndex = 1) And (amttoshow > -1) And (chkGW.Checked)
+        lblGW.Visible = (cmbYieldType.SelectedIndex = eYieldType.TIPSY) And (amttoshow > -1) And (chkGW.Checked)
         For s As Int32 = 0 To 5
-            cSpecCont(s).gw.Visible = (cmbYieldType.SelectedIndex = 1) And (amttoshow >= s) And (chkGW.Checked)
+            cSpecCont(s).gw.Visible = (cmbYieldType.SelectedIndex = eYieldType.TIPSY) And (amttoshow >= s) And (chkGW.Checked)
         Next
 
     End Sub
@@ -146,10 +146,10 @@ Public Class frmYield
         pnlVDYP.Visible = cmbYieldType.SelectedIndex = eYieldType.VDYP
         pnlTIPSY.Visible = cmbYieldType.SelectedIndex = eYieldType.TIPSY
         ' These fixed indexes must match the order of sYieldTypeCode.
-        pnlNC.Visible = cmbYieldType.SelectedIndex = 2
-        pnlNSR.Visible = cmbYieldType.SelectedIndex = 3
-        pnlCustom.Visible = (cmbYieldType.SelectedIndex = 5)
-        pnlTASS.Visible = cmbYieldType.SelectedIndex = 4
+        pnlNC.Visible = cmbYieldType.SelectedIndex = eYieldType.NC
+        pnlNSR.Visible = cmbYieldType.SelectedIndex = eYieldType.NSR
+        pnlCustom.Visible = (cmbYieldType.SelectedIndex = eYieldType.Custom)
+        pnlTASS.Visible = cmbYieldType.SelectedIndex = eYieldType.TASS
 
     End Sub
 
@@ -412,10 +412,10 @@ Public Class frmYield
                         Else
                             .Species(s).SpecVRI = Nothing
                         End If
-                        ' Rows map to consecutive column IDs: percent is 108+s, GW is 121+s, and
-                        ' LoadData reads the include flag from 114+s.
-                        PutColumnForest(CType(108 + s, eColumn), cforest, cSpecCont(s).perc.Text)
-                        PutColumnForest(CType(121 + s, eColumn), cforest, cSpecCont(s).gw.Text)
+                        ' Rows map to consecutive column IDs: percent is SpPt1+s, GW is SpWG1+s, and
+                        ' LoadData reads the include flag from SpIn1+s.
+                        PutColumnForest(CType(eColumn.SpPt1 + s, eColumn), cforest, cSpecCont(s).perc.Text)
+                        PutColumnForest(CType(eColumn.SpWG1 + s, eColumn), cforest, cSpecCont(s).gw.Text)
                         .Species(s).Included = cSpecCont(s).include.Checked
                     Else
                         If s <= .Species.GetUpperBound(0) Then
@@ -551,9 +551,9 @@ Public Class frmYield
                 For s As Int32 = 0 To .Species.GetUpperBound(0)
                     If curForest.Species(s) IsNot Nothing Then
                         cSpecCont(s).spec.SelectedItem = .Species(s).SpecVRI
-                        cSpecCont(s).perc.Text = GetColumnForest(CType(108 + s, eColumn), cforest, False, False)
-                        cSpecCont(s).gw.Text = GetColumnForest(CType(121 + s, eColumn), cforest, False, False)
-                        cSpecCont(s).include.Checked = GetColumnForest(CType(114 + s, eColumn), cforest, False, False) = "Y"
+                        cSpecCont(s).perc.Text = GetColumnForest(CType(eColumn.SpPt1 + s, eColumn), cforest, False, False)
+                        cSpecCont(s).gw.Text = GetColumnForest(CType(eColumn.SpWG1 + s, eColumn), cforest, False, False)
+                        cSpecCont(s).include.Checked = GetColumnForest(CType(eColumn.SpIn1 + s, eColumn), cforest, False, False) = "Y"
                     Else
                         cSpecCont(s).include.Checked = True
                     End If

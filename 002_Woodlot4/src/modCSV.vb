@@ -412,7 +412,7 @@ Module modCSV
                     ' Split uses single spaces, so a double space yields an empty part.
                     Select Case tmpArray.GetUpperBound(0)
                         Case 0
-                            grpMapsheet.SetClassifier("- none -", ResultantID, True)
+                            grpMapsheet.SetClassifier(none, ResultantID, True)
                             .cStand.Poly_ID = tmpArray(0)
                         Case 1 To 2
                             grpMapsheet.SetClassifier(tmpArray(0), ResultantID, True)

@@ -389,7 +389,7 @@ Module modCalculate
     Friend Sub SetupHarvest()
         'Create a list of polygons and areas to be harvested (cHarvestOrder)
         '-------------------------------------------------------------------------------------------------------------------
-        Dim Area As Double, NetdownFactor As Double, ResID As Integer
+        Dim IncludeFactor As Double, NetdownFactor As Double, ResID As Integer
 
         ' Starts with 1001 slots and grows by 500. Only 0 to HarvCount are in use.
         ReDim cHarvestOrder(1000)
@@ -409,10 +409,10 @@ Module modCalculate
                 If .Deleted = False AndAlso grpFMLB.ResultantItemID(ResID) = 0 AndAlso .cStand.cExForest IsNot Nothing AndAlso .cStand.cExYield IsNot Nothing AndAlso .cStand.cReForest(0) IsNot Nothing Then
 
                     ' Only polygons that are not deleted, lie inside the FMLB, have an existing
-                    ' forest and yield, and have a first regen entry get here. Area is the include
+                    ' forest and yield, and have a first regen entry get here. IncludeFactor is the include
                     ' fraction.
-                    Area = calcIncludeFactor(ResID)
-                    If Area > 0 Then
+                    IncludeFactor = calcIncludeFactor(ResID)
+                    If IncludeFactor > 0 Then
                         HarvCount += 1
                         If HarvCount > cHarvestOrder.GetUpperBound(0) Then ReDim Preserve cHarvestOrder(cHarvestOrder.GetUpperBound(0) + 500)
 
@@ -426,7 +426,7 @@ Module modCalculate
                             .Established0 = cResultant(ResID).cStand.YearEstablished
 
                             'calculate the area to harvest
-                            .UnHarvestedArea = Convert.ToInt32(cResultant(ResID).calcArea(eArea.Inc) * Area)
+                            .UnHarvestedArea = Convert.ToInt32(cResultant(ResID).calcArea(eArea.Inc) * IncludeFactor)
 
                             'calc the area netdown due to constraint
                             NetdownFactor = calcNetdownFactor(ResID)
@@ -1262,7 +1262,7 @@ Module modCalculate
                 ' ChooseHarvest.
                 If CheckConstraints(BestHarvID, y, curYear, VolumeToHarvest) <> -1 Then BestHarvID = -2
             End If
-            Dim savedAAHV As Boolean = False
+            Dim addedThinRow As Boolean = False
 
             'determine if this polygon can be commercial thinned else what polygon can be cut
             For i As Integer = 0 To HarvCount
@@ -1291,7 +1291,7 @@ Module modCalculate
                                     ' UpdateReport writes to the last cReportPoly row, which is
                                     ' the one just added by AddReportPoly.
                                     UpdateReport(y, curYear, .UnHarvestedArea, HarvVol, HarvDecid, eMethod.CommercialThin)
-                                    savedAAHV = True
+                                    addedThinRow = True
 
                                     dHarvVolume(eVolHarv.CommericalThin, y) += HarvVol
                                     dHarvVolume(eVolHarv.Deciduous, y) += HarvDecid
@@ -1311,7 +1311,7 @@ Module modCalculate
             ' The commercial thin rows above were added after the carried polygon's row.
             ' UpdateReport always writes to the last row, so the carried polygon needs a fresh row
             ' here, or its volume would be added to a thinning row.
-            If savedAAHV And BestHarvID >= 0 Then
+            If addedThinRow And BestHarvID >= 0 Then
                 'add the next polygon to the record
                 AddReportPoly(y, curYear, BestHarvID, cHarvestOrder(BestHarvID).Method)
                 AddReportYear(y, BestHarvID)
@@ -1325,11 +1325,11 @@ Module modCalculate
                 ' True means the polygon carried over from last year still owns the last
                 ' cReportPoly row, so its cut adds to that row and extends YearTo instead of
                 ' opening a new one. It becomes False once a new polygon is chosen below.
-                Dim PartialCutAge As Boolean = True 'is the volume not met from select parital cuting (if entered
+                Dim ownsLastRow As Boolean = True
 
                 'choose the next polygon to harvest
                 If BestHarvID < 0 Then
-                    PartialCutAge = False
+                    ownsLastRow = False
                     ' CheckConstraints uses the remaining target to find how much area this
                     ' polygon would lose this year.
                     BestHarvID = ChooseHarvest(y, curYear, VolumeToHarvest)
@@ -1367,13 +1367,13 @@ Module modCalculate
 
                                 If CreateReport Then
                                     'only add entry if previous entry has not been create
-                                    If PartialCutAge = False Then
+                                    If ownsLastRow = False Then
                                         AddReportPoly(y, curYear, BestHarvID, eMethod.Roads)
                                     End If
                                     ' Setting this False makes the main cut below open its own row
                                     ' after the road row, so road volume and the main cut volume
                                     ' are reported on separate rows.
-                                    PartialCutAge = False
+                                    ownsLastRow = False
                                     UpdateReport(y, curYear, HarvArea, HarvVol, HarvDecid, eMethod.Roads)
                                     AddReportYear(y, BestHarvID)
 
@@ -1488,7 +1488,7 @@ Module modCalculate
                                 ' the last row and no road row came before it.
                                 If CreateReport Then
                                     'only add entry if previous entry has not been create
-                                    If PartialCutAge = False Then
+                                    If ownsLastRow = False Then
                                         AddReportPoly(y, curYear, BestHarvID, SubMethod)
                                     End If
                                     AddReportYear(y, BestHarvID)
@@ -2312,17 +2312,17 @@ Module modCalculate
         For i As Integer = 0 To cResultant.GetUpperBound(0)
             If cResultant(i).Deleted = False Then
 
-                Dim Area As Double = calcIncludeFactor(i)
+                Dim IncludeFactor As Double = calcIncludeFactor(i)
 
-                If Area > 0 Then
+                If IncludeFactor > 0 Then
                     ' The area is rounded to whole m² before conversion to ha, as in SetupHarvest.
-                    Dim dArea As Double = Convert.ToInt32(cResultant(i).calcArea(eArea.Inc) * Area) / 10000
-                    Dim Hage As String = GetColumn(i, eColumn.SECTIONresultsEND2, False, False)
+                    Dim dArea As Double = Convert.ToInt32(cResultant(i).calcArea(eArea.Inc) * IncludeFactor) / 10000
+                    Dim sCulMAI As String = GetColumn(i, eColumn.SECTIONresultsEND2, False, False)
                     ' Blank values are skipped. Otherwise the value is multiplied by the included
                     ' hectares. Example: 3.5 × 20 ha adds 70.
-                    If Hage <> "" Then
-                        Dim age As Double = Convert.ToDouble(Hage)
-                        lrsy += age * dArea
+                    If sCulMAI <> "" Then
+                        Dim culMAI As Double = Convert.ToDouble(sCulMAI)
+                        lrsy += culMAI * dArea
                     End If
                 End If
             End If
@@ -2554,7 +2554,7 @@ Module modCalculate
 
         ' One input row per resultant plus one spare. The array is trimmed or grown at the end.
         ReDim cReportInput(cResultant.GetUpperBound(0) + 1)
-        Dim sRoad As Integer = -1
+        Dim inputRow As Integer = -1
         ' Index 0 is gross ha, 1 included ha, 2 THLB-included ha, 3 net volume, 4 included volume
         ' and 5 gross volume.
         Dim maxAreaInfo(5) As Double
@@ -2566,7 +2566,7 @@ Module modCalculate
 
                 'add up the excluded areas from the constraints
                 Dim fInc As Double = calcIncludeFactor(i)
-                Dim dareaTot As Double = 0
+                Dim volPerHa As Double = 0
 
                 If fInc > 0 Then
                     'calc the areas included in the inventory for final processing
@@ -2583,9 +2583,9 @@ Module modCalculate
                             cFMLBAreas(0) += cResultant(i).calcArea(eArea.Gross) / 10000
                         End If
 
-                        sRoad += 1
-                        cReportInput(sRoad) = New clsReportInput
-                        With cReportInput(sRoad)
+                        inputRow += 1
+                        cReportInput(inputRow) = New clsReportInput
+                        With cReportInput(inputRow)
                             .Name = GetColumn(i, eColumn.SECTIONresultantoutput, False, False)
                             .ResID = i
                             .AreaGross = GetColumn(i, eColumn.AreaGross, False, False)
@@ -2596,25 +2596,25 @@ Module modCalculate
                             .VolHa = GetColumn(i, eColumn.CurVolHa, False, False)
                             ' Holds the volume per ha from the CurVolHa column, which must be
                             ' numeric. It stays 0 for polygons without an input row.
-                            dareaTot = Convert.ToDouble(.VolHa)
+                            volPerHa = Convert.ToDouble(.VolHa)
                             .VolGross = ""
                             .VolNet = ""
                             ReDim .Classif(cClassifiers.GetUpperBound(0))
                             For j As Integer = 0 To cClassifiers.GetUpperBound(0)
-                                .Classif(j) = GetColumn(i, CType(2000 + j, eColumn), False, False)
+                                .Classif(j) = GetColumn(i, CType(eColumn.SECTIONclassifiers + j, eColumn), False, False)
                             Next j
                             .Silvi = GetColumn(i, eColumn.SECTIONsilviculture, False, False)
                             ' Example: 25 000 m² is 2.5 ha, and at 180 m³/ha gives 450.0.
-                            cReportInput(sRoad).VolGross = System.Math.Round(System.Math.Round(cResultant(i).calcArea(eArea.Gross) / 10000, 4) * dareaTot, 1).ToString("#,0.0")
-                            cReportInput(sRoad).VolNet = System.Math.Round(System.Math.Round(cResultant(i).calcArea(eArea.Inc) / 10000, 4) * dareaTot, 1).ToString("#,0.0")
+                            cReportInput(inputRow).VolGross = System.Math.Round(System.Math.Round(cResultant(i).calcArea(eArea.Gross) / 10000, 4) * volPerHa, 1).ToString("#,0.0")
+                            cReportInput(inputRow).VolNet = System.Math.Round(System.Math.Round(cResultant(i).calcArea(eArea.Inc) / 10000, 4) * volPerHa, 1).ToString("#,0.0")
                         End With
                     End If
 
                     'build the total row
                     maxAreaInfo(0) += System.Math.Round(cResultant(i).calcArea(eArea.Gross) / 10000, 4)
                     maxAreaInfo(1) += System.Math.Round(cResultant(i).calcArea(eArea.Inc) / 10000, 4)
-                    maxAreaInfo(3) += System.Math.Round(System.Math.Round(cResultant(i).calcArea(eArea.Inc) / 10000, 4) * dareaTot, 1)
-                    maxAreaInfo(5) += System.Math.Round(System.Math.Round(cResultant(i).calcArea(eArea.Gross) / 10000, 4) * dareaTot, 1)
+                    maxAreaInfo(3) += System.Math.Round(System.Math.Round(cResultant(i).calcArea(eArea.Inc) / 10000, 4) * volPerHa, 1)
+                    maxAreaInfo(5) += System.Math.Round(System.Math.Round(cResultant(i).calcArea(eArea.Gross) / 10000, 4) * volPerHa, 1)
 
 
                     'calculate the areas and totals for the report
@@ -2629,7 +2629,7 @@ Module modCalculate
                     cTHLB(grpFMLB.ResultantItemID(i)) += cResultant(i).calcArea(eArea.Gross)
 
                     'convert to volume in 1000s for the row counts
-                    cTHLBvol += Convert.ToInt32(System.Math.Round(cResultant(i).calcArea(eArea.Gross) / 10000, 4) * dareaTot * 10)
+                    cTHLBvol += Convert.ToInt32(System.Math.Round(cResultant(i).calcArea(eArea.Gross) / 10000, 4) * volPerHa * 10)
 
                     If grpFMLB.ResultantItemID(i) > 0 Then
                         'stand is outside the FMLB
@@ -2639,19 +2639,19 @@ Module modCalculate
                         If cResultant(i).calcArea(eArea.Sub) > 0 Then
                             ColCount(2) += 1
                             ColArea(2) += cResultant(i).calcArea(eArea.Sub)
-                            ColVol(2) += Convert.ToInt32(System.Math.Round(cResultant(i).calcArea(eArea.Sub) / 10000, 4) * dareaTot * 10)
+                            ColVol(2) += Convert.ToInt32(System.Math.Round(cResultant(i).calcArea(eArea.Sub) / 10000, 4) * volPerHa * 10)
                         End If
 
                         If cResultant(i).calcArea(eArea.Road) > 0 Then
                             ColCount(3) += 1
                             ColArea(3) += cResultant(i).calcArea(eArea.Road)
-                            ColVol(3) += Convert.ToInt32(System.Math.Round(cResultant(i).calcArea(eArea.Road) / 10000, 4) * dareaTot * 10)
+                            ColVol(3) += Convert.ToInt32(System.Math.Round(cResultant(i).calcArea(eArea.Road) / 10000, 4) * volPerHa * 10)
                         End If
 
                         If cResultant(i).calcArea(eArea.Inc) > 0 Then
                             ColCount(4) += 1
                             ColArea(4) += cResultant(i).calcArea(eArea.Inc)
-                            ColVol(4) += Convert.ToInt32(System.Math.Round(cResultant(i).calcArea(eArea.Inc) / 10000, 4) * dareaTot * 10)
+                            ColVol(4) += Convert.ToInt32(System.Math.Round(cResultant(i).calcArea(eArea.Inc) / 10000, 4) * volPerHa * 10)
 
                             For cID As Integer = 0 To cClassifiers.GetUpperBound(0)
                                 cClassifiers(cID).cItems(cClassifiers(cID).ResultantItemID(i)).AreaNet += cResultant(i).calcArea(eArea.Inc)
@@ -2664,14 +2664,14 @@ Module modCalculate
                             ColArea(5) += lareaExclude
                             ColCount(5) += 1
 
-                            ColVol(5) += Convert.ToInt32(lareaExclude / 10000 * dareaTot * 10)
+                            ColVol(5) += Convert.ToInt32(lareaExclude / 10000 * volPerHa * 10)
                         End If
 
                         If lareaInc > 0 Then
                             'contributing area
                             ColArea(6) += lareaInc
                             ColCount(6) += 1
-                            ColVol(6) += Convert.ToInt32(dareaTot * lareaInc / 10000 * 10)
+                            ColVol(6) += Convert.ToInt32(volPerHa * lareaInc / 10000 * 10)
                         End If
 
                         If fInc > 0 Then
@@ -2690,7 +2690,7 @@ Module modCalculate
                                     ' constraint downs - do not get moved when partial cut - therefore move from ex include
                                     ColArea(8) += lareaNeg
                                     ColCount(8) += 1
-                                    ColVol(8) += Convert.ToInt32(lareaNeg / 10000 * dareaTot * 10)
+                                    ColVol(8) += Convert.ToInt32(lareaNeg / 10000 * volPerHa * 10)
                                 End If
 
 
@@ -2698,12 +2698,12 @@ Module modCalculate
                                     'set to do not harvest by the user
                                     ColArea(10) += lareaHarv
                                     ColCount(10) += 1
-                                    ColVol(10) += Convert.ToInt32(lareaHarv / 10000 * dareaTot * 10)
+                                    ColVol(10) += Convert.ToInt32(lareaHarv / 10000 * volPerHa * 10)
                                 ElseIf cResultant(i).cStand.cReForest(0).Silvi = eSilv.ClearcutSame And (cResultant(i).cStand.cExForest.YieldType = eYieldType.NSR Or cResultant(i).cStand.cExForest.YieldType = eYieldType.NC) Then
                                     'set to do not harvest for an NSR or NC
                                     ColArea(10) += lareaHarv
                                     ColCount(10) += 1
-                                    ColVol(10) += Convert.ToInt32(lareaHarv / 10000 * dareaTot * 10)
+                                    ColVol(10) += Convert.ToInt32(lareaHarv / 10000 * volPerHa * 10)
                                 Else
                                     'or does not meet minimum requirements
                                     'if the item is null then the constraint is not met and therefore cannot be harvest for minage; minvolha; or minDBH
@@ -2721,7 +2721,7 @@ Module modCalculate
 
                                         ColArea(9) += lareaHarv
                                         ColCount(9) += 1
-                                        ColVol(9) += Convert.ToInt32(lareaHarv / 10000 * dareaTot * 10)
+                                        ColVol(9) += Convert.ToInt32(lareaHarv / 10000 * volPerHa * 10)
                                     Else
 
                                         'item used to calculate THLB values
@@ -2732,24 +2732,24 @@ Module modCalculate
                                         'otherwise we are left with polygons that can be harvested
                                         ColArea(11) += lareaHarv
                                         ColCount(11) += 1
-                                        ColVol(11) += Convert.ToInt32(lareaHarv / 10000 * dareaTot * 10)
+                                        ColVol(11) += Convert.ToInt32(lareaHarv / 10000 * volPerHa * 10)
                                     End If
                                 End If
 
-                                With cReportInput(sRoad)
+                                With cReportInput(inputRow)
                                     ' This polygon's input row was created earlier in this same
                                     ' pass.
                                     .AreaInc = (System.Math.Round(lareaInc / 10000, 4)).ToString("#,0.0###")
                                 End With
 
                                 maxAreaInfo(2) += System.Math.Round(lareaInc / 10000, 4)
-                                maxAreaInfo(4) += System.Math.Round(System.Math.Round(lareaInc / 10000, 4) * dareaTot, 1)
+                                maxAreaInfo(4) += System.Math.Round(System.Math.Round(lareaInc / 10000, 4) * volPerHa, 1)
 
                             Else
                                 'polygons with missing yields
                                 ColArea(7) += lareaInc
                                 ColCount(7) += 1
-                                ColVol(7) += Convert.ToInt32(lareaInc * dareaTot / 10000 * 10)
+                                ColVol(7) += Convert.ToInt32(lareaInc * volPerHa / 10000 * 10)
                             End If
                         End If
 
@@ -2760,9 +2760,9 @@ Module modCalculate
 
         For i As Integer = 0 To cFMLBAreas.GetUpperBound(0)
             If cFMLBAreas(i) > 0 Then
-                sRoad += 1
-                cReportInput(sRoad) = New clsReportInput
-                With cReportInput(sRoad)
+                inputRow += 1
+                cReportInput(inputRow) = New clsReportInput
+                With cReportInput(inputRow)
 
                     ReDim .Classif(cClassifiers.GetUpperBound(0))
                     If i = 0 Then
@@ -2782,11 +2782,11 @@ Module modCalculate
         Next i
 
         'add the totals row
-        sRoad += 1
+        inputRow += 1
         ' This trims the array to the rows actually filled.
-        ReDim Preserve cReportInput(sRoad)
-        cReportInput(sRoad) = New clsReportInput
-        With cReportInput(sRoad)
+        ReDim Preserve cReportInput(inputRow)
+        cReportInput(inputRow) = New clsReportInput
+        With cReportInput(inputRow)
             ReDim .Classif(cClassifiers.GetUpperBound(0))
             .Name = "Total"
             .AreaGross = maxAreaInfo(0).ToString("#,0.0###")

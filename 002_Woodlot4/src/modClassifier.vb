@@ -252,8 +252,8 @@ Module modClassifier
                 cItems(0).Name = "FMLB"
                 ItemNames(0) = "FMLB"
             Else
-                cItems(0).Name = "- none -"
-                ItemNames(0) = "- none -"
+                cItems(0).Name = none
+                ItemNames(0) = none
             End If
 
             If values IsNot Nothing Then
@@ -285,7 +285,7 @@ Module modClassifier
             Name = sName
             minmatch = iMinMatch
             eColType = ColType 'field name in the database
-            isLocked = (ColType < 2000)
+            isLocked = (ColType < eColumn.SECTIONclassifiers)
 
             ReDim cItems(0)
             ReDim ItemNames(0)
@@ -294,8 +294,8 @@ Module modClassifier
                 cItems(0).Name = "FMLB"
                 ItemNames(0) = "FMLB"
             Else
-                cItems(0).Name = "- none -"
-                ItemNames(0) = "- none -"
+                cItems(0).Name = none
+                ItemNames(0) = none
             End If
 
             If values IsNot Nothing Then

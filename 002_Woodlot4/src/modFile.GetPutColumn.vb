@@ -264,25 +264,25 @@ Partial Friend Module modFile
         Select Case ColumnID
             ' Each VRI block subtracts its own base, leaving the modVRI.eVRI index: 1523 reads
             ' item 23 through the getter and flags of the 1500 block.
-            Case Is >= 2000
+            Case Is >= eColumn.SECTIONclassifiers
                 Return GetColumnClassifier(ResultantID, ColumnID)
-            Case Is >= 1900
-                Return modVRI.GetColumnVRIIntApp(cResultant(ResultantID).cStand.cVRI, CType(ColumnID - 1900, modVRI.eVRI), Desc, False, True)
-            Case Is >= 1800
-                Return modVRI.GetColumnVRICstApp(cResultant(ResultantID).cStand.cVRI, CType(ColumnID - 1800, modVRI.eVRI), Desc, False, True)
-            Case Is >= 1700
-                Return modVRI.GetColumnVRIIntApp(cResultant(ResultantID).cStand.cVRI, CType(ColumnID - 1700, modVRI.eVRI), Desc, True, False)
-            Case Is >= 1600
-                Return modVRI.GetColumnVRICstApp(cResultant(ResultantID).cStand.cVRI, CType(ColumnID - 1600, modVRI.eVRI), Desc, True, False)
-            Case Is >= 1500
-                Return modVRI.GetColumnVRIIntApp(cResultant(ResultantID).cStand.cVRI, CType(ColumnID - 1500, modVRI.eVRI), Desc, True, True)
-            Case Is >= 1400
-                Return modVRI.GetColumnVRICstApp(cResultant(ResultantID).cStand.cVRI, CType(ColumnID - 1400, modVRI.eVRI), Desc, True, True)
-            Case Is >= 1000
-                Return modVRI.GetColumnVRI(cResultant(ResultantID).cStand.cVRI, CType(ColumnID - 1000, modVRI.eVRI), Desc)
-            Case 290 To 295
+            Case Is >= eColumn.SECTIONvriIntAppDead
+                Return modVRI.GetColumnVRIIntApp(cResultant(ResultantID).cStand.cVRI, CType(ColumnID - eColumn.SECTIONvriIntAppDead, modVRI.eVRI), Desc, False, True)
+            Case Is >= eColumn.SECTIONvriCstAppDead
+                Return modVRI.GetColumnVRICstApp(cResultant(ResultantID).cStand.cVRI, CType(ColumnID - eColumn.SECTIONvriCstAppDead, modVRI.eVRI), Desc, False, True)
+            Case Is >= eColumn.SECTIONvriIntAppLive
+                Return modVRI.GetColumnVRIIntApp(cResultant(ResultantID).cStand.cVRI, CType(ColumnID - eColumn.SECTIONvriIntAppLive, modVRI.eVRI), Desc, True, False)
+            Case Is >= eColumn.SECTIONvriCstAppLive
+                Return modVRI.GetColumnVRICstApp(cResultant(ResultantID).cStand.cVRI, CType(ColumnID - eColumn.SECTIONvriCstAppLive, modVRI.eVRI), Desc, True, False)
+            Case Is >= eColumn.SECTIONvriIntApp
+                Return modVRI.GetColumnVRIIntApp(cResultant(ResultantID).cStand.cVRI, CType(ColumnID - eColumn.SECTIONvriIntApp, modVRI.eVRI), Desc, True, True)
+            Case Is >= eColumn.SECTIONvriCstApp
+                Return modVRI.GetColumnVRICstApp(cResultant(ResultantID).cStand.cVRI, CType(ColumnID - eColumn.SECTIONvriCstApp, modVRI.eVRI), Desc, True, True)
+            Case Is >= eColumn.SECTIONvri
+                Return modVRI.GetColumnVRI(cResultant(ResultantID).cStand.cVRI, CType(ColumnID - eColumn.SECTIONvri, modVRI.eVRI), Desc)
+            Case eColumn.SECTIONsilviculture2 To eColumn.SECTIONsilvicultureEND2
                 Return ""
-            Case 270 To 288
+            Case eColumn.SECTIONresults2 To eColumn.SECTIONresultsEND2
                 ' calcArea(eArea.Inc) is divided by 10000 and rounded to four places, so 12345.6 gives
                 ' 1.2346. This factor turns the per-area volumes into the total columns.
                 Dim NetArea As Double = Math.Round(cResultant(ResultantID).calcArea(eArea.Inc) / 10000, 4)
@@ -296,9 +296,9 @@ Partial Friend Module modFile
                         If cResultant(ResultantID).cStand.cReForest(0).cForest Is Nothing Then
                             Return ""
                         End If
-                        Return GetColumnResultsRotation(CType(ColumnID - 100, eColumn), cResultant(ResultantID).cStand, cResultant(ResultantID).cStand.cReForest(0).cForest, cResultant(ResultantID).cStand.cReForest(0).cYield, cResultant(ResultantID).cStand.cReForest(0), NetArea, False)
+                        Return GetColumnResultsRotation(CType(ColumnID - eColumn.Rotation2Offset, eColumn), cResultant(ResultantID).cStand, cResultant(ResultantID).cStand.cReForest(0).cForest, cResultant(ResultantID).cStand.cReForest(0).cYield, cResultant(ResultantID).cStand.cReForest(0), NetArea, False)
                     Case eSilv.ClearcutSame
-                        Return GetColumnResultsRotation(CType(ColumnID - 100, eColumn), cResultant(ResultantID).cStand, cResultant(ResultantID).cStand.cExForest, cResultant(ResultantID).cStand.cExYield, cResultant(ResultantID).cStand.cReForest(0), NetArea, False)
+                        Return GetColumnResultsRotation(CType(ColumnID - eColumn.Rotation2Offset, eColumn), cResultant(ResultantID).cStand, cResultant(ResultantID).cStand.cExForest, cResultant(ResultantID).cStand.cExYield, cResultant(ResultantID).cStand.cReForest(0), NetArea, False)
                     Case eSilv.DontHarvest
                         Return ""
                     Case eSilv.PartialCut
@@ -306,9 +306,9 @@ Partial Friend Module modFile
                     Case Else
                         Return ""
                 End Select
-            Case 260 To 265
-                Return GetColumnStandRotation(CType(ColumnID - 100, eColumn), 1, cResultant(ResultantID).cStand)
-            Case 200 To 256
+            Case eColumn.SECTIONstandrotation2 To eColumn.SECTIONstandrotationEnd2
+                Return GetColumnStandRotation(CType(ColumnID - eColumn.Rotation2Offset, eColumn), 1, cResultant(ResultantID).cStand)
+            Case eColumn.SECTIONforest2 To eColumn.SECTIONforestEND2
                 If cResultant(ResultantID).cStand.cReForest.GetUpperBound(0) = -1 Then
                     Return ""
                 End If
@@ -317,29 +317,29 @@ Partial Friend Module modFile
                         If cResultant(ResultantID).cStand.cReForest(0).cForest Is Nothing Then
                             Return ""
                         End If
-                        Return GetColumnForest(CType(ColumnID - 100, eColumn), cResultant(ResultantID).cStand.cReForest(0).cForest, Desc, False)
+                        Return GetColumnForest(CType(ColumnID - eColumn.Rotation2Offset, eColumn), cResultant(ResultantID).cStand.cReForest(0).cForest, Desc, False)
                     ' A partial cut shows the existing forest in the future forest columns, even
                     ' though its future results stay blank.
                     Case eSilv.ClearcutSame, eSilv.PartialCut
-                        Return GetColumnForest(CType(ColumnID - 100, eColumn), cResultant(ResultantID).cStand.cExForest, Desc, False)
+                        Return GetColumnForest(CType(ColumnID - eColumn.Rotation2Offset, eColumn), cResultant(ResultantID).cStand.cExForest, Desc, False)
                     Case eSilv.DontHarvest
                         Return ""
                     Case Else
                         Return ""
                 End Select
-            Case 190 To 195
+            Case eColumn.SECTIONsilviculture To eColumn.SECTIONsilvicultureEND
                 If cResultant(ResultantID).cStand.cReForest.GetUpperBound(0) = -1 Then
                     Return ""
                 Else
                     Return GetColumnReForest(ColumnID, cResultant(ResultantID).cStand.cReForest(0))
                 End If
-            Case 170 To 188
+            Case eColumn.SECTIONresults To eColumn.SECTIONresultsEND
                 Dim NetArea As Double = Math.Round(cResultant(ResultantID).calcArea(eArea.Inc) / 10000, 4)
                 ' Existing-stand results pass no regeneration record.
                 Return GetColumnResultsRotation(ColumnID, cResultant(ResultantID).cStand, cResultant(ResultantID).cStand.cExForest, cResultant(ResultantID).cStand.cExYield, Nothing, NetArea, False)
-            Case 160 To 165
+            Case eColumn.SECTIONstandrotation To eColumn.SECTIONstandrotationEnd
                 Return GetColumnStandRotation(ColumnID, 0, cResultant(ResultantID).cStand)
-            Case 100 To 156
+            Case eColumn.SECTIONforest To eColumn.SECTIONforestEND
                 If cResultant(ResultantID).cStand.cExForest Is Nothing Then
                     Return ""
                 Else
@@ -347,9 +347,9 @@ Partial Friend Module modFile
                 End If
             Case eColumn.Icon
                 Return ""
-            Case 50 To 54
+            Case eColumn.SECTIONresultantoutput To eColumn.SECTIONresultantoutputEND
                 Return GetColumnResultantCalc(ResultantID, ColumnID)
-            Case 1 To 23
+            Case eColumn.SECTIONresultant To eColumn.SECTIONresultantEND
                 Return GetColumnResultant(ResultantID, ColumnID)
             Case Else
                 Return ""
@@ -363,55 +363,55 @@ Partial Friend Module modFile
     ''' </summary>
     Friend Function GetColumnS(ByVal StandID As Integer, ByVal ColumnID As eColumn, Optional ByVal Desc As Boolean = False, Optional ByVal CommaSep As Boolean = False) As String
         Select Case ColumnID
-            Case Is >= 2000
+            Case Is >= eColumn.SECTIONclassifiers
                 Return ""
-            Case Is >= 1900
-                Return modVRI.GetColumnVRIIntApp(cStand(StandID).cVRI, CType(ColumnID - 1900, modVRI.eVRI), Desc, False, True)
-            Case Is >= 1800
-                Return modVRI.GetColumnVRICstApp(cStand(StandID).cVRI, CType(ColumnID - 1800, modVRI.eVRI), Desc, False, True)
-            Case Is >= 1700
-                Return modVRI.GetColumnVRIIntApp(cStand(StandID).cVRI, CType(ColumnID - 1700, modVRI.eVRI), Desc, True, False)
-            Case Is >= 1600
-                Return modVRI.GetColumnVRICstApp(cStand(StandID).cVRI, CType(ColumnID - 1600, modVRI.eVRI), Desc, True, False)
-            Case Is >= 1500
-                Return modVRI.GetColumnVRIIntApp(cStand(StandID).cVRI, CType(ColumnID - 1500, modVRI.eVRI), Desc, True, True)
-            Case Is >= 1400
-                Return modVRI.GetColumnVRICstApp(cStand(StandID).cVRI, CType(ColumnID - 1400, modVRI.eVRI), Desc, True, True)
-            Case Is >= 1000
-                Return modVRI.GetColumnVRI(cStand(StandID).cVRI, CType(ColumnID - 1000, modVRI.eVRI), Desc)
-            Case Is >= 290
+            Case Is >= eColumn.SECTIONvriIntAppDead
+                Return modVRI.GetColumnVRIIntApp(cStand(StandID).cVRI, CType(ColumnID - eColumn.SECTIONvriIntAppDead, modVRI.eVRI), Desc, False, True)
+            Case Is >= eColumn.SECTIONvriCstAppDead
+                Return modVRI.GetColumnVRICstApp(cStand(StandID).cVRI, CType(ColumnID - eColumn.SECTIONvriCstAppDead, modVRI.eVRI), Desc, False, True)
+            Case Is >= eColumn.SECTIONvriIntAppLive
+                Return modVRI.GetColumnVRIIntApp(cStand(StandID).cVRI, CType(ColumnID - eColumn.SECTIONvriIntAppLive, modVRI.eVRI), Desc, True, False)
+            Case Is >= eColumn.SECTIONvriCstAppLive
+                Return modVRI.GetColumnVRICstApp(cStand(StandID).cVRI, CType(ColumnID - eColumn.SECTIONvriCstAppLive, modVRI.eVRI), Desc, True, False)
+            Case Is >= eColumn.SECTIONvriIntApp
+                Return modVRI.GetColumnVRIIntApp(cStand(StandID).cVRI, CType(ColumnID - eColumn.SECTIONvriIntApp, modVRI.eVRI), Desc, True, True)
+            Case Is >= eColumn.SECTIONvriCstApp
+                Return modVRI.GetColumnVRICstApp(cStand(StandID).cVRI, CType(ColumnID - eColumn.SECTIONvriCstApp, modVRI.eVRI), Desc, True, True)
+            Case Is >= eColumn.SECTIONvri
+                Return modVRI.GetColumnVRI(cStand(StandID).cVRI, CType(ColumnID - eColumn.SECTIONvri, modVRI.eVRI), Desc)
+            Case Is >= eColumn.SECTIONsilviculture2
                 Return ""
-            Case Is >= 270
+            Case Is >= eColumn.SECTIONresults2
                 Return ""
-            Case Is >= 260
-                Return GetColumnStandRotation(CType(ColumnID - 100, eColumn), 1, cStand(StandID))
-            Case Is >= 200
+            Case Is >= eColumn.SECTIONstandrotation2
+                Return GetColumnStandRotation(CType(ColumnID - eColumn.Rotation2Offset, eColumn), 1, cStand(StandID))
+            Case Is >= eColumn.SECTIONforest2
                 If cStand(StandID).cReForest.GetUpperBound(0) = -1 Then
                     Return ""
                 ElseIf cStand(StandID).cReForest(0).cForest Is Nothing Then
                     Return ""
                 Else
-                    Return GetColumnForest(CType(ColumnID - 100, eColumn), cStand(StandID).cReForest(0).cForest, Desc, False)
+                    Return GetColumnForest(CType(ColumnID - eColumn.Rotation2Offset, eColumn), cStand(StandID).cReForest(0).cForest, Desc, False)
                 End If
-            Case Is >= 190
+            Case Is >= eColumn.SECTIONsilviculture
                 If cStand(StandID).cReForest.GetUpperBound(0) = -1 Then
                     Return ""
                 Else
                     Return GetColumnReForest(ColumnID, cStand(StandID).cReForest(0))
                 End If
-            Case Is >= 170
+            Case Is >= eColumn.SECTIONresults
                 Return ""
-            Case Is >= 160
+            Case Is >= eColumn.SECTIONstandrotation
                 Return GetColumnStandRotation(ColumnID, 0, cStand(StandID))
-            Case Is >= 100
+            Case Is >= eColumn.SECTIONforest
                 If cStand(StandID).cExForest Is Nothing Then
                     Return ""
                 Else
                     Return GetColumnForest(ColumnID, cStand(StandID).cExForest, Desc, False)
                 End If
-            Case Is >= 50
+            Case Is >= eColumn.SECTIONresultantoutput
                 Return GetColumnResultantCalc(StandID, ColumnID)
-            Case Is >= 1
+            Case Is >= eColumn.SECTIONresultant
                 Return GetColumnResultantStand(cStand(StandID), ColumnID)
             Case Else
                 Return ""
@@ -423,27 +423,27 @@ Partial Friend Module modFile
     ''' </summary>
     Friend Function GetColumnF(ByVal GlobalForestID As Integer, ByVal ColumnID As eColumn, Optional ByVal Desc As Boolean = False, Optional ByVal CommaSep As Boolean = False) As String
         Select Case ColumnID
-            Case Is >= 2000
+            Case Is >= eColumn.SECTIONclassifiers
                 Return ""
-            Case Is >= 1000
+            Case Is >= eColumn.SECTIONvri
                 Return ""
-            Case Is >= 290
+            Case Is >= eColumn.SECTIONsilviculture2
                 Return ""
-            Case Is >= 270
+            Case Is >= eColumn.SECTIONresults2
                 Return ""
-            Case Is >= 260
+            Case Is >= eColumn.SECTIONstandrotation2
                 Return ""
-            Case Is >= 200
+            Case Is >= eColumn.SECTIONforest2
                 Return ""
-            Case Is >= 190
+            Case Is >= eColumn.SECTIONsilviculture
                 Return ""
-            Case Is >= 170
+            Case Is >= eColumn.SECTIONresults
                 Return ""
-            Case Is >= 160
+            Case Is >= eColumn.SECTIONstandrotation
                 Return ""
-            Case Is >= 100
+            Case Is >= eColumn.SECTIONforest
                 Return GetColumnForest(ColumnID, cGlobalForest(GlobalForestID), Desc, False)
-            Case Is >= 50
+            Case Is >= eColumn.SECTIONresultantoutput
                 Return ""
             Case Else
                 Return ""
@@ -483,20 +483,20 @@ Partial Friend Module modFile
     ''' </summary>
     Friend Sub PutColumn(ByVal ResultantID As Integer, ByVal ColumnID As eColumn, ByVal Value As String)
         Select Case ColumnID
-            Case Is >= 2000
+            Case Is >= eColumn.SECTIONclassifiers
                 PutColumnClassifier(ResultantID, ColumnID, Value, True)
-            Case Is >= 1000
-                modVRI.PutColumnVRI(ResultantID, CType(ColumnID - 1000, modVRI.eVRI), Value)
-            Case Is >= 290
+            Case Is >= eColumn.SECTIONvri
+                modVRI.PutColumnVRI(ResultantID, CType(ColumnID - eColumn.SECTIONvri, modVRI.eVRI), Value)
+            Case Is >= eColumn.SECTIONsilviculture2
                 If cResultant(ResultantID).cStand.cReForest.GetUpperBound(0) <> -1 AndAlso cResultant(ResultantID).cStand.cReForest(0).cForest IsNot Nothing Then
-                    PutColumnReForest(CType(ColumnID - 100, eColumn), cResultant(ResultantID).cStand.cReForest(0), Value)
+                    PutColumnReForest(CType(ColumnID - eColumn.Rotation2Offset, eColumn), cResultant(ResultantID).cStand.cReForest(0), Value)
                 End If
-            Case Is >= 270
-            Case Is >= 260
+            Case Is >= eColumn.SECTIONresults2
+            Case Is >= eColumn.SECTIONstandrotation2
                 If cResultant(ResultantID).cStand.cReForest.GetUpperBound(0) <> -1 Then
-                    PutColumnStandRotation(CType(ColumnID - 100, eColumn), 1, ResultantID, Value)
+                    PutColumnStandRotation(CType(ColumnID - eColumn.Rotation2Offset, eColumn), 1, ResultantID, Value)
                 End If
-            Case Is >= 200
+            Case Is >= eColumn.SECTIONforest2
                 If cResultant(ResultantID).cStand.cReForest.GetUpperBound(0) <> -1 Then
                     ' The future forest is picked or created first, so the value then goes into
                     ' the newly linked profile.
@@ -504,20 +504,20 @@ Partial Friend Module modFile
                         SelectFutureForest(ResultantID, Value, True)
                     End If
                     If cResultant(ResultantID).cStand.cReForest(0).cForest IsNot Nothing Then
-                        PutColumnForest(CType(ColumnID - 100, eColumn), cResultant(ResultantID).cStand.cReForest(0).cForest, Value)
+                        PutColumnForest(CType(ColumnID - eColumn.Rotation2Offset, eColumn), cResultant(ResultantID).cStand.cReForest(0).cForest, Value)
                     End If
                 End If
-            Case Is >= 190
+            Case Is >= eColumn.SECTIONsilviculture
                 If cResultant(ResultantID).cStand.cReForest.GetUpperBound(0) <> -1 Then
                     PutColumnReForest(ColumnID, cResultant(ResultantID).cStand.cReForest(0), Value)
                 End If
-            Case Is >= 160
+            Case Is >= eColumn.SECTIONstandrotation
                 PutColumnStandRotation(ColumnID, 0, ResultantID, Value)
-            Case Is >= 100
+            Case Is >= eColumn.SECTIONforest
                 PutColumnForest(ColumnID, cResultant(ResultantID).cStand.cExForest, Value)
-            Case Is >= 50
+            Case Is >= eColumn.SECTIONresultantoutput
                 PutColumnResultantOutput(ResultantID, ColumnID, Value)
-            Case Is >= 1
+            Case Is >= eColumn.SECTIONresultant
                 PutColumnResultant(ResultantID, ColumnID, Value)
         End Select
     End Sub

@@ -52,10 +52,10 @@ Partial Module modFile
         Dim polyColNo As Integer = -1
         Dim forestColNo As Integer = -1
         Dim subPolyColNo As Integer = -1
-        Dim COLnum As Integer = -1
-        Dim colRowID As Integer = -1
+        Dim nameColNo As Integer = -1
+        Dim rowIDColNo As Integer = -1
         Dim COLresultantID As Integer = -1
-        Dim COLResultantIDSPAT As Integer = -1
+        Dim uniqueIDColNo As Integer = -1
         Dim SECTIONclassifierscolnum As Integer() = New Integer() {}
         Dim ClearcutReforestToNCchanged As Integer = 0
         For col As Integer = 0 To fileTitles.GetUpperBound(0)
@@ -102,11 +102,11 @@ Partial Module modFile
                         COLresultantID = col
                         cProject.UsingUniqueID = eUnique.ResultantID
                     Case eColumn.SECTIONresultant
-                        COLResultantIDSPAT = col
+                        uniqueIDColNo = col
                         cProject.UsingUniqueID = eUnique.UniqueID
                         fileTitles(col) = eColumn.SECTIONresultant
                     Case eColumn.RowID
-                        colRowID = col
+                        rowIDColNo = col
                         cProject.UsingUniqueID = eUnique.RowID
                     Case eColumn.Sort
                         ' Turning on sorting needs a SortIndex priority. One is added only if none
@@ -125,7 +125,7 @@ Partial Module modFile
                         End If
                         fileTitles(col) = CSVeCol(already)
                     Case eColumn.SECTIONresultantoutput
-                        COLnum = col
+                        nameColNo = col
                     Case eColumn.Mapsheet
                         mapsheetColNo = col
                         fileTitles(col) = eColumn.Mapsheet
@@ -141,7 +141,7 @@ Partial Module modFile
                         Dim LastIx As Integer = SECTIONclassifierscolnum.GetUpperBound(0)
                         ' Example: a column value of 2003 gives slot 3. Slots skipped while
                         ' growing the array are set to -1 and read back as blank values.
-                        Dim NewIx As Integer = CInt(CSVeCol(already)) - 2000
+                        Dim NewIx As Integer = CSVeCol(already) - eColumn.SECTIONclassifiers
                         If NewIx > LastIx Then
                             ReDim Preserve SECTIONclassifierscolnum(NewIx)
                             For zi As Integer = LastIx + 1 To NewIx
@@ -163,7 +163,7 @@ Partial Module modFile
             End If
         Next col
         ' At least one column that can identify a row is required.
-        If (fileTitleRowNo = -1 Or (polyColNo = -1 And COLnum = -1 And colRowID = -1 And COLResultantIDSPAT = -1 And COLresultantID = -1)) Then
+        If (fileTitleRowNo = -1 Or (polyColNo = -1 And nameColNo = -1 And rowIDColNo = -1 And uniqueIDColNo = -1 And COLresultantID = -1)) Then
             AddMsgFailed(msg, "", True)
             AddMsg("No Header row found", eMsgTyp.err, True)
             Exit Sub
@@ -183,30 +183,30 @@ Partial Module modFile
             NewImportRowCount += 1
             ' A row with no identifying value becomes a forest definition row. In RowID mode, that
             ' means rows past the last existing resultant.
-            Dim SKIPTHISONE As Boolean = True
+            Dim isForestRow As Boolean = True
             Select Case cProject.UsingUniqueID
                 Case eUnique.ResultantID
                     If COLresultantID <> -1 Then
-                        If fileTitlesRow(COLresultantID) <> "" Then SKIPTHISONE = False
+                        If fileTitlesRow(COLresultantID) <> "" Then isForestRow = False
                     End If
                 Case eUnique.MapPolySub
-                    If COLnum <> -1 Then
-                        If fileTitlesRow(COLnum) <> "" Then SKIPTHISONE = False
+                    If nameColNo <> -1 Then
+                        If fileTitlesRow(nameColNo) <> "" Then isForestRow = False
                     End If
                     If polyColNo <> -1 Then
-                        If fileTitlesRow(polyColNo) <> "" Then SKIPTHISONE = False
+                        If fileTitlesRow(polyColNo) <> "" Then isForestRow = False
                     End If
                 Case eUnique.RowID
                     If NewImportRowCount <= cResultant.GetUpperBound(0) Then
-                        SKIPTHISONE = False
+                        isForestRow = False
                     End If
                 Case eUnique.UniqueID
-                    If COLResultantIDSPAT <> -1 Then
-                        If fileTitlesRow(COLResultantIDSPAT) <> "" Then SKIPTHISONE = False
+                    If uniqueIDColNo <> -1 Then
+                        If fileTitlesRow(uniqueIDColNo) <> "" Then isForestRow = False
                     End If
                 Case Else
             End Select
-            If SKIPTHISONE = True Then
+            If isForestRow = True Then
                 If forestColNo <> -1 Then
                     Dim ForestName As String = fileTitlesRow(forestColNo)
                     Dim ForestIx As Integer = -1
@@ -244,15 +244,15 @@ Partial Module modFile
                 End If
             Else
                 Dim NewResultantIx As Integer = -1
-                Dim ResultID As String = ""
+                Dim UsePolygon As String = ""
                 Dim UseMapPolySubD As String = ""
                 Dim UseSubPoly As String = ""
-                Dim UseSPATResultID As String = ""
+                Dim UseUniqueID As String = ""
                 Dim UseResultID As String = ""
                 If mapsheetColNo <> -1 Then UseMapPolySubD = fileTitlesRow(mapsheetColNo)
-                If polyColNo <> -1 Then ResultID = fileTitlesRow(polyColNo)
+                If polyColNo <> -1 Then UsePolygon = fileTitlesRow(polyColNo)
                 If subPolyColNo <> -1 Then UseSubPoly = fileTitlesRow(subPolyColNo)
-                If COLResultantIDSPAT <> -1 Then UseSPATResultID = fileTitlesRow(COLResultantIDSPAT)
+                If uniqueIDColNo <> -1 Then UseUniqueID = fileTitlesRow(uniqueIDColNo)
                 If COLresultantID <> -1 Then UseResultID = fileTitlesRow(COLresultantID)
 
                 Dim SECTIONclassifiers(SECTIONclassifierscolnum.GetUpperBound(0)) As String
@@ -264,17 +264,17 @@ Partial Module modFile
                 ' name comes back unchanged. The test is case-sensitive.
                 If UseMapPolySubD.StartsWith("MAP") Then UseMapPolySubD = UseMapPolySubD.Substring(3).Trim
                 Select Case cProject.UsingUniqueID
-                    Case eUnique.ResultantID : NewResultantIx = SetResultID(UseMapPolySubD, ResultID, UseSubPoly, UseSPATResultID, UseResultID, False, False)
-                    Case eUnique.MapPolySub : NewResultantIx = SetResultID(UseMapPolySubD, ResultID, UseSubPoly, UseSPATResultID, "", False, False)
+                    Case eUnique.ResultantID : NewResultantIx = SetResultID(UseMapPolySubD, UsePolygon, UseSubPoly, UseUniqueID, UseResultID, False, False)
+                    Case eUnique.MapPolySub : NewResultantIx = SetResultID(UseMapPolySubD, UsePolygon, UseSubPoly, UseUniqueID, "", False, False)
                     Case eUnique.RowID
                         Dim UseRowID As String = ""
                         ' Without a RowID column, the row's position is the resultant index.
                         ' Indexes out of range give -1, and the row is then dropped.
-                        If colRowID = -1 Then
+                        If rowIDColNo = -1 Then
                             NewResultantIx = NewImportRowCount
                             If NewResultantIx < 0 Or NewResultantIx > cResultant.GetUpperBound(0) Then NewResultantIx = -1
                         Else
-                            UseRowID = fileTitlesRow(colRowID)
+                            UseRowID = fileTitlesRow(rowIDColNo)
                             If gIsNumeric(UseRowID) Then
                                 ' Numeric text is rounded to the nearest index, e.g. "4.0" gives
                                 ' 4. Non-numeric text leaves -1.
@@ -283,7 +283,7 @@ Partial Module modFile
                             End If
                         End If
                         If NewResultantIx <> -1 Then UpdatePoly += 1
-                    Case eUnique.UniqueID : NewResultantIx = SetResultID(fileTitlesRow(COLnum), UseSPATResultID)
+                    Case eUnique.UniqueID : NewResultantIx = SetResultID(fileTitlesRow(nameColNo), UseUniqueID)
                 End Select
                 If NewResultantIx >= 0 Then
                     ' Makes sure the existing forest and reforest slot 0 both exist before

@@ -61,7 +61,7 @@ Partial Module modFile
                     ' Classifier columns are numbered 2000 plus the classifier's index, the same
                     ' numbering BuildCSVcolumnList uses, so the order of cClassifiers must not
                     ' change after loading.
-                    AddAllColumn(CType(2000 + nClassifier, eColumn), enumAllColumnGroups.Classifiers, True, .Name)
+                    AddAllColumn(CType(eColumn.SECTIONclassifiers + nClassifier, eColumn), enumAllColumnGroups.Classifiers, True, .Name)
                     ' The column just added is taken from position amtAllCols.
                     .AllColumn = cAllColumns(amtAllCols)
                 End If
@@ -250,7 +250,7 @@ Partial Module modFile
         For i As Integer = 0 To cClassifiers.GetUpperBound(0)
             ' Uses the same 2000-plus-index numbering as LoadClassifier, one column per classifier
             ' in array order.
-            col += 1 : CSVeCol(col) = CType((2000 + i), eColumn)
+            col += 1 : CSVeCol(col) = CType((eColumn.SECTIONclassifiers + i), eColumn)
         Next i
         For c As eColumn = eColumn.SECTIONforest To eColumn.SECTIONforestEND Step 1
             col += 1 : CSVeCol(col) = c

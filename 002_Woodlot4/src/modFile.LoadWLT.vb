@@ -20,7 +20,7 @@ Retry:
         cProject.SavedFilename = filename
         cProject.Path = path
         Dim tmpForest As clsForest = Nothing ' used for forests in retired stands 
-        Dim tmpVRI As clsStandShape = Nothing ' used for VRI area standshape assignment
+        Dim curShape As clsStandShape = Nothing ' used for VRI area standshape assignment
         Dim wSect As eWLTsect = eWLTsect.none ' default to no section
         Dim isActive As Boolean = True ' is the object an active stand (true) or a netted area (false)
         Dim lineIdx As Integer = -1
@@ -32,7 +32,7 @@ Retry:
         ' Reset so the end of the load can tell whether anything set a scale. If not, it zooms to
         ' all.
         Display.Scl = 0
-        Dim loadIdx As clsMsg = AddMsg("Loading " & filename, eMsgTyp.PendingTask, True)
+        Dim loadMsg As clsMsg = AddMsg("Loading " & filename, eMsgTyp.PendingTask, True)
         Do While lineIdx < lines.GetUpperBound(0)
             lineIdx += 1
             frmWoodlot.proPercent1.Value = lineIdx
@@ -139,29 +139,29 @@ Retry:
                             LoadForest(items, tmpForest)
                         Case "*VRI"
                             cStand(cStand.GetUpperBound(0)).cVRI = New clsVRI
-                            LoadVRI(items, cStand(cStand.GetUpperBound(0)).cVRI, tmpVRI)
+                            LoadVRI(items, cStand(cStand.GetUpperBound(0)).cVRI, curShape)
                         Case "*Comment"
                             LoadComment(line, cResultant(cResultant.GetUpperBound(0)))
                         Case "*Shape"
-                            tmpVRI = New clsStandShape
+                            curShape = New clsStandShape
                             If isActive Then
-                                cStand(cStand.GetUpperBound(0)).cShape = tmpVRI
+                                cStand(cStand.GetUpperBound(0)).cShape = curShape
                             Else
-                                cResultant(cResultant.GetUpperBound(0)).cShape = tmpVRI
+                                cResultant(cResultant.GetUpperBound(0)).cShape = curShape
                             End If
-                            LoadShape(items, tmpVRI)
+                            LoadShape(items, curShape)
                             ' clear poly and add the new one
-                            tmpVRI.MinMax.Clear()
+                            curShape.MinMax.Clear()
                             ' Segment lines are consumed here by peeking at the next raw,
                             ' untrimmed line. The main loop never sees them. A segment line with
                             ' leading whitespace ends the shape.
                             Do While lineIdx < lines.GetUpperBound(0) AndAlso lines(lineIdx + 1).StartsWith("*Segment=")
                                 lineIdx += 1
-                                LoadSeg(lines(lineIdx).Substring(10), tmpVRI) ' trim off the *Segment=... part
+                                LoadSeg(lines(lineIdx).Substring(10), curShape) ' trim off the *Segment=... part
                             Loop
                             ' A zero centroid means none was stored, so it is computed from the
                             ' loaded segments.
-                            If tmpVRI.tmpCentroidX = 0 Then CalculateCentroid(tmpVRI)
+                            If curShape.tmpCentroidX = 0 Then CalculateCentroid(curShape)
                         Case "*YieldGroup"
                             LoadYieldGroup(lines, lineIdx, items)
                         Case "*ColFilter"
@@ -452,12 +452,12 @@ Retry:
                             ' again.
                             NewProject()
                             CanadianDates = True
-                            AddMsgFailed(loadIdx, "", True)
+                            AddMsgFailed(loadMsg, "", True)
                             GoTo Retry
                         Case Windows.Forms.DialogResult.No
                             TriedCanadian = True
                         Case Windows.Forms.DialogResult.Cancel
-                            AddMsgFailed(loadIdx, "", True)
+                            AddMsgFailed(loadMsg, "", True)
                             NewProject()
 
                             frmWoodlot.proPercent1.Visible = False
@@ -468,17 +468,17 @@ Retry:
             End If
         Loop
 
-        AddMsgComplete(loadIdx, "", True)
+        AddMsgComplete(loadMsg, "", True)
         frmWoodlot.proPercent1.Value = 0
         frmWoodlot.proPercent1.Maximum = Math.Max(0, cResultant.GetUpperBound(0))
         frmWoodlot.proPercent1.Minimum = 0
-        loadIdx = AddMsg("Calculating Area", eMsgTyp.PendingTask, True)
+        loadMsg = AddMsg("Calculating Area", eMsgTyp.PendingTask, True)
         ' Net areas are computed only after all resultants and shapes are loaded.
         For i As Integer = 0 To cResultant.GetUpperBound(0)
             frmWoodlot.proPercent1.Value = i
             CalcNetArea(i)
         Next
-        AddMsgComplete(loadIdx, "", True)
+        AddMsgComplete(loadMsg, "", True)
         frmWoodlot.proPercent1.Visible = False
 
         ' set the reference age

@@ -217,10 +217,10 @@ Partial Module modFile
                 Next
                 l += 1
               ElseIf StartOf = "*YieldData" Then
-                Dim PolyArea As Integer = Convert.ToInt32(lns(l).Split(ControlChars.Tab)(1))
+                Dim lastRow As Integer = Convert.ToInt32(lns(l).Split(ControlChars.Tab)(1))
                 Dim fix As Integer = 0
-                ' PolyArea is the upper bound, so PolyArea + 1 data rows follow.
-                ReDim .cSpecData(PolyArea)
+                ' lastRow is the upper bound, so lastRow + 1 data rows follow.
+                ReDim .cSpecData(lastRow)
                 For J As Integer = 0 To .cSpecData.GetUpperBound(0)
                   l += 1
                   frmWoodlot.proPercent1.Value = l

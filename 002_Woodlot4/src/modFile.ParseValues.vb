@@ -52,10 +52,10 @@ Partial Module modFile
                             Changed(oldvalue, 5)
                     End Select
                     .YieldType = CType(oldvalue, eYieldType)
-                ' There are six species slots per stand, and column 102 maps to slot 0; the other
+                ' There are six species slots per stand, and column SpCd1 maps to slot 0; the other
                 ' per-species groups use the same offset scheme.
-                Case 102 To 107 'Species Appearance
-                    Dim cnt As Integer = ColumnID - 102
+                Case eColumn.SpCd1 To eColumn.SpCd6 'Species Appearance
+                    Dim cnt As Integer = ColumnID - eColumn.SpCd1
                     ' Blank or "0" cells beyond the existing species entries exit before
                     ' CheckSpecies is reached.
                     If (value = "" Or value = "0") And cnt > .Species.GetUpperBound(0) Then Exit Sub
@@ -64,20 +64,20 @@ Partial Module modFile
                     If .Species(cnt).SpecVRI IsNot Nothing Then oldcode = .Species(cnt).SpecVRI.Code
                     Changed(oldcode, value)
                     .Species(cnt).SetSpeciesByCode(oldcode)
-                Case 108 To 113 'Percent Stocking
-                    Dim cnt As Integer = ColumnID - 108
+                Case eColumn.SpPt1 To eColumn.SpPt6 'Percent Stocking
+                    Dim cnt As Integer = ColumnID - eColumn.SpPt1
                     If (value = "" Or value = "0") And cnt > .Species.GetUpperBound(0) Then Exit Sub
                     CheckSpecies(cnt, cForest)
                     ' HasDefault is False, so the percent is clamped to 0 to 100 rather than
                     ' defaulted.
                     Changed(.Species(cnt).Percent, gInt(value, False, 1, 0, 100))
-                Case 114 To 119 'All Inclusive
-                    Dim cnt As Integer = ColumnID - 114
+                Case eColumn.SpIn1 To eColumn.SpIn6 'All Inclusive
+                    Dim cnt As Integer = ColumnID - eColumn.SpIn1
                     If cnt > .Species.GetUpperBound(0) Then Exit Sub
                     CheckSpecies(cnt, cForest)
                     Changed(.Species(cnt).Included, gBool(value))
-                Case 121 To 126 'Genetic Worth
-                    Dim cnt As Integer = ColumnID - 121
+                Case eColumn.SpWG1 To eColumn.SpWG6 'Genetic Worth
+                    Dim cnt As Integer = ColumnID - eColumn.SpWG1
                     If cnt > .Species.GetUpperBound(0) Then Exit Sub
                     CheckSpecies(cnt, cForest)
                     ' Blank or out-of-range genetic worth becomes -1, and DWB text becomes -2.
@@ -592,9 +592,9 @@ Partial Module modFile
             ' Cases are tested top-down, so each ">=" band only reaches up to the next one. 1400s
             ' are constant species, 1500s species totals, 1600/1700 live and 1800/1900 dead; 1000
             ' to 1399 are variables indexed from 1000.
-            Case Is >= 2000 'Classifiers
+            Case Is >= eColumn.SECTIONclassifiers 'Classifiers
                 If desc Then
-                    Dim i As Integer = ColumnID - 2000
+                    Dim i As Integer = ColumnID - eColumn.SECTIONclassifiers
                     ' A classifier ID past the loaded list gives an empty description.
                     If i <= cClassifiers.GetUpperBound(0) Then
                         Return cClassifiers(i).Name
@@ -604,124 +604,124 @@ Partial Module modFile
                 Else
                     Return ColNameClassifier(ColumnID)
                 End If
-            Case Is >= 1900 'SpeciesTally Dead
+            Case Is >= eColumn.SECTIONvriIntAppDead 'SpeciesTally Dead
                 If desc Then
-                    Return cSpeciesIntApp(ColumnID - 1900).desc & " DEAD (m³/ha)"
+                    Return cSpeciesIntApp(ColumnID - eColumn.SECTIONvriIntAppDead).desc & " DEAD (m³/ha)"
                 Else
-                    Return cSpeciesIntApp(ColumnID - 1900).code & " DEAD (m³/ha)"
+                    Return cSpeciesIntApp(ColumnID - eColumn.SECTIONvriIntAppDead).code & " DEAD (m³/ha)"
                 End If
-            Case Is >= 1800
+            Case Is >= eColumn.SECTIONvriCstAppDead
                 If desc Then
-                    Return cSpeciesCstApp(ColumnID - 1800).desc & " DEAD (m³/ha)"
+                    Return cSpeciesCstApp(ColumnID - eColumn.SECTIONvriCstAppDead).desc & " DEAD (m³/ha)"
                 Else
-                    Return cSpeciesCstApp(ColumnID - 1800).code & " DEAD (m³/ha)"
+                    Return cSpeciesCstApp(ColumnID - eColumn.SECTIONvriCstAppDead).code & " DEAD (m³/ha)"
                 End If
-            Case Is >= 1700 'SpeciesTally Live
+            Case Is >= eColumn.SECTIONvriIntAppLive 'SpeciesTally Live
                 If desc Then
-                    Return cSpeciesIntApp(ColumnID - 1700).desc & " LIVE (m³/ha)"
+                    Return cSpeciesIntApp(ColumnID - eColumn.SECTIONvriIntAppLive).desc & " LIVE (m³/ha)"
                 Else
-                    Return cSpeciesIntApp(ColumnID - 1700).code & " LIVE (m³/ha)"
+                    Return cSpeciesIntApp(ColumnID - eColumn.SECTIONvriIntAppLive).code & " LIVE (m³/ha)"
                 End If
-            Case Is >= 1600
+            Case Is >= eColumn.SECTIONvriCstAppLive
                 If desc Then
-                    Return cSpeciesCstApp(ColumnID - 1600).desc & " LIVE (m³/ha)"
+                    Return cSpeciesCstApp(ColumnID - eColumn.SECTIONvriCstAppLive).desc & " LIVE (m³/ha)"
                 Else
-                    Return cSpeciesCstApp(ColumnID - 1600).code & " LIVE (m³/ha)"
+                    Return cSpeciesCstApp(ColumnID - eColumn.SECTIONvriCstAppLive).code & " LIVE (m³/ha)"
                 End If
-            Case Is >= 1500 'SpeciesTally 
+            Case Is >= eColumn.SECTIONvriIntApp 'SpeciesTally 
                 If desc Then
-                    Return cSpeciesIntApp(ColumnID - 1500).desc & " (m³/ha)"
+                    Return cSpeciesIntApp(ColumnID - eColumn.SECTIONvriIntApp).desc & " (m³/ha)"
                 Else
-                    Return cSpeciesIntApp(ColumnID - 1500).code & " (m³/ha)"
+                    Return cSpeciesIntApp(ColumnID - eColumn.SECTIONvriIntApp).code & " (m³/ha)"
                 End If
-            Case Is >= 1400
+            Case Is >= eColumn.SECTIONvriCstApp
                 If desc Then
-                    Return cSpeciesCstApp(ColumnID - 1400).desc & " (m³/ha)"
+                    Return cSpeciesCstApp(ColumnID - eColumn.SECTIONvriCstApp).desc & " (m³/ha)"
                 Else
-                    Return cSpeciesCstApp(ColumnID - 1400).code & " (m³/ha)"
+                    Return cSpeciesCstApp(ColumnID - eColumn.SECTIONvriCstApp).code & " (m³/ha)"
                 End If
-            Case Is >= 1000 'Variables
+            Case Is >= eColumn.SECTIONvri 'Variables
                 ' Only an empty array triggers the load, and LoadVRIdetails always resizes it, so
                 ' the file is read at most once unless sVRIVar itself is empty.
                 If cVRIVar.GetUpperBound(0) = -1 Then LoadVRIdetails()
                 'some are missing, ie, vri
-                If cVRIVar.GetUpperBound(0) > -1 AndAlso cVRIVar(ColumnID - 1000) IsNot Nothing Then
+                If cVRIVar.GetUpperBound(0) > -1 AndAlso cVRIVar(ColumnID - eColumn.SECTIONvri) IsNot Nothing Then
                     If desc Then
-                        Return cVRIVar(ColumnID - 1000).ForestryTerm
+                        Return cVRIVar(ColumnID - eColumn.SECTIONvri).ForestryTerm
                     Else
-                        Return cVRIVar(ColumnID - 1000).AttributeName
+                        Return cVRIVar(ColumnID - eColumn.SECTIONvri).AttributeName
                     End If
                 Else
-                    Return sVRIVar(ColumnID - 1000)
+                    Return sVRIVar(ColumnID - eColumn.SECTIONvri)
                 End If
 
 
-            Case 290 To 295 'Stand Output Totals (ending with 5 not 4)
+            Case eColumn.SECTIONsilviculture2 To eColumn.SECTIONsilvicultureEND2 'Stand Output Totals (ending with 5 not 4)
                 Return ""
-            Case 270 To 288
+            Case eColumn.SECTIONresults2 To eColumn.SECTIONresultsEND2
                 If desc Then
-                    Return ColResultsDesc(ColumnID - 270) & " - Rotation #2"
+                    Return ColResultsDesc(ColumnID - eColumn.SECTIONresults2) & " - Rotation #2"
                 Else
-                    Return ColResults(ColumnID - 270) & "2"
+                    Return ColResults(ColumnID - eColumn.SECTIONresults2) & "2"
                 End If
-            Case 260 To 265 'Stand Rotation #2
+            Case eColumn.SECTIONstandrotation2 To eColumn.SECTIONstandrotationEnd2 'Stand Rotation #2
                 If desc Then
-                    Return ColNameStandRotationDesc(ColumnID - 260) & " - Rotation #2"
+                    Return ColNameStandRotationDesc(ColumnID - eColumn.SECTIONstandrotation2) & " - Rotation #2"
                 Else
                     ' Cutting to 9 characters keeps the short name at 10 characters once the "2"
                     ' suffix is added.
-                    If ColNameStandRotation(ColumnID - 260).Length > 9 Then
-                        Return ColNameStandRotation(ColumnID - 260).Substring(0, 9) & "2"
+                    If ColNameStandRotation(ColumnID - eColumn.SECTIONstandrotation2).Length > 9 Then
+                        Return ColNameStandRotation(ColumnID - eColumn.SECTIONstandrotation2).Substring(0, 9) & "2"
                     Else
-                        Return ColNameStandRotation(ColumnID - 260) & "2"
+                        Return ColNameStandRotation(ColumnID - eColumn.SECTIONstandrotation2) & "2"
                     End If
                 End If
             ' Rotation #2 columns reuse the first-rotation name arrays at an offset of 100, so 205
             ' uses ColNameForest(5).
-            Case 200 To 256 'Forest #2 (all but ReForestation: 260=190)
+            Case eColumn.SECTIONforest2 To eColumn.SECTIONforestEND2 'Forest #2 (all but ReForestation: 260=190)
                 If desc Then
-                    Return ColNameForestDesc(ColumnID - 200) & " - Rotation #2"
+                    Return ColNameForestDesc(ColumnID - eColumn.SECTIONforest2) & " - Rotation #2"
                 Else
-                    Return ColNameForest(ColumnID - 200) & "2"
+                    Return ColNameForest(ColumnID - eColumn.SECTIONforest2) & "2"
                 End If
-            Case 190 To 195 'ReForestation
+            Case eColumn.SECTIONsilviculture To eColumn.SECTIONsilvicultureEND 'ReForestation
                 If desc Then
-                    Return ColNameReForestDesc(ColumnID - 190)
+                    Return ColNameReForestDesc(ColumnID - eColumn.SECTIONsilviculture)
                 Else
-                    Return ColNameReForest(ColumnID - 190)
+                    Return ColNameReForest(ColumnID - eColumn.SECTIONsilviculture)
                 End If
-            Case 170 To 188 'Results 
+            Case eColumn.SECTIONresults To eColumn.SECTIONresultsEND 'Results 
                 If desc Then
-                    Return ColResultsDesc(ColumnID - 170)
+                    Return ColResultsDesc(ColumnID - eColumn.SECTIONresults)
                 Else
-                    Return ColResults(ColumnID - 170)
+                    Return ColResults(ColumnID - eColumn.SECTIONresults)
                 End If
-            Case 160 To 165 'Stand Rotation
+            Case eColumn.SECTIONstandrotation To eColumn.SECTIONstandrotationEnd 'Stand Rotation
                 If desc Then
-                    Return ColNameStandRotationDesc(ColumnID - 160)
+                    Return ColNameStandRotationDesc(ColumnID - eColumn.SECTIONstandrotation)
                 Else
-                    Return ColNameStandRotation(ColumnID - 160)
+                    Return ColNameStandRotation(ColumnID - eColumn.SECTIONstandrotation)
                 End If
-            Case 100 To 156 'Forest
+            Case eColumn.SECTIONforest To eColumn.SECTIONforestEND 'Forest
                 If desc Then
-                    Return ColNameForestDesc(ColumnID - 100)
+                    Return ColNameForestDesc(ColumnID - eColumn.SECTIONforest)
                 Else
-                    Return ColNameForest(ColumnID - 100)
+                    Return ColNameForest(ColumnID - eColumn.SECTIONforest)
                 End If
             ' Icon is reached only if its value lies outside every range tested above.
             Case eColumn.Icon 'Special Icon Column
                 Return "Icon"
-            Case 50 To 54 'Non Yields
+            Case eColumn.SECTIONresultantoutput To eColumn.SECTIONresultantoutputEND 'Non Yields
                 If desc Then
-                    Return ColNameStandOutputDesc(ColumnID - 50)
+                    Return ColNameStandOutputDesc(ColumnID - eColumn.SECTIONresultantoutput)
                 Else
-                    Return ColNameStandOutput(ColumnID - 50)
+                    Return ColNameStandOutput(ColumnID - eColumn.SECTIONresultantoutput)
                 End If
-            Case 1 To 23 'TotalResultant
+            Case eColumn.SECTIONresultant To eColumn.SECTIONresultantEND 'TotalResultant
                 If desc Then
-                    Return ColNameResultantDesc(ColumnID - 1)
+                    Return ColNameResultantDesc(ColumnID - eColumn.SECTIONresultant)
                 Else
-                    Return ColNameResultant(ColumnID - 1)
+                    Return ColNameResultant(ColumnID - eColumn.SECTIONresultant)
                 End If
             Case Else
                 AddMsg("GetColumnName: " & CInt(ColumnID).ToString("0"), eMsgTyp.err, True)

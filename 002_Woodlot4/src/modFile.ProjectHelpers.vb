@@ -217,7 +217,7 @@ Partial Module modFile
     End Function
 
     Friend Sub Simplify()
-        Dim lArea As Integer
+        Dim nOverridden As Integer
         Dim i As Integer
         Dim j As Integer
         Dim k As Integer
@@ -225,16 +225,16 @@ Partial Module modFile
         Dim m As Integer
         Dim bShowMessage As Boolean
         Dim msg As clsMsg
-        Dim bFoundFile As Boolean
+        Dim bMerged As Boolean
 
-        lArea = 0
+        nOverridden = 0
         For i = 0 To cResultant.GetUpperBound(0)
-            If cResultant(i).GrossArea <> -1 Then lArea += 1
+            If cResultant(i).GrossArea <> -1 Then nOverridden += 1
         Next
         bShowMessage = False
         ' GrossArea of -1 means the area is not overridden. Any override blocks the whole function
         ' before anything is changed.
-        If lArea > 0 Then
+        If nOverridden > 0 Then
             AddMsg("The simplify function, can not be used as some polygons have overriden areas.", eMsgTyp.info)
             Exit Sub
 
@@ -253,7 +253,7 @@ Partial Module modFile
             End If
 
             If cResultant(i).Deleted = eDelete.active Then
-                bFoundFile = False
+                bMerged = False
 
 
 
@@ -296,7 +296,7 @@ Partial Module modFile
                                 End If
                             Next
                             If bMatch Then
-                                bFoundFile = True
+                                bMerged = True
                                 ' The user is asked only at the first mergeable pair. After Yes,
                                 ' bShowMessage turns on the progress bar and suppresses the
                                 ' closing info message.
@@ -382,7 +382,7 @@ Partial Module modFile
 
                 ' A merged resultant gets a fresh id, for example LastUniqueID 41 becomes "42",
                 ' and its net area is recalculated from the combined shape.
-                If bFoundFile Then
+                If bMerged Then
                     cProject.LastUniqueID += 1
                     cResultant(i).UniqueID = cProject.LastUniqueID.ToString("0")
                     CalcNetArea(i)

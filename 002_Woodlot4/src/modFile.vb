@@ -550,7 +550,7 @@ Partial Module modFile
 
         ' Classifier columns are numbered from 2000. For example, column 2003 maps to
         ' cClassifiers(3). Only the upper end is checked, so ColumnID must not be below 2000.
-        Dim idxClassifier As Integer = ColumnID - 2000
+        Dim idxClassifier As Integer = ColumnID - eColumn.SECTIONclassifiers
 
         If idxClassifier > cClassifiers.GetUpperBound(0) Then
             ' A column past the last classifier shows "n/a" rather than raising an error.
@@ -564,7 +564,7 @@ Partial Module modFile
     Friend Sub PutColumnClassifier(ByVal ResultantID As Integer, ByVal ColumnID As eColumn,
                                    ByVal value As String, ByVal changes As Boolean)
 
-        Dim idxClassifier As Integer = ColumnID - 2000
+        Dim idxClassifier As Integer = ColumnID - eColumn.SECTIONclassifiers
         ' An out-of-range column is reported and no value is stored.
         If idxClassifier > cClassifiers.GetUpperBound(0) Then
             AddMsg("Classifier doesn't exist:" & idxClassifier.ToString, eMsgTyp.err, True)
@@ -577,7 +577,7 @@ Partial Module modFile
 
     Friend Function ColNameClassifier(ByVal ColumnID As eColumn) As String
 
-        Dim idxClassifier As Integer = ColumnID - 2000
+        Dim idxClassifier As Integer = ColumnID - eColumn.SECTIONclassifiers
 
         ' When no classifier exists at this index, the name is just the prefix "c_".
         ColNameClassifier = ClassPrefix1

@@ -1297,7 +1297,7 @@ Friend Module modShape
             ReDim Preserve cClassifiers(GroupID)
             cClassifiers(GroupID).Name = GroupName
         End If
-        Return CType(2000 + GroupID, eColumn)
+        Return CType(eColumn.SECTIONclassifiers + GroupID, eColumn)
     End Function
     Friend Function FieldsToColumns() As Boolean
         Dim ColumnFound As Boolean = False
@@ -1418,7 +1418,7 @@ Friend Module modShape
                         End If
 
                         .eSection = enumSection.classifiers
-                        .eColType = CType(2000 + C_Idx, eColumn)
+                        .eColType = CType(eColumn.SECTIONclassifiers + C_Idx, eColumn)
                     End If
                 End If
             End With
@@ -1432,15 +1432,15 @@ Friend Module modShape
                 Select Case cFields(I1).eFieldType
                     Case eType.eString
                         ' eColType minus 2000 gives the classifier index.
-                        cClassifiers(CInt(cFields(I1).eColType) - 2000).SetClassifier(GetFieldString(I1, shpID), resID, True)
+                        cClassifiers(cFields(I1).eColType - eColumn.SECTIONclassifiers).SetClassifier(GetFieldString(I1, shpID), resID, True)
 
                     Case eType.eDouble
-                        cClassifiers(CInt(cFields(I1).eColType) - 2000).SetClassifier(GetFieldDouble(I1, shpID).ToString, resID, True)
+                        cClassifiers(cFields(I1).eColType - eColumn.SECTIONclassifiers).SetClassifier(GetFieldDouble(I1, shpID).ToString, resID, True)
 
                     Case eType.eDateTime
                         ' Without a format provider, "/" becomes the current culture's date
                         ' separator. dbfToWoodlot passes the invariant one instead.
-                        cClassifiers(CInt(cFields(I1).eColType) - 2000).SetClassifier(GetFieldDate(I1, shpID).ToString("d/M/yyyy"), resID, True)
+                        cClassifiers(cFields(I1).eColType - eColumn.SECTIONclassifiers).SetClassifier(GetFieldDate(I1, shpID).ToString("d/M/yyyy"), resID, True)
 
                 End Select
 

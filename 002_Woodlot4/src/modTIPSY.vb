@@ -169,7 +169,7 @@ Module modTIPSY
             Next
 
             pos = 0
-            If cProject.CoastInterior = 0 Then
+            If cProject.CoastInterior = eCstInt.Coast Then
                 PutInCharArray(chr, pos, 1, "C")
             Else
                 PutInCharArray(chr, pos, 1, "I")

@@ -186,17 +186,17 @@ Module modVDYP
         sb.AppendLine(CreateVDYPheader)
         For i As Integer = 0 To cYldGrp.GetUpperBound(0)
             Dim cy As clsYldGrp = cYldGrp(i)
-            Dim StandID As Integer = -1
+            Dim ForestID As Integer = -1
             ' The stand is found by reference equality with its yield group. A group that no stand
             ' points to gets no rows.
             For g As Integer = 0 To cGlobalForest.GetUpperBound(0)
-                If cGlobalForest(g).cYldGrp Is cYldGrp(i) Then StandID = g : Exit For
+                If cGlobalForest(g).cYldGrp Is cYldGrp(i) Then ForestID = g : Exit For
             Next
-            If StandID <> -1 Then
-                Dim UCode As String = cGlobalForest(StandID).UtilizCode
+            If ForestID <> -1 Then
+                Dim UCode As String = cGlobalForest(ForestID).UtilizCode
                 ' An empty utilization code, or one containing "[", falls back to the project
                 ' default. Each stand is written only into the file for its effective code.
-                If cGlobalForest(StandID).UtilizCode = "" Or cGlobalForest(StandID).UtilizCode.Contains("[") Then UCode = cProject.DefaultUtilizationFile.Code
+                If cGlobalForest(ForestID).UtilizCode = "" Or cGlobalForest(ForestID).UtilizCode.Contains("[") Then UCode = cProject.DefaultUtilizationFile.Code
                 If UCode = UtilCode Then
                     For yID As Integer = 0 To cy.cYield.GetUpperBound(0)
                         ' VDYPid packs the yield group index into 4 digits and the yield index
@@ -210,7 +210,7 @@ Module modVDYP
                         ' cleared, so ReadVDYPerr appends to fresh values. Errors must be an empty
                         ' array rather than Nothing, because ReadVDYPerr calls GetUpperBound on
                         ' it.
-                        If cy.YieldType = 0 AndAlso cy.cYield(yID).eStatus < modTIPSY.eStatus.exporting Then
+                        If cy.YieldType = eYieldType.VDYP AndAlso cy.cYield(yID).eStatus < modTIPSY.eStatus.exporting Then
                             cy.cYield(yID).eStatus = modTIPSY.eStatus.waiting
                             cntRows += 1
                             cy.cYield(yID).Errors = {}
@@ -237,9 +237,9 @@ Module modVDYP
                             ' This call comes before {SIHT} is filled, which reads this stand's
                             ' calcHeight. calcHeight is divided by 10 and written with one
                             ' decimal, e.g. 185 becomes "18.5".
-                            CalcSindexHeight(cGlobalForest(StandID), si, siAge)
+                            CalcSindexHeight(cGlobalForest(ForestID), si, siAge)
                             lineRow = lineRow.Replace("{SIAGE}", siAge.ToString("0"))
-                            lineRow = lineRow.Replace("{SIHT}", (cGlobalForest(StandID).calcHeight / 10).ToString("0.0"))
+                            lineRow = lineRow.Replace("{SIHT}", (cGlobalForest(ForestID).calcHeight / 10).ToString("0.0"))
 
                             sb.AppendLine(lineRow)
                         End If

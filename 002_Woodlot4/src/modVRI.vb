@@ -66,9 +66,9 @@ Module modVRI
         Next
 
         For I As Integer = 0 To 5
-            ' The six species columns are taken as the consecutive eColumn values 102 to 107, one
+            ' The six species columns are taken as the consecutive eColumn values SpCd1 to SpCd6, one
             ' per species slot. All six share the same code and name arrays.
-            cLists(10 + I) = New clsLists(CType(102 + I, eColumn), specCd, specDesc, False)
+            cLists(10 + I) = New clsLists(CType(eColumn.SpCd1 + I, eColumn), specCd, specDesc, False)
             cLists(10 + I).ShowCode = True
         Next
 
