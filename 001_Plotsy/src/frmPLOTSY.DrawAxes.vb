@@ -379,10 +379,8 @@ Partial Public Class frmPLOTSY
         If curDataSource(0).curGraphTemplateID = -1 Then Return
 
         Dim curGraph As clsGraph = Graph(curDataSource(0).curGraphTemplateID)
-        Dim curpen As New Pen(Color.Beige)
 
         Dim brbar As New SolidBrush(Color.Beige)
-        Dim brBarShadow As New SolidBrush(Color.Beige)
         Dim penBarOutline As New Pen(Color.Black)
         Dim rct As RectangleF
         PosToRectF(CL.drw, rct)
@@ -390,9 +388,6 @@ Partial Public Class frmPLOTSY
         ' Bars are clipped to the drawing area, and the clip is cleared at the end.
         gr.Clip = reg
 
-        Dim sfBar As New StringFormat
-        sfBar.Alignment = StringAlignment.Center
-        sfBar.LineAlignment = StringAlignment.Center
 
         Dim clustSID() As Integer = {}, barSID() As Integer = {}
         For i = 0 To curGraph.SerThm.GetUpperBound(0)
@@ -553,14 +548,11 @@ Partial Public Class frmPLOTSY
         Next
 
 
-        sfBar.Dispose()
         gr.ResetClip()
         reg.Dispose()
 
-        curpen.Dispose()
         penBarOutline.Dispose()
         brbar.Dispose()
-        brBarShadow.Dispose()
 
         curGraph = Nothing
     End Sub

@@ -20,7 +20,6 @@ Partial Public Class frmPLOTSY
         'Declare the X and Y value holder variables
         Dim CurX, CurY As Double
         Dim calcBarWidth As Single
-        Dim SerStr As StringFormat
         Dim BarSeriesCount As Integer
         Dim ptc As Pen
         Dim cr As Region
@@ -35,9 +34,6 @@ Partial Public Class frmPLOTSY
         gr.Clip = cr
 
         'create the font format and pen
-        SerStr = New StringFormat
-        SerStr.Alignment = StringAlignment.Center
-        SerStr.LineAlignment = StringAlignment.Center
 
         'Calculate Number of Bar Series in all olay-ed graphs
         BarSeriesCount = 0
@@ -306,7 +302,6 @@ Partial Public Class frmPLOTSY
         Next 'gotodatasource
 
         'Draw and cleanup
-        SerStr.Dispose()
         gr.ResetClip()
         cr.Dispose()
 

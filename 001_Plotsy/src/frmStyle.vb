@@ -30,7 +30,6 @@ Public Class frmStyle
             ' ReDim Preserve makes a new array one slot longer. An empty array with upper bound -1
             ' grows to a single slot at index 0.
             ReDim Preserve Colours(Colours.GetUpperBound(0) + 1)
-            Dim rand As New Random()
             With Colours(Colours.GetUpperBound(0))
                 .name = name
                 .InputCode = ""

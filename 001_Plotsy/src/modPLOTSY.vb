@@ -734,7 +734,6 @@ Module modPLOTSY
         curDataSource.LastWriteTime = System.IO.File.GetLastWriteTime(curDataSource.Path & curDataSource.Filename)
         curDataSource.Updated = True
 
-        Dim hasdatr1hdr As Integer
 
         Dim i As Integer
         Dim s As String
@@ -747,7 +746,6 @@ Module modPLOTSY
         Dim n As Integer
         Dim curval As Integer
         Dim runinfotokens() As String
-        hasdatr1hdr = curDataSource.Filename.IndexOf("-"c)
         With curDataSource
             For i = 0 To fileLines.GetUpperBound(0)
                 s = fileLines(i).Trim

@@ -440,7 +440,7 @@ Module modSIndex
         cGICurves = {New clsGICurve(Nothing, Nothing)}
 
         ' The library version is an integer scaled by 100, so 512 becomes "5.12".
-        VersionSINDEX = (Convert.ToDouble(Sindex_VersionNumber()) / 100).ToString("0.00")
+        VersionSINDEX = (Sindex_VersionNumber() / 100).ToString("0.00")
         Dim i As Short, x As Integer
         i = Sindex_FirstSpecies()
         x = -1
@@ -562,7 +562,7 @@ Module modSIndex
         If (i < 0) Then
             calcAgeTotal = Double.NegativeInfinity
         Else
-            calcAgeTotal = CType(age, Double)
+            calcAgeTotal = age
         End If
     End Function
     Function calcAgeBreastHeight(ByVal CurveIDX As Integer, ByVal TotalAge As Double, ByVal YrsToBreastHeight As Double) As Double
@@ -572,7 +572,7 @@ Module modSIndex
         If (i < 0) Then
             calcAgeBreastHeight = Double.NegativeInfinity
         Else
-            calcAgeBreastHeight = CType(bhage, Double)
+            calcAgeBreastHeight = bhage
         End If
     End Function
 
@@ -584,7 +584,7 @@ Module modSIndex
         If (x < 0) Then
             calcY2BH = Double.NegativeInfinity
         Else
-            calcY2BH = CType(year, Double)
+            calcY2BH = year
         End If
     End Function
 
@@ -595,7 +595,7 @@ Module modSIndex
         If (i < 0) Then
             calcHeight = Double.NegativeInfinity
         Else
-            calcHeight = CType(h, Double)
+            calcHeight = h
         End If
     End Function
 
@@ -607,7 +607,7 @@ Module modSIndex
         If (i < 0) Then
             calcHeightSmooth = Double.NegativeInfinity
         Else
-            calcHeightSmooth = CType(h, Double)
+            calcHeightSmooth = h
         End If
     End Function
     Function calcConvertSite(ByVal SpeciesIDX As Integer, ByVal SiteIndex As Double, ByVal TargetSpeciesIDX As Integer) As Double
@@ -634,7 +634,7 @@ Module modSIndex
         If (i < 0) Then
             calcSite = Double.NegativeInfinity
         Else
-            calcSite = CType(si, Double)
+            calcSite = si
         End If
     End Function
 
@@ -645,7 +645,7 @@ Module modSIndex
         If (i < 0) Then
             calcAge = Double.NegativeInfinity
         Else
-            calcAge = CType(age, Double)
+            calcAge = age
         End If
     End Function
 
@@ -695,7 +695,7 @@ Module modSIndex
         End If
 
         ' Use y2bh to calculate ta at 1.3 m
-        x = Sindex_HtSIToAge(CurveIDX, CDbl(13 / 10), eAgeType.Total, q, y2bh, ta13)
+        x = Sindex_HtSIToAge(CurveIDX, 13 / 10, eAgeType.Total, q, y2bh, ta13)
         If (x <> 0) Then
             result &= ErrMsg(Math.Abs(x)) & vbTab
             err = True
