@@ -58,11 +58,10 @@ Partial Friend Module modFile
     ''' </summary>
     Friend Function GetColumnResultsRotation(ByVal ColumnID As eColumn, ByVal curStand As clsStand, ByVal curForest As clsForest, ByVal curYield As clsYield, ByVal curReForest As clsReForest, ByVal NetAreaM As Double, Optional ByVal CommaSep As Boolean = False) As String
         Dim Vol As Double
+        ' Every column needs the forest, so none is shown without one.
+        If curForest Is Nothing Then Return ""
         Select Case ColumnID
             Case eColumn.CurVolHa
-                If curForest Is Nothing Then
-                    Return ""
-                End If
                 Select Case curForest.YieldType
                     Case eYieldType.NC
                         Vol = curForest.NCVolHaX10 / 10
@@ -88,9 +87,6 @@ Partial Friend Module modFile
                 End Select
 
             Case eColumn.CurVolTot
-                If curForest Is Nothing Then
-                    Return ""
-                End If
                 Select Case curForest.YieldType
                     Case eYieldType.NC
                         Vol = curForest.NCVolHaX10 / 10 * NetAreaM
@@ -114,9 +110,6 @@ Partial Friend Module modFile
                 End Select
 
             Case eColumn.SECTIONresults
-                If curForest Is Nothing Then
-                    Return ""
-                End If
                 Select Case curForest.YieldType
                     Case eYieldType.NC
                         Vol = curForest.NCVolHaX10 / 10
@@ -144,9 +137,6 @@ Partial Friend Module modFile
                 End Select
 
             Case eColumn.HarvVolTot
-                If curForest Is Nothing Then
-                    Return ""
-                End If
                 Select Case curForest.YieldType
                     Case eYieldType.NC
                         Vol = curForest.NCVolHaX10 / 10 * NetAreaM
@@ -172,9 +162,6 @@ Partial Friend Module modFile
                 End Select
 
             Case eColumn.HarvMAI
-                If curForest Is Nothing Then
-                    Return ""
-                End If
                 Select Case curForest.YieldType
                     Case eYieldType.NC
                         Return ""
@@ -198,9 +185,6 @@ Partial Friend Module modFile
                 End Select
 
             Case eColumn.CulMAI
-                If curForest Is Nothing Then
-                    Return ""
-                End If
                 Select Case curForest.YieldType
                     Case eYieldType.NC
                         Return "0"
@@ -226,9 +210,6 @@ Partial Friend Module modFile
                 End Select
 
             Case eColumn.CurHeight
-                If curForest Is Nothing Then
-                    Return ""
-                End If
                 Select Case curForest.YieldType
                     Case eYieldType.NC
                         Return curForest.NCHeight.ToString("0.0")
