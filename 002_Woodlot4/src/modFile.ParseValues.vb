@@ -213,23 +213,16 @@ Partial Module modFile
             AddMsg("Date not recognized: '" & sDate & "'", eMsgTyp.warn, True)
             Return New Date(1900, 1, 1)
         End If
-        'Try ExactFormat (if given)
-        If cProject.sDateFormat <> "" Then
-            'Special settings can override 
+        'Try ExactFormat (if given; special settings can override), then the format given by the
+        'caller (if any)
+        For Each fmt As String In {cProject.sDateFormat, OldFmt}
+            If fmt = "" Then Continue For
             Try
-                Return Date.ParseExact(sDate, cProject.sDateFormat, CultureInfo.InvariantCulture)
-            Catch ex As Exception
-                'bad dateformat -- use custom parsing
-            End Try
-        End If
-        'Then the format given by the caller (if any)
-        If OldFmt <> "" Then
-            Try
-                Return Date.ParseExact(sDate, OldFmt, CultureInfo.InvariantCulture)
+                Return Date.ParseExact(sDate, fmt, CultureInfo.InvariantCulture)
             Catch ex As Exception
                 'not in that format -- use custom parsing
             End Try
-        End If
+        Next
 
 
         'Custom
