@@ -713,10 +713,18 @@ Module modPLOTSY
         Do
             Try
                 tries += 1
-                ' Any read failure is swallowed and the read repeated; the loop only ends once the
-                ' lines are read.
+                ' A failed read, such as of a file another program is still writing, is tried
+                ' again a moment later. After twenty tries the file is not loaded, as for a missing
+                ' AppType: its entry leaves the list and the caller gets Nothing.
                 fileLines = System.IO.File.ReadAllLines(curDataSource.Path & curDataSource.Filename)
             Catch ex As Exception
+                If tries >= 20 Then
+                    MessageBox.Show("Data source could not be read: " & ex.Message)
+                    frmPLOTSY.lstDataSource.Items.Remove(curDataSource)
+                    curDataSource = Nothing
+                    Exit Sub
+                End If
+                System.Threading.Thread.Sleep(100)
             End Try
         Loop Until fileLines IsNot Nothing
         Dim filetopic As eFileTopic = eFileTopic.None
@@ -2204,11 +2212,14 @@ Module modPLOTSY
             For j = 0 To colAmt
                 ' Lookup columns are written as their words and numeric columns as numbers. BADVAL
                 ' written as a number reloads as BADVAL, since AddValue only clamps values below
-                ' it.
+                ' it. A missing lookup value, and a column whose type is still undecided, are
+                ' written as "--", the marker AddValue reads back as missing.
                 If AppInfo(curDataSource.AppTypeID).Lookup(cols(j)).FieldType = eFieldType.numeric Then
                     txt &= curDataSource.Data(cols(j), i).ToString
-                Else
+                ElseIf AppInfo(curDataSource.AppTypeID).Lookup(cols(j)).FieldType = eFieldType.lookup AndAlso curDataSource.Data(cols(j), i) <> BADVAL Then
                     txt &= AppInfo(curDataSource.AppTypeID).Lookup(cols(j)).Words(CType(curDataSource.Data(cols(j), i), Integer))
+                Else
+                    txt &= "--"
                 End If
                 If j <> colAmt Then txt &= tab
             Next
@@ -2981,7 +2992,7 @@ Module modPLOTSY
             For i = 0 To frm.lstSelected.Items.Count - 1
                 index = -1
                 For j = 0 To glbGraph.SerThm.GetUpperBound(0)
-                    If glbGraph.SerThm(j).SeriesKind = eSeriesKind.Series AndAlso
+                    If glbGraph.SerThm(j).SeriesKind = If(glbGraph.GraphType = eGraphType.BarSeries, eSeriesKind.Bar, eSeriesKind.Series) AndAlso
                        glbGraph.SerThm(j).ThemeString = frm.lstSelected.Items.Item(i).ToString() Then
                         index = j
                         Exit For
@@ -3292,8 +3303,8 @@ Module modPLOTSY
             Dim startRow As Integer
             startRow = -1
             ' In TASS files, data starts on the line after the first one beginning "---". The
-            ' header is taken from the top and ends at the first blank line after some text. With
-            ' no "---" line, nothing is imported.
+            ' header is taken from the top and ends at the first blank line after some text, or
+            ' at the "---" line. With no "---" line, nothing is imported.
             If cTextFile.cTemplate.eDel = eDelim.TASS Then
                 startRow = -1
                 For i = 0 To cTextFile.DataRows.GetUpperBound(0)
@@ -3303,7 +3314,7 @@ Module modPLOTSY
                     End If
                 Next
                 .Header = ""
-                For i = 0 To startRow
+                For i = 0 To startRow - 2
                     If cTextFile.DataRows(i) <> "" Then
                         .Header &= cTextFile.DataRows(i) & vbCrLf
                     ElseIf .Header <> "" Then 'empty line before -line.

@@ -176,6 +176,24 @@ Public Class ImportTests
     End Sub
 
     ''' <summary>
+    ''' A TASS file's header is the text above its "---" line, even with no blank line between;
+    ''' the rows below that line are data.
+    ''' </summary>
+    <Fact>
+    Public Sub TassHeaderEndsAboveTheDashedLine()
+        Answers(Sub(dlg)
+                    With DirectCast(dlg, frmImport)
+                        .cmbDelim.SelectedIndex = eDelim.TASS
+                        .cmdOK.PerformClick()
+                    End With
+                End Sub)
+        Dim ds = DirectCast(Run(f, "ImportFiles", New Object() {New String() {Write("stand.tas", "Stand table" & vbLf & "---------" & vbLf & "  10   2.5" & vbLf & "  20   6.1")}}), clsDataSource()).Single
+        Assert.Equal("Stand table" & vbCrLf, ds.Header)
+        Assert.Equal(1, ds.RowAmt)
+        Assert.Empty(unanswered)
+    End Sub
+
+    ''' <summary>
     ''' Save Template writes templates\<name>.int with the file's extension; after the templates
     ''' load again, as at start, the next .csv file opens with that template and imports alike
     ''' with no edits.

@@ -71,6 +71,15 @@ Public Class OpenAndDrawRuleTests
         End Try
     End Sub
 
+    ''' <summary>A data file that can't be read is left out after a message, not read again and again.</summary>
+    <Fact>
+    Public Sub UnreadableDataFileIsLeftOut()
+        Dim ds = GetDataSource(Path.Combine(NewFolder(), "gone.tdt"), New ListBox, Nothing)
+        Answer(Press("OK"))
+        LoadDataSource(ds)
+        Assert.Null(ds)
+    End Sub
+
     ''' <summary>
     ''' A graph saved from imported data names the import template as its *AppType, which has no
     ''' .tcl: the data source takes its columns from that template.
@@ -163,6 +172,11 @@ Public Class OpenAndDrawRuleTests
 
             Dim left = pc(0).bt.Clone(New Rectangle(CInt(CL.drw.x / CL.scale), CInt(CL.drw.y / CL.scale), CInt(CL.drw.wd / CL.scale / 2), CInt(CL.drw.ht / CL.scale)), pc(0).bt.PixelFormat)
             Assert.True(CountPixels(left, Color.Blue) > 500)
+            ' Add or Remove Themes keeps the stacked-bar theme the graph already has.
+            Dim bar = g.SerThm(0)
+            Answer(Press("OK"))
+            SelectThemeRow(g)
+            Assert.Contains(bar, g.SerThm)
         Finally
             ClosePlotsy(f)
         End Try

@@ -204,6 +204,28 @@ Public Class OpenAndDrawTests
     End Sub
 
     ''' <summary>
+    ''' Saving the data source writes a lookup column's missing value as "--", also where the
+    ''' column's first value was missing.
+    ''' </summary>
+    <Fact>
+    Public Sub SavedDataSourceWritesMissingLookupValues()
+        Dim folder = NewFolder("Stand.tcl", "Stand-plot1.tdt", "Stand.grt")
+        Dim plot = Path.Combine(folder, "Stand-plot1.tdt")
+        File.WriteAllText(plot, File.ReadAllText(plot).Replace("0" & vbTab & "0" & vbTab & "0" & vbTab & "Fd", "0" & vbTab & "0" & vbTab & "0" & vbTab & "--"))
+        Dim saved = Path.Combine(folder, "saved.tdt")
+        Dim f = ShowPlots(folder, "Stand-plot1.tdt")
+        Try
+            Answer(FileDialogAnswer(saved, "Data Source"))
+            f.tsmSaveGraph.PerformClick()
+            Dim rows = File.ReadAllLines(saved).SkipWhile(Function(l) l <> "*Data").ToArray
+            Assert.Equal("0" & vbTab & "0" & vbTab & "0" & vbTab & "--", rows(1))
+            Assert.Equal("10" & vbTab & "20.5" & vbTab & "5.1" & vbTab & "Fd", rows(2))
+        Finally
+            ClosePlotsy(f)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' With two sources the single view pages with the scroll bar; the split views draw a
     ''' pane each, overlay one; graph only sizes the pane to the graph; same scale gives both pages
     ''' the axes of all sources; the toolbar hides; the screen layout defaults come back at the next
