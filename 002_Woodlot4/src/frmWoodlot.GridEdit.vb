@@ -545,6 +545,8 @@ Partial Public Class frmWoodlot
         Dim I As Integer
 
         sVal = InputBox("Enter a value to place in the selected cells.", "Edit Selected", sVal)
+        ' Cancel returns an empty string, and then no cell is changed.
+        If sVal = "" Then Exit Sub
         Dim iRowRedraw(-1) As Integer
 
         For I = 0 To grd.SelectedCells.Count - 1

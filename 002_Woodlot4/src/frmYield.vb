@@ -46,7 +46,7 @@ Public Class frmYield
         Select Case cmbYieldType.SelectedIndex
             Case eYieldType.TIPSY
                 For s As Int32 = 0 To 5
-                    If cSpecCont(s).spec.SelectedItem Is Nothing OrElse CType(cSpecCont(s).spec.SelectedItem, clsSpeciesVRI).cSpecTIPSY Is Nothing Then
+                    If TryCast(cSpecCont(s).spec.SelectedItem, clsSpeciesVRI) Is Nothing OrElse CType(cSpecCont(s).spec.SelectedItem, clsSpeciesVRI).cSpecTIPSY Is Nothing Then
                         cSpecCont(s).util.Text = ""
                     Else
                         cSpecCont(s).util.Text = sUtiliz(CType(cSpecCont(s).spec.SelectedItem, clsSpeciesVRI).cSpecTIPSY.Utilization(cProject.CoastInterior))
@@ -66,7 +66,7 @@ Public Class frmYield
     Private Sub UpdateCrown()
         'will update the crown closure text box is crown closure is default
         If Not gIsNumeric(txtCC.Text) Then
-            Dim l As clsSpeciesVRI = CType(cSpecCont(0).spec.SelectedItem, clsSpeciesVRI)
+            Dim l As clsSpeciesVRI = TryCast(cSpecCont(0).spec.SelectedItem, clsSpeciesVRI)
             If l Is Nothing OrElse l.cSpecVDYP Is Nothing Then
                 txtCC.Text = "[n/a]"
             Else
@@ -841,9 +841,10 @@ Public Class frmYield
                 Dim d As Int32 = -1
                 For row = 1 To y.GetUpperBound(0)
                     Dim c() As String = SplitCSV(y(row), delim)
-                    ' Column 0 must hold an integer age. A row is kept only if its age is above
-                    ' the last kept age, so ages 10, 20, 20, 15, 30 keep 10, 20 and 30. Columns 1
-                    ' and 4 are never read.
+                    ' Column 0 must hold an integer age; a row without one is skipped. A row is
+                    ' kept only if its age is above the last kept age, so ages 10, 20, 20, 15, 30
+                    ' keep 10, 20 and 30. Columns 1 and 4 are never read.
+                    If Not gIsNumeric(c(0)) Then Continue For
                     pg = CInt(c(0))
                     'ignore duplicate ages
                     If pg > PriorAge Then

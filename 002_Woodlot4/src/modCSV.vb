@@ -255,7 +255,7 @@ Module modCSV
                 ' The row must reach every key column before the polygon can be identified.
                 If LastCol >= NameColumn And LastCol >= MapColumn And LastCol >= PolyColumn Then
                     If NameColumn = -1 Then
-                        ResultID = SetResultID(RawCol(MapColumn), RawCol(PolyColumn), "", "", "", False, False)
+                        ResultID = SetResultID(If(MapColumn = -1, "", RawCol(MapColumn)), RawCol(PolyColumn), "", "", "", False, False)
                     Else
                         ResultID = SetResultID(RawCol(NameColumn), "")
                     End If

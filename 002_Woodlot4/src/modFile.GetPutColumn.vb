@@ -391,7 +391,7 @@ Partial Friend Module modFile
                     Return GetColumnForest(ColumnID, cStand(StandID).cExForest, Desc, False)
                 End If
             Case Is >= eColumn.SECTIONresultantoutput
-                Return GetColumnResultantCalc(StandID, ColumnID)
+                Return GetColumnResultantCalc(cStand(StandID).cResultants(0).tmpGlobalResID, ColumnID)
             Case Is >= eColumn.SECTIONresultant
                 Return GetColumnResultantStand(cStand(StandID), ColumnID)
             Case Else

@@ -169,8 +169,11 @@ Partial Module modFile
             Exit Sub
         End If
         If Not UnknownColumns.Trim = "" Then
-            ' Cancel stops here, before any data row is applied.
+            ' Cancel stops here, before any data row is applied, and puts back the identifier mode
+            ' the header set.
             If MessageBox.Show("The following columns headers were in the data but were not imported into Woodlot.  All other columns will be imported." & nl & UnknownColumns, "Keyword(s) Not Found", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = DialogResult.Cancel Then
+                cProject.UsingUniqueID = SaveUniqueID
+                AddMsgFailed(msg, "", True)
                 Exit Sub
             End If
         End If
@@ -187,14 +190,14 @@ Partial Module modFile
             Select Case cProject.UsingUniqueID
                 Case eUnique.ResultantID
                     If COLresultantID <> -1 Then
-                        If fileTitlesRow(COLresultantID) <> "" Then isForestRow = False
+                        If CellOf(fileTitlesRow, COLresultantID) <> "" Then isForestRow = False
                     End If
                 Case eUnique.MapPolySub
                     If nameColNo <> -1 Then
-                        If fileTitlesRow(nameColNo) <> "" Then isForestRow = False
+                        If CellOf(fileTitlesRow, nameColNo) <> "" Then isForestRow = False
                     End If
                     If polyColNo <> -1 Then
-                        If fileTitlesRow(polyColNo) <> "" Then isForestRow = False
+                        If CellOf(fileTitlesRow, polyColNo) <> "" Then isForestRow = False
                     End If
                 Case eUnique.RowID
                     If NewImportRowCount <= cResultant.GetUpperBound(0) Then
@@ -202,12 +205,13 @@ Partial Module modFile
                     End If
                 Case eUnique.UniqueID
                     If uniqueIDColNo <> -1 Then
-                        If fileTitlesRow(uniqueIDColNo) <> "" Then isForestRow = False
+                        If CellOf(fileTitlesRow, uniqueIDColNo) <> "" Then isForestRow = False
                     End If
                 Case Else
             End Select
             If isForestRow = True Then
-                If forestColNo <> -1 Then
+                ' A row with no forest name, such as a blank line, defines no forest.
+                If CellOf(fileTitlesRow, forestColNo) <> "" Then
                     Dim ForestName As String = fileTitlesRow(forestColNo)
                     Dim ForestIx As Integer = -1
                     ' The lookup tries the export name first, then the yield name. Export writes
@@ -249,15 +253,15 @@ Partial Module modFile
                 Dim UseSubPoly As String = ""
                 Dim UseUniqueID As String = ""
                 Dim UseResultID As String = ""
-                If mapsheetColNo <> -1 Then UseMapPolySubD = fileTitlesRow(mapsheetColNo)
-                If polyColNo <> -1 Then UsePolygon = fileTitlesRow(polyColNo)
-                If subPolyColNo <> -1 Then UseSubPoly = fileTitlesRow(subPolyColNo)
-                If uniqueIDColNo <> -1 Then UseUniqueID = fileTitlesRow(uniqueIDColNo)
-                If COLresultantID <> -1 Then UseResultID = fileTitlesRow(COLresultantID)
+                If mapsheetColNo <> -1 Then UseMapPolySubD = CellOf(fileTitlesRow, mapsheetColNo)
+                If polyColNo <> -1 Then UsePolygon = CellOf(fileTitlesRow, polyColNo)
+                If subPolyColNo <> -1 Then UseSubPoly = CellOf(fileTitlesRow, subPolyColNo)
+                If uniqueIDColNo <> -1 Then UseUniqueID = CellOf(fileTitlesRow, uniqueIDColNo)
+                If COLresultantID <> -1 Then UseResultID = CellOf(fileTitlesRow, COLresultantID)
 
                 Dim SECTIONclassifiers(SECTIONclassifierscolnum.GetUpperBound(0)) As String
                 For col As Integer = 0 To SECTIONclassifierscolnum.GetUpperBound(0)
-                    If SECTIONclassifierscolnum(col) = -1 Then SECTIONclassifiers(col) = "" Else SECTIONclassifiers(col) = fileTitlesRow(SECTIONclassifierscolnum(col))
+                    If SECTIONclassifierscolnum(col) = -1 Then SECTIONclassifiers(col) = "" Else SECTIONclassifiers(col) = CellOf(fileTitlesRow, SECTIONclassifierscolnum(col))
                 Next
 
                 ' Export adds "MAP" in front of mapsheets containing E. It is removed here so the
@@ -274,7 +278,7 @@ Partial Module modFile
                             NewResultantIx = NewImportRowCount
                             If NewResultantIx < 0 Or NewResultantIx > cResultant.GetUpperBound(0) Then NewResultantIx = -1
                         Else
-                            UseRowID = fileTitlesRow(rowIDColNo)
+                            UseRowID = CellOf(fileTitlesRow, rowIDColNo)
                             If gIsNumeric(UseRowID) Then
                                 ' Numeric text is rounded to the nearest index, e.g. "4.0" gives
                                 ' 4. Non-numeric text leaves -1.
@@ -283,7 +287,7 @@ Partial Module modFile
                             End If
                         End If
                         If NewResultantIx <> -1 Then UpdatePoly += 1
-                    Case eUnique.UniqueID : NewResultantIx = SetResultID(fileTitlesRow(nameColNo), UseUniqueID)
+                    Case eUnique.UniqueID : NewResultantIx = SetResultID(CellOf(fileTitlesRow, nameColNo), UseUniqueID)
                 End Select
                 If NewResultantIx >= 0 Then
                     ' Makes sure the existing forest and reforest slot 0 both exist before
@@ -301,7 +305,7 @@ Partial Module modFile
                         PutColumn(NewResultantIx, fileTitles(col), fileTitlesRow(col))
                     Next col
                     If forestColNo <> -1 Then
-                        Dim ForestName As String = fileTitlesRow(forestColNo)
+                        Dim ForestName As String = CellOf(fileTitlesRow, forestColNo)
                         If ForestName <> "" Then
                             Dim ForestIx As Integer = -1
                             For col As Integer = 0 To cGlobalForest.GetUpperBound(0)
@@ -390,6 +394,15 @@ Partial Module modFile
         AddMsg((AddedPoly + UpdatePoly).ToString("0") & " polygons imported!", eMsgTyp.info, True)
         cProject.UsingUniqueID = SaveUniqueID
     End Sub
+
+    ''' <summary>
+    ''' The row's cell in column col, or "" where col is -1 or the row is shorter, as a blank line
+    ''' is.
+    ''' </summary>
+    Private Function CellOf(ByVal row() As String, ByVal col As Integer) As String
+        If col < 0 OrElse col > row.GetUpperBound(0) Then Return ""
+        Return row(col)
+    End Function
 
     Private Sub AddItem(ByVal sb As StringBuilder, ByVal Col As eColumn, ByVal ResID As Integer, ByVal delim As Char, Optional ByVal AddDelim As Boolean = True)
         AddItem(sb, GetColumn(ResID, Col, False, False), delim, AddDelim)

@@ -119,7 +119,7 @@ Partial Module modFile
 
     Dim YldGrp As clsYldGrp = Nothing
     For I As Integer = 0 To cYldGrp.GetUpperBound(0)
-      If cYldGrp(I).YieldType = YType AndAlso cYldGrp(I).Row = Row AndAlso cYldGrp(I).UtilCode = itm(4) Then
+      If cYldGrp(I).YieldType = YType AndAlso cYldGrp(I).Row = Row AndAlso cYldGrp(I).UtilCode = If(itm.GetUpperBound(0) > 3, itm(4), "") Then
         YldGrp = cYldGrp(I)
         Exit For
       End If

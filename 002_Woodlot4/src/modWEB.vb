@@ -55,7 +55,11 @@ Module modWEB
         System.IO.File.SetAttributes(sPath & sFile, IO.FileAttributes.Normal)
         modFile.AddMsgComplete(cMsg, sFile & " - download complete", True)
         If bLaunch Then
-            System.Diagnostics.Process.Start(sPath & sFile)
+            Try
+                System.Diagnostics.Process.Start(sPath & sFile)
+            Catch ex As Exception
+                modFile.AddMsg("Error opening " & sFile & ": " & ex.Message, modFile.eMsgTyp.warn, True)
+            End Try
         End If
 Exiting:
         WC.Dispose()

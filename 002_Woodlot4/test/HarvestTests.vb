@@ -44,6 +44,23 @@ Public Module HarvestProbe
     End Sub
 
     ''' <summary>
+    ''' Opens the project with its TIPSY group written twice, the header without its utilization
+    ''' both times, as two groups that differ only in site age are: the second adds its yields to
+    ''' the first.
+    ''' </summary>
+    Public Sub OpenRepeatedGroup(ByVal f As frmWoodlot, ByVal tmp As String)
+        Driver.Start()
+        Dim l = IO.File.ReadAllLines(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "small.wlt")).ToList
+        Dim i As Integer = l.FindIndex(Function(x) x.StartsWith("*YieldGroup" & vbTab & "TIPSY"))
+        Dim n As Integer = l.FindIndex(i + 1, Function(x) x.StartsWith("*YieldGroup") OrElse x.StartsWith("["))
+        l(i) = l(i).Substring(0, l(i).LastIndexOf(vbTab))
+        l.InsertRange(n, l.GetRange(i, n - i))
+        IO.File.WriteAllLines(tmp & "small.wlt", l)
+        GetType(frmWoodlot).GetMethod("LoadWLTfile", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {tmp & "small.wlt"})
+        Console.WriteLine("tipsy=" & String.Join(",", cYldGrp.Where(Function(g) g.YieldType = eYieldType.TIPSY).Select(Function(g) g.cYield.Length)))
+    End Sub
+
+    ''' <summary>
     ''' True when a document was handed to Process.Start: no error, or the one Mono gives where no
     ''' program opens documents.
     ''' </summary>
@@ -470,6 +487,11 @@ Public Class HarvestTests
     ''' library; the help documents ship under the names the menus open; the user guide downloads
     ''' when missing and opens.
     ''' </summary>
+    <Fact>
+    Public Sub AYieldGroupWrittenTwiceOpensAsOne()
+        Assert.Equal("4,2", Value(RunProbe("HarvestProbe.OpenRepeatedGroup"), "tipsy"))
+    End Sub
+
     <Fact>
     Public Sub HelpShowsVersionsAndOpensTheDocumentsTheMenusName()
         Dim out As String = RunProbe("HarvestProbe.Help")

@@ -279,6 +279,25 @@ Public Module PolygonProbe
         Console.WriteLine("silvi=" & cResultant(0).cStand.cReForest(0).Silvi.ToString)
         f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Tabular
         Grid(f, "grid")
+        ' A polygon added after a split sits at another place among the stands than among the
+        ' resultants; split in turn, its stand's panel names it.
+        f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Resultant
+        f.tvwResultants.SelectedNode = cResultant(0).node
+        Answer(Sub(d) Reply(d, "50%"))
+        Answer(Sub(d) Reply(d, "B"))
+        Fire(f, "tsbPolygonSplit_Click")
+        Answer(Sub(d)
+                   DirectCast(d, frmPolygon).txtPolygon.Text = "13"
+                   DirectCast(d, frmPolygon).cmdOK.PerformClick()
+               End Sub)
+        Fire(f, "tsbPolygonAdd_Click")
+        PutColumn(3, eColumn.AreaGross, "2")
+        f.tvwResultants.SelectedNode = cResultant(3).node
+        Answer(Sub(d) Reply(d, "50%"))
+        Answer(Sub(d) Reply(d, "B"))
+        Fire(f, "tsbPolygonSplit_Click")
+        Fire(f, "tvwResultants_NodeMouseClick", New TreeNodeMouseClickEventArgs(cResultant(3).node.Parent, MouseButtons.Left, 1, 0, 0))
+        Console.WriteLine("added=" & curStandID & ":" & f.lblMapPolySub.Text)
     End Sub
 
     Public Sub ManagePolygons(ByVal f As frmWoodlot, ByVal tmp As String)
@@ -518,6 +537,10 @@ Public Module PolygonProbe
         Answer(Sub(m) Reply(m, "Green"))
         Fire(f, "mnuEdit_Click")
         Grid(f, "editsel")
+        ' Cancel in Edit Selected leaves the cells as they are.
+        Answer(Sub(m) Find(Of Button)(m, Function(b) b.Text = "Cancel").PerformClick())
+        Fire(f, "mnuEdit_Click")
+        Grid(f, "editcancel")
         ' A width set in the grid is kept in the filter and, on leaving the table, by column name.
         f.grd.Columns(2).Width = 150
         f.tabsWoodlot.SelectedIndex = frmWoodlot.eScreen.Resultant
@@ -620,6 +643,7 @@ Public Class PolygonTests
         Assert.Contains("res0=2.5,10.0%,0.5,[1.75],80,22.0,IDF", out)
         Assert.Contains("silvi=DontHarvest", out)
         Assert.Contains("|093A001,11,,FMLB,2.5,[1.75],IDF,1960,", out)
+        Assert.Contains("added=2:13 (piece 1) (2 pieces)", out)
     End Sub
 
     <Fact>
@@ -690,6 +714,7 @@ Public Class PolygonTests
         Assert.Contains("filled=Mapsheet:100|Polygon:100|SpCd1:100|c_Owner:100|093A002,11,PL,Brown|093A001,12,FD,Brown", out)
         Assert.Contains("copy=Resultant,c_Owner;093A002 11,Brown;093A001 12,Brown", out)
         Assert.Contains("editsel=Mapsheet:100|Polygon:100|SpCd1:100|c_Owner:100|093A002,11,PL,Green|093A001,12,FD,Green", out)
+        Assert.Contains("editcancel=Mapsheet:100|Polygon:100|SpCd1:100|c_Owner:100|093A002,11,PL,Green|093A001,12,FD,Green", out)
         Assert.Contains("width=150|150", out)
     End Sub
 

@@ -84,6 +84,22 @@ Public Module ProjectProbe
     End Sub
 
     ''' <summary>
+    ''' A file keyed by unique ID alone, with a short row and a blank line, adds its stand; Cancel
+    ''' at an unknown column puts the project's identifier mode back.
+    ''' </summary>
+    Public Sub ImportByUniqueID(ByVal f As frmWoodlot, ByVal tmp As String)
+        Dim id As String = GetColumnName(eColumn.SECTIONresultant, False)
+        f.cmbCoastInterior.SelectedIndex = 1
+        PolygonProbe.Answer(Sub(m) PolygonProbe.Find(Of Button)(m, Function(b) b.Text = "OK").PerformClick())
+        TxtToColumnsNew({"SiteIndex" & vbTab & id, "21" & vbTab & "NEW1", "", "22"})
+        Console.WriteLine("added=" & cResultant.Length & ":" & GetColumn(0, eColumn.SECTIONresultantoutput, False, False) & ":" & cStand(0).SiteIndexX10)
+        Dim mode As eUnique = cProject.UsingUniqueID
+        PolygonProbe.Answer(Sub(m) PolygonProbe.Find(Of Button)(m, Function(b) b.Text = "Cancel").PerformClick())
+        TxtToColumnsNew({id & vbTab & "Colour", "NEW2" & vbTab & "red"})
+        Console.WriteLine("cancel=" & (cProject.UsingUniqueID = mode) & ":" & cResultant.Length)
+    End Sub
+
+    ''' <summary>
     ''' Gives every yield a table (species volumes summing to the total, as a loaded yield's are)
     ''' from the program's current model versions, so opening finds nothing to recalculate.
     ''' </summary>
@@ -352,7 +368,10 @@ Public Module ProjectProbe
             """092B001 1"",3.5,45,C,B,VDYP,TIPSY,24,FD,60,HW,40,FD,100,70", """092B001 2 A"",1.2,1985,P,B,VDYP,VDYP,20,PL,100,,,,,90"})
         ' Without the management columns.
         IO.File.WriteAllLines(tmp & "w3plain.csv", {"NAME,AREA,AGE,FIZ", "092B002 5,2,30,B"})
-        Answer(tmp & "w3.csv", tmp & "w3plain.csv")
+        ' Named by polygon alone, with no mapsheet.
+        IO.File.WriteAllLines(tmp & "w3poly.csv", {"POLYGON,AREA,AGE,FIZ", "7,2,30,B"})
+        Answer(tmp & "w3.csv", tmp & "w3plain.csv", tmp & "w3poly.csv")
+        f.tsmImportOldCSV.PerformClick()
         f.tsmImportOldCSV.PerformClick()
         f.tsmImportOldCSV.PerformClick()
         PrintStands()
@@ -394,6 +413,13 @@ Public Class ProjectTests
         Assert.Contains("shared=True", out)
         Assert.Contains("same=True:5", out)
         Assert.Contains("refdate=2020-03-05", out)
+    End Sub
+
+    <Fact>
+    Public Sub AFileKeyedByUniqueIDAloneImportsAndCancelKeepsTheMode()
+        Dim out As String = RunProbe("ProjectProbe.ImportByUniqueID")
+        Assert.Contains("added=1:NEW1:210", out)
+        Assert.Contains("cancel=True:1", out)
     End Sub
 
     <Fact>
@@ -481,6 +507,7 @@ Public Class ProjectTests
         Assert.Contains("stand=092B001 1:35000:" & (y - 45) & ":240:VDYP FD60 HW40:ClearcutNew:TIPSY FD100:", out)
         Assert.Contains("stand=092B001 2 A:12000:1985:200:VDYP PL100:PartialCut:-:", out)
         Assert.Contains("stand=092B002 5:20000:" & (y - 30) & ":", out)
+        Assert.Contains("stand=7:20000:" & (y - 30) & ":", out)
         Assert.Contains("project=" & y & ":Coast:70", out)
     End Sub
 

@@ -141,6 +141,34 @@ Public Module YieldProbe
         Console.WriteLine("custom=" & cStand(2).cExForest.YieldType.ToString & ":" & (cStand(2).cExYield Is Nothing))
     End Sub
 
+    ''' <summary>
+    ''' The editor with row 0's species made blank: no closure typed shows none by default, a
+    ''' change of utilization under TIPSY passes the blank row, and a custom table skips its blank
+    ''' line.
+    ''' </summary>
+    Public Sub BlankEntries(ByVal f As frmWoodlot, ByVal tmp As String)
+        ImportProject(f, tmp)
+        IO.File.WriteAllLines(tmp & "custom.txt", {"Age	x	Height	DBH	x	BA	TPH	FD", "10	0	5	6	0	10	1000	2", "", "20	0	9	12	0	20	900	4"})
+        Answers("frmYield") = Sub(fm)
+                                  Dim frm As frmYield = CType(fm, frmYield)
+                                  Dim spec0 As ComboBox = frm.Controls.OfType(Of ComboBox).First(Function(c) c.Name = "cmbSpecies")
+                                  frm.txtCC.Text = ""
+                                  spec0.SelectedIndex = 0
+                                  Console.WriteLine("closure=" & frm.txtCC.Text)
+                                  frm.cmbYieldType.SelectedIndex = eYieldType.TIPSY
+                                  spec0.SelectedIndex = 0
+                                  frm.cmbUtilization.SelectedIndex = 1
+                                  Console.WriteLine("util=" & frm.cmbUtilization.Text)
+                                  frm.cmbYieldType.SelectedIndex = eYieldType.Custom
+                                  GetType(frmYield).GetMethod("ImportYield", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {tmp, "custom.txt", ControlChars.Tab})
+                                  frm.cmdOK.PerformClick()
+                              End Sub
+        f.tabsWoodlot.SelectedIndex = 1
+        f.tvwResultants.SelectedNode = cResultant(0).node
+        GetType(frmWoodlot).GetMethod("pnlYieldE_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.pnlForestE, EventArgs.Empty})
+        Console.WriteLine("custom=" & String.Join(",", cYldGrp.First(Function(g) g.Row = "custom.txt").cYield(0).cSpecData.Select(Function(d) d.Age)))
+    End Sub
+
     Public Sub SiteIndex(ByVal f As frmWoodlot, ByVal tmp As String)
         ImportProject(f, tmp)
         f.tabsWoodlot.SelectedIndex = 1
@@ -290,6 +318,14 @@ Public Class YieldEditing
         Assert.Contains("future=CP12.50.850.90     1200       0FD 100:0:True:FD", o)
         Assert.Contains("todo=Calculate Yields (5 to do)", o)
         Assert.Contains("custom=Custom:True", o)
+    End Sub
+
+    <Fact>
+    Public Sub BlankSpeciesRowsAndBlankTableLinesAreSkipped()
+        Dim o As String = RunProbe("YieldProbe.BlankEntries")
+        Assert.Contains("closure=[n/a]", o)
+        Assert.Contains("util=", o)
+        Assert.Contains("custom=10,20", o)
     End Sub
 End Class
 
