@@ -39,7 +39,8 @@ Public Class frmBySpecies
     End Sub
 
     Private Sub SaveBySpeciesSettings()
-        ' A failed TryParse stores 0 in the setting, not the old value.
+        ' A failed TryParse stores 0 in the setting, not the old value. The rows per process
+        ' keep the old value unless a whole number above 0 is given, as a part needs rows.
         Single.TryParse(txtFrom.Text, cBySpecies.TableFrom)
         Single.TryParse(txtTo.Text, cBySpecies.TableTo)
         Single.TryParse(txtStep.Text, cBySpecies.TableStep)
@@ -58,7 +59,8 @@ Public Class frmBySpecies
         End If
         ' Nothing is stored when no group is selected.
         cBySpecies.cUtilizGroup = cmbUtiliz.SelectedItem
-        Int32.TryParse(txtRows.Text, cBySpecies.iRowsPerProcess)
+        Dim iRows As Int32
+        If Int32.TryParse(txtRows.Text, iRows) AndAlso iRows > 0 Then cBySpecies.iRowsPerProcess = iRows
         Int32.TryParse(txtProcess.Text, cBySpecies.iConcurrentProc)
         pathTIPSY = txtbTIPSYpath.Text
         cBySpecies.NullID = cmbNULL.SelectedIndex

@@ -260,9 +260,9 @@ Module modTIPSY
             Dim lns = IO.File.ReadAllLines(filename)
             For iLine As Integer = 0 To lns.GetUpperBound(0)
                 Dim sPart = lns(iLine).Trim.Split(vbTab)
-                ' Every non-comment line, blank ones included, needs at least the code and name
-                ' fields. Entries are appended to any earlier load.
-                If Not sPart(0).StartsWith("'") Then
+                ' A non-comment line needs at least the code and name fields; a shorter one, such
+                ' as a blank line, is skipped. Entries are appended to any earlier load.
+                If Not sPart(0).StartsWith("'") AndAlso sPart.GetUpperBound(0) > 0 Then
                     ReDim Preserve cSpeciesVRI(cSpeciesVRI.GetUpperBound(0) + 1)
                     cSpeciesVRI(cSpeciesVRI.GetUpperBound(0)) = New clsSpeciesVRI
                     cSpeciesVRI(cSpeciesVRI.GetUpperBound(0)).Code = Title(sPart(0).Trim)

@@ -25,8 +25,9 @@ Public Module ReportJob
             Case "tip" 'a binary file, whose table TIPtoCSV leaves in the preview lines
                 input = folder & "/stands.tip"
                 IO.File.WriteAllBytes(input, {17, 0, 3, 0, 60, 0, 0, 10, 255, 13})
-            Case "odd" 'a short line, and a species whose height curve has no TIPSY species
+            Case "odd" 'a short line, a species whose height curve has no TIPSY species, and no whole number of rows per part
                 rows = rows.Concat({"103,I,PL"}).ToArray
+                rowsPerPart = " "
                 cSpeciesVRI.First(Function(v) v.Code = "Fd").cSpeciesBTP(0).cSpeciesTIPSY = Nothing
             Case "mapping" 'a code only the project's edited species mapping knows
                 rows(2) = rows(2).Replace("PL", "XX")

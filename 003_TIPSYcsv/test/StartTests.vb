@@ -34,6 +34,12 @@ Public Module StartedProgram
                     Dim sm = loaded.cSpecMap(m)
                     Console.WriteLine(String.Join(" ", sm.Code, sm.FIZ, sm.cSiteSpecies.code, sm.cSpeciesTIPSY.code, sm.cSiteSpecies Is saved.cSpecMap(m).cSiteSpecies))
                 Next
+            Case "species"
+                ' A species file with a blank line and a line of a code alone.
+                Dim before As Integer = modTIPSY.cSpeciesVRI.Length
+                IO.File.WriteAllLines(args(1) & "/species.txt", {"XA" & vbTab & "Extra alder", "", "XB"})
+                modTIPSY.LoadSpeciesVRI(args(1) & "/species.txt")
+                Console.WriteLine((modTIPSY.cSpeciesVRI.Length - before) & " " & modTIPSY.cSpeciesVRI.Last.Code)
             Case "newproject", "tipfiles", "columns", "fixed", "save", "specmap"
                 Jobs.Drive(started, args(0), args(1))
             Case Else
@@ -77,6 +83,11 @@ Public Class StartTests
         Assert.Equal(23, links.Length)
         Assert.Contains("Fd Both FD FD FDC FDC", links)
         Assert.Contains("Lw Both LW LW FDI FDI", links)
+    End Sub
+
+    <Fact>
+    Public Sub SpeciesFileLinesWithoutANameAreSkipped()
+        Assert.Equal({"1 Xa"}, Run("species"))
     End Sub
 
     <Fact>
